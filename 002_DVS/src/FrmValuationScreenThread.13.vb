@@ -1,0 +1,511 @@
+Imports System.ComponentModel
+Imports System.IO
+Imports App.Resources
+
+Partial Public Class FrmValuationScreenThread
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Anchor inside a TableLayoutPanel sets alignment within the cell. Left and Right pin the
+    ''' control to that side, and None centres it. The four tables are found by position: children 1
+    ''' and 2 of PBPage, and 0 and 1 of PBPage2. Reordering those children changes which panels are
+    ''' aligned.
+    ''' </summary>
+    Private Sub AnchorControlsLeft(ByVal b As Object, ByVal c As EventArgs)
+        Try
+            Dim tableOne As TableLayoutPanel
+            ' Each table has its own Try, so a missing or mistyped child skips only that table.
+            ' The exception is discarded, which also ends the pass over the rest of that table's
+            ' controls.
+            tableOne = CType(PBPage.Controls(1), TableLayoutPanel)
+            Dim picture As PictureBox
+            Dim captionLabel As Label
+            For index = 0 To tableOne.Controls.Count - 1
+                ' Controls are matched by type name against StringTable entries and then cast. If
+                ' a name matches but the cast fails, the pass over this table stops.
+                If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
+                    picture = New PictureBox()
+                    captionLabel = New Label()
+                    picture = CType(tableOne.Controls(index), PictureBox)
+                    picture.Anchor = AnchorStyles.Left
+                End If
+                If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
+                    Dim textLabel As Label = New Label()
+                    textLabel = CType(tableOne.Controls(index), Label)
+                    textLabel.Anchor = AnchorStyles.Left
+                End If
+                If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
+                    Dim innerPanel As Panel = New Panel()
+                    innerPanel = CType(tableOne.Controls(index), Panel)
+                    innerPanel.Anchor = AnchorStyles.Left
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+
+        Try
+            Dim tableTwo As TableLayoutPanel
+            tableTwo = CType(PBPage.Controls(2), TableLayoutPanel)
+            Dim picture As PictureBox
+            Dim captionLabel As Label
+            For index = 0 To tableTwo.Controls.Count - 1
+                If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
+                    picture = New PictureBox()
+                    captionLabel = New Label()
+                    picture = CType(tableTwo.Controls(index), PictureBox)
+                    picture.Anchor = AnchorStyles.Left
+                End If
+                If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
+                    Dim textLabel As Label = New Label()
+                    textLabel = CType(tableTwo.Controls(index), Label)
+                    textLabel.Anchor = AnchorStyles.Left
+                End If
+                If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
+                    Dim innerPanel As Panel = New Panel()
+                    innerPanel = CType(tableTwo.Controls(index), Panel)
+                    innerPanel.Anchor = AnchorStyles.Left
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+        Try
+            Dim tableThree As TableLayoutPanel
+            tableThree = CType(PBPage2.Controls(0), TableLayoutPanel)
+            Dim picture As PictureBox
+            Dim captionLabel As Label
+            For index = 0 To tableThree.Controls.Count - 1
+                If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
+                    picture = New PictureBox()
+                    captionLabel = New Label()
+                    picture = CType(tableThree.Controls(index), PictureBox)
+                    picture.Anchor = AnchorStyles.Left
+                End If
+                If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
+                    Dim textLabel As Label = New Label()
+                    textLabel = CType(tableThree.Controls(index), Label)
+                    textLabel.Anchor = AnchorStyles.Left
+                End If
+                If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
+                    Dim innerPanel As Panel = New Panel()
+                    innerPanel = CType(tableThree.Controls(index), Panel)
+                    innerPanel.Anchor = AnchorStyles.Left
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+        Try
+            Dim tableFour As TableLayoutPanel
+            tableFour = CType(PBPage2.Controls(1), TableLayoutPanel)
+            Dim picture As PictureBox
+            Dim captionLabel As Label
+            For index = 0 To tableFour.Controls.Count - 1
+                If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
+                    picture = New PictureBox()
+                    captionLabel = New Label()
+                    picture = CType(tableFour.Controls(index), PictureBox)
+                    picture.Anchor = AnchorStyles.Left
+                End If
+                If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
+                    Dim textLabel As Label = New Label()
+                    textLabel = CType(tableFour.Controls(index), Label)
+                    textLabel.Anchor = AnchorStyles.Left
+                End If
+                If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
+                    Dim innerPanel As Panel = New Panel()
+                    innerPanel = CType(tableFour.Controls(index), Panel)
+                    innerPanel.Anchor = AnchorStyles.Left
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+
+    End Sub
+
+
+    ''' <summary>
+    ''' This works the same way as AnchorControlsLeft, but with no sides anchored, so each control
+    ''' is centred in its cell.
+    ''' </summary>
+    Private Sub AnchorControlsNone(ByVal b As Object, ByVal c As EventArgs)
+        Try
+            Dim tableOne As TableLayoutPanel
+            tableOne = CType(PBPage.Controls(1), TableLayoutPanel)
+            Dim picture As PictureBox
+            Dim captionLabel As Label
+            For index = 0 To tableOne.Controls.Count - 1
+                If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
+                    picture = New PictureBox()
+                    picture = CType(tableOne.Controls(index), PictureBox)
+                    picture.Anchor = AnchorStyles.None
+                End If
+                If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
+                    captionLabel = New Label()
+                    captionLabel = CType(tableOne.Controls(index), Label)
+                    captionLabel.Anchor = AnchorStyles.None
+                End If
+                If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
+                    Dim innerPanel As Panel = New Panel()
+                    innerPanel = CType(tableOne.Controls(index), Panel)
+                    innerPanel.Anchor = AnchorStyles.None
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+        Try
+            Dim tableTwo As TableLayoutPanel
+            tableTwo = CType(PBPage.Controls(2), TableLayoutPanel)
+            Dim picture As PictureBox
+            Dim captionLabel As Label
+            For index = 0 To tableTwo.Controls.Count - 1
+                If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
+                    picture = New PictureBox()
+                    picture = CType(tableTwo.Controls(index), PictureBox)
+                    picture.Anchor = AnchorStyles.None
+                End If
+                If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
+                    captionLabel = New Label()
+                    captionLabel = CType(tableTwo.Controls(index), Label)
+                    captionLabel.Anchor = AnchorStyles.None
+                End If
+                If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
+                    Dim innerPanel As Panel = New Panel()
+                    innerPanel = CType(tableTwo.Controls(index), Panel)
+                    innerPanel.Anchor = AnchorStyles.None
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+
+
+        Try
+            Dim tableThree As TableLayoutPanel
+            tableThree = CType(PBPage2.Controls(0), TableLayoutPanel)
+            Dim picture As PictureBox
+            Dim captionLabel As Label
+            For index = 0 To tableThree.Controls.Count - 1
+                If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
+                    picture = New PictureBox()
+                    picture = CType(tableThree.Controls(index), PictureBox)
+                    picture.Anchor = AnchorStyles.None
+                End If
+                If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
+                    captionLabel = New Label()
+                    captionLabel = CType(tableThree.Controls(index), Label)
+                    captionLabel.Anchor = AnchorStyles.None
+                End If
+                If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
+                    Dim innerPanel As Panel = New Panel()
+                    innerPanel = CType(tableThree.Controls(index), Panel)
+                    innerPanel.Anchor = AnchorStyles.None
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+        Try
+            Dim tableFour As TableLayoutPanel
+            tableFour = CType(PBPage2.Controls(1), TableLayoutPanel)
+            Dim picture As PictureBox
+            Dim captionLabel As Label
+            For index = 0 To tableFour.Controls.Count - 1
+                If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
+                    picture = New PictureBox()
+                    picture = CType(tableFour.Controls(index), PictureBox)
+                    picture.Anchor = AnchorStyles.None
+                End If
+                If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
+                    captionLabel = New Label()
+                    captionLabel = CType(tableFour.Controls(index), Label)
+                    captionLabel.Anchor = AnchorStyles.None
+                End If
+                If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
+                    Dim innerPanel As Panel = New Panel()
+                    innerPanel = CType(tableFour.Controls(index), Panel)
+                    innerPanel.Anchor = AnchorStyles.None
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' This works the same way as AnchorControlsLeft, but every matching control is pinned to the
+    ''' right edge of its cell.
+    ''' </summary>
+    Private Sub AnchorControlsRight(ByVal b As Object, ByVal c As EventArgs)
+
+        Try
+            Dim tableOne As TableLayoutPanel
+            tableOne = CType(PBPage.Controls(1), TableLayoutPanel)
+            Dim picture As PictureBox
+            Dim captionLabel As Label
+            For index = 0 To tableOne.Controls.Count - 1
+                If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
+                    picture = New PictureBox()
+                    picture = CType(tableOne.Controls(index), PictureBox)
+                    picture.Anchor = AnchorStyles.Right
+                End If
+                If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
+                    captionLabel = New Label()
+                    captionLabel = CType(tableOne.Controls(index), Label)
+                    captionLabel.Anchor = AnchorStyles.Right
+                End If
+                If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
+                    Dim innerPanel As Panel = New Panel()
+                    innerPanel = CType(tableOne.Controls(index), Panel)
+                    innerPanel.Anchor = AnchorStyles.Right
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+        Try
+            Dim tableTwo As TableLayoutPanel
+            tableTwo = CType(PBPage.Controls(2), TableLayoutPanel)
+            Dim picture As PictureBox
+            Dim captionLabel As Label
+            For index = 0 To tableTwo.Controls.Count - 1
+                If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
+                    picture = New PictureBox()
+                    picture = CType(tableTwo.Controls(index), PictureBox)
+                    picture.Anchor = AnchorStyles.Right
+                End If
+                If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
+                    captionLabel = New Label()
+                    captionLabel = CType(tableTwo.Controls(index), Label)
+                    captionLabel.Anchor = AnchorStyles.Right
+                End If
+                If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
+                    Dim innerPanel As Panel = New Panel()
+                    innerPanel = CType(tableTwo.Controls(index), Panel)
+                    innerPanel.Anchor = AnchorStyles.Right
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+        Try
+            Dim tableThree As TableLayoutPanel
+            tableThree = CType(PBPage2.Controls(0), TableLayoutPanel)
+            Dim picture As PictureBox
+            Dim captionLabel As Label
+            For index = 0 To tableThree.Controls.Count - 1
+                If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
+                    picture = New PictureBox()
+                    picture = CType(tableThree.Controls(index), PictureBox)
+                    picture.Anchor = AnchorStyles.Right
+                End If
+                If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
+                    captionLabel = New Label()
+                    captionLabel = CType(tableThree.Controls(index), Label)
+                    captionLabel.Anchor = AnchorStyles.Right
+                End If
+                If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
+                    Dim innerPanel As Panel = New Panel()
+                    innerPanel = CType(tableThree.Controls(index), Panel)
+                    innerPanel.Anchor = AnchorStyles.Right
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+        Try
+            Dim tableFour As TableLayoutPanel
+            tableFour = CType(PBPage2.Controls(1), TableLayoutPanel)
+            Dim picture As PictureBox
+            Dim captionLabel As Label
+            For index = 0 To tableFour.Controls.Count - 1
+                If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
+                    picture = New PictureBox()
+                    picture = CType(tableFour.Controls(index), PictureBox)
+                    picture.Anchor = AnchorStyles.Right
+                End If
+                If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
+                    captionLabel = New Label()
+                    captionLabel = CType(tableFour.Controls(index), Label)
+                    captionLabel.Anchor = AnchorStyles.Right
+                End If
+                If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
+                    Dim innerPanel As Panel = New Panel()
+                    innerPanel = CType(tableFour.Controls(index), Panel)
+                    innerPanel.Anchor = AnchorStyles.Right
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+
+
+    End Sub
+
+#Region "Background Worker"
+    ''' <summary>
+    ''' DoWork runs on a thread-pool thread. Each Me.Invoke below hands its step to the UI thread
+    ''' and waits for it to finish.
+    ''' </summary>
+    Private Sub ProcessValuationPages(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        ' True until the first batch has been loaded. It is local, so every run of the worker
+        ' starts again with the batch phase.
+        Dim blnASLoadCmplt As Boolean = True
+        ' The loop counter i is never read. The page handled on each pass is _currentIndex, which
+        ' this method never resets, so that field must hold the starting row before the worker
+        ' runs.
+        For i = 0 To PageCount - 1
+            If ProgressBar1.Value >= 100 Then
+                ProgressBar1.Value = 0
+                ProgressBar1.Visible = False
+            End If
+            Try
+                Dim blnlistcontains As Boolean = False
+                Dim strpagedetails As String = DVS.Valuation.intmaskedpagedetails
+                ' Text entries that do not convert to a number make this comparison throw, and the
+                ' whole page then goes through the Catch below.
+                Dim SSplit() As String = strpagedetails.Split(",")
+                For m = 0 To SSplit.Length - 1
+                    ' The masked list holds 1-based page numbers, so the 0-based _currentIndex is
+                    ' compared as _currentIndex + 1. Splitting an empty list gives one empty
+                    ' entry, which matches no page.
+                    If SSplit(m) = (_currentIndex) + 1.ToString() Then
+                        blnlistcontains = True
+                    End If
+                Next
+
+                ' Column 0 of the source row is the document identity stored with the page's
+                ' image. The source table must have a row at _currentIndex, or the page fails into
+                ' the Catch.
+                Dim objdocidentitynew As Object = _dataSet.Tables(StringTable.ReadTextAt33076Len36()).Rows(_currentIndex).Item(0)
+                If blnlistcontains = True Then
+
+
+                    ' Every masked page gets the same placeholder bytes, and the file is read
+                    ' again for each one. A missing file throws here and is handled by the Catch
+                    ' below.
+                    Dim strimagepart As String = (AppDomain.CurrentDomain.BaseDirectory) + StringTable.ReadTextAt56840Len30()
+                    Dim blob_File As New FileInfo(strimagepart)
+                    Dim _Size As Long = blob_File.Length
+                    Dim fs As New FileStream(strimagepart, FileMode.Open, FileAccess.Read)
+                    Dim br As New BinaryReader(fs)
+                    Dim FileContent() As Byte = br.ReadBytes(_Size)
+                    br.Close()
+                    fs.Close()
+
+                    'COPYING IMAGE FROM IMAGE TABLE TO MASKED IMAGE TABLE
+                    Dim maskedImageRow As DataRow = GraphDetailsTable.NewRow()
+                    ' Masked pages still get a row, holding the document identity and the
+                    ' placeholder bytes, so they take part in the export and layout like any other
+                    ' page.
+                    maskedImageRow(StringTable.ReadTextAt10366Len12()) = objdocidentitynew
+                    maskedImageRow(StringTable.ReadTextAt72380Len18()) = FileContent
+                    GraphDetailsTable.Rows.Add(maskedImageRow)
+                Else
+                    If blnlistcontains = False Then
+                        ReadPageImages(objdocidentitynew)
+                    End If
+                End If
+                ' _currentIndex only moves here, so an exception raised before this step leaves it
+                ' unchanged and the next pass works on the same row again. Each such failure still
+                ' uses up one of the PageCount passes.
+                _currentIndex = _currentIndex + 1
+                'Start Added : Jira DVS-754
+                If _currentIndex = _dataSet.Tables(StringTable.ReadTextAt33076Len36()).Rows.Count Then
+
+                    ' This block must run at most once per DataSet. A DataTable can belong to only
+                    ' one DataSet, so adding the same tables a second time throws.
+                    _exportDataSet.Tables.Add(_exportTableA)
+                    _exportDataSet.Tables.Add(_exportTableB)
+
+                    ' WriteXml with a path creates the file or overwrites it, in the application's
+                    ' base directory.
+                    _exportDataSet.WriteXml(AppDomain.CurrentDomain.BaseDirectory + (StringTable.ReadTextAt88204Len40()))
+
+                    If (PageCount < 75) Then
+                        ' Invoke runs the callback on the UI thread and blocks this worker until
+                        ' it returns, so the callbacks run strictly in the order written.
+                        Me.Invoke(New UiCallback(AddressOf cyh))
+                        Me.Invoke(New UiCallback(AddressOf cyi))
+                    Else
+                        Me.Invoke(New UiCallback(AddressOf cyj))
+                        Me.Invoke(New UiCallback(AddressOf cyk))
+                    End If
+                End If
+                'End Added : Jira DVS-754
+                If _currentIndex < PageCount Then
+                    Me.Invoke(New UiCallback(AddressOf cyl))
+                End If
+                ' This runs only after the first page, assuming _currentIndex started at 0.
+                If _currentIndex = 1 Then
+                    cvc()
+                    cvb()
+                    ' Each layout table gets three grid rows per GraphDetailsTable row counted at
+                    ' this moment. For example, one row gives a RowCount of 3.
+                    LeftColumnPanel.ColumnCount = 1
+                    LeftColumnPanel.RowCount = GraphDetailsTable.Rows.Count * 3
+                    LeftColumnPanel.Height = 0
+                    RightColumnPanel.ColumnCount = 1
+                    RightColumnPanel.RowCount = GraphDetailsTable.Rows.Count * 3
+                    RightColumnPanel.Height = 0
+                    _imageGridOne.ColumnCount = 1
+                    _imageGridOne.RowCount = GraphDetailsTable.Rows.Count * 3
+                    _imageGridOne.Height = 0
+                    _imageGridTwo.Height = 0
+                End If
+                ' Pages are shown in two phases. When exactly intASImageBufferSize pages are done,
+                ' the first batch (indices 0 to size - 1) is loaded at once and the progress form
+                ' closes. After that, each pass loads only the page just finished. For example,
+                ' with size 10, finishing page 10 loads 0 to 9 and finishing page 11 loads 10. If
+                ' PageCount is below the buffer size, or the size is 0, the batch branch is never
+                ' reached, so neither phase runs here.
+                If _currentIndex = DVS.Valuation.intASImageBufferSize And blnASLoadCmplt = True Then
+                    blnASLoadCmplt = False
+                    For j = 0 To DVS.Valuation.intASImageBufferSize - 1
+                        loadAll(j)
+                    Next
+                    ProgressForm.Close()
+                    ProgressForm.Dispose()
+                Else
+                    If _currentIndex > DVS.Valuation.intASImageBufferSize And blnASLoadCmplt = False Then
+                        loadAll(_currentIndex - 1)
+                    End If
+                End If
+            Catch ex As Exception
+                ProgressForm.Close()
+                ProgressForm.Dispose()
+                Me.Invoke(New UiCallback(AddressOf cym))
+                loadAll(_currentIndex - 1)
+                _logger.Error(Frmlogin.authorid + StringTable.ReadTextAt76718Len48() + ex.Message)
+            End Try
+            ' The completion steps run once, when the count of finished pages reaches PageCount.
+            ' The elapsed time is measured from _startTime, so that must be set before the worker
+            ' starts.
+            If _currentIndex = PageCount Then
+                _endTime = Now
+                _elapsed = _endTime.Subtract(_startTime)
+                Dim elapsedSeconds As Double = _elapsed.TotalSeconds
+                _elapsedText = elapsedSeconds.ToString(StringTable.ReadTextAt75586Len16())
+                Me.Invoke(New UiCallback(AddressOf cyn))
+                Me.Invoke(New UiCallback(AddressOf cyo))
+                Me.Invoke(New UiCallback(AddressOf cyp))
+                Me.Invoke(New UiCallback(AddressOf cyq))
+                Me.Invoke(New UiCallback(AddressOf cyr))
+                Me.Invoke(New UiCallback(AddressOf cys))
+                Me.Invoke(New UiCallback(AddressOf cyt))
+                Me.Invoke(New UiCallback(AddressOf cyu))
+                Me.Invoke(New UiCallback(AddressOf cyv))
+                Me.Invoke(New UiCallback(AddressOf cyw))
+                Me.Invoke(New UiCallback(AddressOf cyx))
+                Me.Invoke(New UiCallback(AddressOf cyy))
+                Me.Invoke(New UiCallback(AddressOf cyz))
+                ' Only one of these two sets of final callbacks runs, chosen by
+                ' _useAlternateSequence.
+                If _useAlternateSequence = True Then
+                    Me.Invoke(New UiCallback(AddressOf cza))
+                    Me.Invoke(New UiCallback(AddressOf czb))
+                    Me.Invoke(New UiCallback(AddressOf czc))
+                    Me.Invoke(New UiCallback(AddressOf czd))
+                    Me.Invoke(New UiCallback(AddressOf cze))
+                Else
+                    Me.Invoke(New UiCallback(AddressOf czf))
+                    Me.Invoke(New UiCallback(AddressOf czg))
+                    Me.Invoke(New UiCallback(AddressOf czh))
+                    Me.Invoke(New UiCallback(AddressOf czi))
+                End If
+            End If
+        Next
+    End Sub
+#End Region
+End Class

@@ -1,0 +1,185 @@
+Imports System.IO
+Imports App.Resources
+
+
+Partial Public Class FrmValuationScreenThread
+    Inherits Form
+    Implements IMessageFilter
+    Partial Friend Class ScreenActions
+        ''' <summary>
+        ''' Checks a typed mark character by character. Every failed check shows the same message,
+        ''' clears the box, refocuses it and stops. The box's Name must parse as a number, because
+        ''' it is read as the maximum mark below.
+        ''' </summary>
+        Friend Shared Sub ValidateFractionInput(ByVal b As Object, ByVal c As TextBox)
+            Try
+                ' This check only shows a message. It does not clear the box or exit, so
+                ' validation carries on.
+                If (UCase(c.Text) = CStr(StringTable.ReadTextAt810Len4())) Then
+                    MessageBox.Show(CStr(StringTable.ReadTextAt59586Len36()), CStr(StringTable.ReadTextAt25814Len18()))
+                End If
+                For z As Integer = 0 To c.Text.Length - 1
+                    If (Valuation.strisMarksInFraction = CStr(StringTable.ReadTextAt10Len2())) Then
+                        If (c.Text(z) = CStr(StringTable.ReadTextAt82Len2())) Then
+                            MessageBox.Show(CStr(StringTable.ReadTextAt58710Len40()), CStr(StringTable.ReadTextAt25814Len18()))
+                            c.Text = ""
+                            c.Focus()
+                            Exit Sub
+                        End If
+                    End If
+                    ' Rejects any character that is not a digit or has code 63 or above, except
+                    ' space (32) and period (46).
+                    If (Not IsNumeric(c.Text(z)) Or Asc(c.Text(z)) >= 63) Then
+                        If Asc(c.Text(z)) = 32 Or Asc(c.Text(z)) = 46 Then
+
+                        Else
+                            MessageBox.Show(CStr(StringTable.ReadTextAt58710Len40()), CStr(StringTable.ReadTextAt25814Len18()))
+                            c.Text = ""
+                            c.Focus()
+                            Exit Sub
+                        End If
+                    End If
+                    ' Guards the look-ahead at z + 1, so the pair test never runs on the last
+                    ' character.
+                    If (z + 1 < c.Text.Length) Then
+                        If c.Text(z) = CStr(StringTable.ReadTextAt8Len2()) Or (c.Text(z) = CStr(StringTable.ReadTextAt82Len2()) And c.Text(z + 1) = CStr(StringTable.ReadTextAt82Len2())) Then
+                            MessageBox.Show(CStr(StringTable.ReadTextAt58710Len40()), CStr(StringTable.ReadTextAt25814Len18()))
+                            c.Text = ""
+                            c.Focus()
+                            Exit Sub
+                        End If
+                    End If
+                    If (c.Text(z) = CStr(StringTable.ReadTextAt1436Len2()) Or c.Text(z) = CStr(StringTable.ReadTextAt23608Len2()) Or c.Text(z) = CStr(StringTable.ReadTextAt23592Len2()) Or c.Text(z) = CStr(StringTable.ReadTextAt156Len2()) Or c.Text(z) = CStr(StringTable.ReadTextAt23406Len2()) Or c.Text(z) = CStr(StringTable.ReadTextAt77026Len2())) Then
+                        MessageBox.Show(CStr(StringTable.ReadTextAt58710Len40()), CStr(StringTable.ReadTextAt25814Len18()))
+                        c.Text = ""
+                        c.Focus()
+                        Exit Sub
+                    End If
+                    ' Tests only the first and last characters, so the result is the same on every
+                    ' pass.
+                    If (c.Text(0) = CStr(StringTable.ReadTextAt8Len2())) Or (c.Text.Substring(c.Text.Length - 1, 1) = CStr(StringTable.ReadTextAt8Len2())) Then
+                        MessageBox.Show(CStr(StringTable.ReadTextAt58710Len40()), CStr(StringTable.ReadTextAt25814Len18()))
+                        c.Text = ""
+                        c.Focus()
+                        Exit Sub
+                    End If
+                Next
+                ' Runs after every character has passed. For empty text the loop is skipped and
+                ' CDbl("") throws, so the catch below only logs it and the box keeps its text.
+                If (CDbl(c.Text.Trim) > CDbl(c.Name.Trim)) Then
+                    MessageBox.Show(CStr(StringTable.ReadTextAt58710Len40()), CStr(StringTable.ReadTextAt25814Len18()))
+                    c.Text = ""
+                    c.Focus()
+                    Exit Sub
+                End If
+            Catch ex As Exception
+                ' Any failure here is logged with the author id. No message is shown to the user.
+                CType(b, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt57534Len38()) & ex.Message)
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' Returns True unless both annotation flags match and some required page lacks
+        ''' annotations, or an exception occurs.
+        ''' </summary>
+        Friend Shared Function CollectAnnotatedPages(ByVal b As Object) As Boolean
+            CollectAnnotatedPages = True
+            Try
+                If (UCase(Valuation.strAnnotationinAllPages) = CStr(StringTable.ReadTextAt1378Len2())) And UCase(Valuation.strISAnnotationAllowed) = CStr(StringTable.ReadTextAt1378Len2()) Then
+                    Dim pagenumber As String
+                    Dim numbers As String()
+                    Dim dtNumbers As DataTable, dtnumbers1 As DataTable
+                    Dim dc As DataColumn
+                    CType(b, FrmValuationScreenThread).PBPage.AutoScroll = True
+                    pagenumber = Valuation.intmaskedpagedetails
+                    ' The masked pages and the mandatory pages are joined into one list so that a
+                    ' single comma split covers both.
+                    If (pagenumber <> "") And (Valuation.strAllowPagesForMandatoryAnnotation <> "") Then
+                        pagenumber = pagenumber & CStr(StringTable.ReadTextAt232Len2()) & Valuation.strAllowPagesForMandatoryAnnotation
+                    ElseIf (pagenumber = "") And (Valuation.strAllowPagesForMandatoryAnnotation <> "") Then
+                        pagenumber = Valuation.strAllowPagesForMandatoryAnnotation
+                    End If
+                    numbers = pagenumber.Split(New Char() {","c})
+                    'Create DataTable.
+                    dtNumbers = New Data.DataTable(CStr(StringTable.ReadTextAt11910Len20()))
+                    dtnumbers1 = New Data.DataTable(CStr(StringTable.ReadTextAt11910Len20()))
+
+                    ' ''Create Columns
+                    dc = New DataColumn
+                    dc.ColumnName = CStr(StringTable.ReadTextAt29056Len24())
+
+                    dtNumbers.Columns.Add(dc)
+                    Dim pictureindex As Integer = 0
+                    For Each pict As PictureBox In CType(b, FrmValuationScreenThread)._pendingItems
+                        ' Find returns Nothing when no entry occurs in the name, and Nothing = ""
+                        ' is True in VB. Matching is by substring, so entry "1" also matches a
+                        ' name containing "10". If pagenumber is empty, numbers is {""}, every
+                        ' name contains "", and so every picture is added.
+                        If Array.Find(numbers, AddressOf pict.Name.Contains) = "" Then
+
+                            Dim dr As DataRow = dtNumbers.NewRow()
+                            dr(CStr(StringTable.ReadTextAt29056Len24())) = pict.Name
+                            dtNumbers.Rows.Add(dr)
+
+
+                        End If
+
+                        pictureindex += 1
+                    Next
+
+                    dtnumbers1 = CType(b, FrmValuationScreenThread).AnnotationView.GetPictureBoxID()
+                    Dim values As Object = CType(b, FrmValuationScreenThread).BuildMissingQuestionList(dtNumbers, dtnumbers1).ToString
+                    ' A non-empty result lists the pages still missing annotations, which blocks
+                    ' the save.
+                    If values <> "" Then
+
+                        MessageBox.Show(CStr(StringTable.ReadTextAt25470Len92() & values), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        CollectAnnotatedPages = False
+                    End If
+                End If
+            Catch h As Exception
+                CollectAnnotatedPages = False
+                CType(b, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt83420Len68()) & h.Message)
+            End Try
+        End Function
+
+
+        Friend Shared Sub SaveEncryptedValuation(ByVal b As Object)
+            Try
+                If (CType(b, FrmValuationScreenThread).CalibrationMode = CStr(StringTable.ReadTextAt10Len2())) Then
+                    CType(b, FrmValuationScreenThread).DeleteTemporaryPageFiles()
+                    CType(b, FrmValuationScreenThread).CalibrationMode = CStr(StringTable.ReadTextAt1378Len2())
+                End If
+                Dim annotationpath As String = AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.ReadTextAt86784Len44()) & CType(b, FrmValuationScreenThread).QuestionId
+                Try
+                    CType(b, FrmValuationScreenThread).AnnotationView.Graphics_WriteXML(annotationpath & CStr(StringTable.ReadTextAt26684Len8()))
+
+                    ' The old encrypted file is removed first, so a failed encryption leaves no
+                    ' encrypted file rather than the previous one.
+                    If File.Exists(annotationpath & CStr(StringTable.ReadTextAt62092Len8())) Then
+                        File.Delete(annotationpath & CStr(StringTable.ReadTextAt62092Len8()))
+                    End If
+
+                    If File.Exists(annotationpath & CStr(StringTable.ReadTextAt26684Len8())) Then
+
+
+                        EncDecFIles.CryptoHelp.EncryptFile(annotationpath & CStr(StringTable.ReadTextAt26684Len8()), annotationpath & CStr(StringTable.ReadTextAt62092Len8()), CStr(StringTable.ReadTextAt202Len6()))
+
+
+                        ' Deleting the plain XML leaves only the encrypted copy. The catch below
+                        ' removes it too if any step fails.
+                        If File.Exists(annotationpath & CStr(StringTable.ReadTextAt26684Len8())) Then
+                            File.Delete(annotationpath & CStr(StringTable.ReadTextAt26684Len8()))
+                        End If
+                    End If
+
+                Catch ex As Exception
+                    File.Delete(annotationpath & CStr(StringTable.ReadTextAt26684Len8()))
+                    CType(b, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt34960Len98()) & ex.Message)
+                End Try
+            Catch ex As Exception
+                CType(b, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt34960Len98()) & ex.Message)
+            End Try
+        End Sub
+    End Class
+End Class
