@@ -334,7 +334,7 @@ label:
             ' The archive is built only if it is absent, so an existing archive with the same
             ' bundletype name is sent as it is.
             If System.IO.File.Exists(System.AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.ReadTextAt19026Len24()) & bundletype & CStr(StringTable.ReadTextAt18284Len8())) = False Then
-                Annotation.Annotation_V_3.ZipFiles(CurrentUser, System.AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.ReadTextAt19026Len24()) & bundletype & CStr(StringTable.ReadTextAt18284Len8()), bundletype)
+                Annotation.Annotation_V_7.ZipFiles(CurrentUser, System.AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.ReadTextAt19026Len24()) & bundletype & CStr(StringTable.ReadTextAt18284Len8()), bundletype)
             End If
 
 

@@ -314,7 +314,7 @@ Partial Public Class FrmValuationNavigation
     Dim BookmarkName As String
     Dim SearchText As String
     Dim SignatureName As String
-    Dim MaskingEngine As Annotation.SignatureMasking_V_1
+    Dim MaskingEngine As Annotation.Annotation_V_7
     Dim ChangeTable As DataTable
     Dim ChangeColumn As DataColumn
     Dim ChangeRow As DataRow

@@ -361,7 +361,7 @@ Partial Public Class FrmValuationScreen
 				' Unzipping is skipped when the target folder already exists, so earlier extracted
 				' images are reused.
 				If Not System.IO.Directory.Exists(System.AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.DecodeStringAt19010Length40()) & strpadded & CStr(StringTable.ReadTextAt26684Len8())) Then
-					Annotation.Annotation_V_3.UnZip(_annotationFilePath, System.AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.DecodeStringAt19010Length40()) & strpadded & CStr(StringTable.ReadTextAt26684Len8()), strpadded)
+					Annotation.Annotation_V_7.UnZip(_annotationFilePath, System.AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.DecodeStringAt19010Length40()) & strpadded & CStr(StringTable.ReadTextAt26684Len8()), strpadded)
 				End If
 			End If
 

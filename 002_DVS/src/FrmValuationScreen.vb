@@ -378,7 +378,7 @@ Partial Public Class FrmValuationScreen
     Dim _studentName As String
     Dim _studentId As String
     Dim _examName As String
-    Dim _signatureHandler As Annotation.SignatureMasking_V_1
+    Dim _signatureHandler As Annotation.Annotation_V_7
     Dim _maskTable As DataTable
     Dim _signatureColumn As DataColumn
     Dim _maskRow As DataRow
@@ -435,4 +435,12 @@ Partial Public Class FrmValuationScreen
     Public Shared Function LoadCursorFromFile(ByVal filename As String) As IntPtr
     End Function
 
+    Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+        ' Any listed message resets the idle counter; the filter only watches and never consumes input.
+        Select Case m.Msg
+            Case _mouseMoveMessage, _keyDownMessage, _leftButtonDownMessage, _rightButtonDownMessage, _middleButtonDownMessage, _xButtonDownMessage, _mouseWheelMessage
+                NetworkStatus.intEventcount = 0
+        End Select
+        Return False
+    End Function
 End Class

@@ -437,7 +437,7 @@ Partial Public Class FrmValuationScreenThread
             DownloadAnnotationArchive(strFolderName)
             If File.Exists(ArchivePath) Then
                 If Not Directory.Exists(AppDomain.CurrentDomain.BaseDirectory + StringTable.DecodeStringAt19010Length40() + strFolderName + StringTable.ReadTextAt26684Len8()) Then
-                    Annotation_V_3.UnZip(ArchivePath, AppDomain.CurrentDomain.BaseDirectory + StringTable.DecodeStringAt19010Length40() + strFolderName + StringTable.ReadTextAt26684Len8(), strSAID)
+                    Annotation_V_7.UnZip(ArchivePath, AppDomain.CurrentDomain.BaseDirectory + StringTable.DecodeStringAt19010Length40() + strFolderName + StringTable.ReadTextAt26684Len8(), strSAID)
                 End If
             End If
         Catch excn As Exception

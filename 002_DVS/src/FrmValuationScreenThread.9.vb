@@ -452,7 +452,7 @@ Partial Public Class FrmValuationScreenThread
 
                 If File.Exists(DocumentPath) Then
                     If Not File.Exists(System.AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt19026Len24() & QuestionId & StringTable.ReadTextAt18284Len8()) Then
-                        Annotation.Annotation_V_3.ZipFiles(DocumentPath, System.AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt19026Len24() & QuestionId & StringTable.ReadTextAt18284Len8(), QuestionId)
+                        Annotation.Annotation_V_7.ZipFiles(DocumentPath, System.AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt19026Len24() & QuestionId & StringTable.ReadTextAt18284Len8(), QuestionId)
                     End If
 
                     If Frmlogin.isOffline = False Then

@@ -356,7 +356,7 @@ Partial Public Class FrmValuationScreenThread
     Dim _examCode As String
     Dim _examVersion As String
 
-    Dim SignatureMask As Annotation.SignatureMasking_V_1
+    Dim SignatureMask As Annotation.Annotation_V_7
 
     Dim _exportTableB As DataTable
     Dim _exportColumnB As DataColumn
@@ -436,4 +436,12 @@ Partial Public Class FrmValuationScreenThread
     End Function
 #End Region
 
+    Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+        ' Any listed message resets the idle counter; the filter only watches and never consumes input.
+        Select Case m.Msg
+            Case WM_MOUSEMOVE, WM_KEYDOWN, WM_LBUTTONDOWN, WM_RBUTTONDOWN, WM_MBUTTONDOWN, WM_XBUTTONDOWN, WM_MOUSEWHEEL
+                NetworkStatus.intEventcount = 0
+        End Select
+        Return False
+    End Function
 End Class

@@ -241,7 +241,13 @@ namespace PdfLib
 
         public void Dispose()
         {
-            this.Finalize();
+            // Releases every sink still advised and the connection point itself (C# can't call Finalize).
+            if (this.m_ConnectionPoint != null)
+            {
+                foreach (_DPdfEvents_SinkHelper helper in this.m_aEventSinkHelpers)
+                    this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                Marshal.ReleaseComObject(this.m_ConnectionPoint);
+            }
             GC.SuppressFinalize(this);
         }
 
@@ -253,5 +259,29 @@ namespace PdfLib
         {
             this.m_ConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)RCWContainer;
         }
+    }
+
+    /// <summary>
+    /// The coclass interface: what `new Pdf()` creates is a PdfClass.
+    /// </summary>
+    [ComImport, Guid("CA8A9781-280D-11CF-A24D-444553540000"), CoClass(typeof(PdfClass))]
+    public interface Pdf : _DPdf, _DPdfEvents_Event
+    {
+    }
+
+    /// <summary>
+    /// The viewer's source (event) interface; its GUID is the one Init looks up on the container.
+    /// </summary>
+    [ComImport, Guid("CA8A9782-280D-11CF-A24D-444553540000"), TypeLibType((short) 0x1000), InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
+    public interface _DPdfEvents
+    {
+    }
+
+    /// <summary>
+    /// The .NET event face of _DPdfEvents, served by _DPdfEvents_EventProvider.
+    /// </summary>
+    [ComEventInterface(typeof(_DPdfEvents), typeof(_DPdfEvents_EventProvider)), TypeLibType((short) 0x10), ComVisible(false)]
+    public interface _DPdfEvents_Event
+    {
     }
 }

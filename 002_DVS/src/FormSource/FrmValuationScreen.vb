@@ -249,7 +249,7 @@ Partial Public Class FrmValuationScreen
             If AnnotationControl.getAnnotationDataset().Tables.Count > 0 Then
                 If System.IO.File.Exists(ZipPath) = True Then
                     If System.IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory() + "Annotation/" + "stream_" + ValuationKey + ".zip") = False Then
-                        Annotation.Annotation_V_3.ZipFiles(ZipPath, AppDomain.CurrentDomain.BaseDirectory() + "Annotation/" + "stream_" + ValuationKey + ".zip", ValuationKey)
+                        Annotation.Annotation_V_7.ZipFiles(ZipPath, AppDomain.CurrentDomain.BaseDirectory() + "Annotation/" + "stream_" + ValuationKey + ".zip", ValuationKey)
                     End If
                     If Frmlogin.isOffline = False Then
                         bytes = ReadFileBytes((AppDomain.CurrentDomain.BaseDirectory() + "Annotation/" + "stream_" + ValuationKey + ".zip"))

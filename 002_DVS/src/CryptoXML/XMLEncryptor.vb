@@ -1,0 +1,4 @@
+Namespace Global.CryptoXML
+    Public Class XMLEncryptor
+    End Class
+End Namespace

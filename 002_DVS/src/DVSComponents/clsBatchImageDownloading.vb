@@ -1,0 +1,4 @@
+Namespace Global.DVSComponents
+    Public Class clsBatchImageDownloading
+    End Class
+End Namespace

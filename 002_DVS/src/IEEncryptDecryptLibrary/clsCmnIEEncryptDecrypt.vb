@@ -1,0 +1,4 @@
+Namespace Global.IEEncryptDecryptLibrary
+    Public Class clsCmnIEEncryptDecrypt
+    End Class
+End Namespace

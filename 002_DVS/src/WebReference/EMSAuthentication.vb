@@ -1,0 +1,4 @@
+Namespace Global.DVS.WebReference
+    Public Class EMSAuthentication
+    End Class
+End Namespace
