@@ -1,3 +1,4 @@
+using System.Text.RegularExpressions;
 using Number_to_Word_Conversion;
 using Xunit;
 
@@ -5,6 +6,21 @@ namespace Libraries.Tests
 {
     public class NumberToWordTests
     {
+        static string Words(double n) => Regex.Replace(new NTWC().GetWordOfNumber(n), @"\s+", " ").Trim().ToLowerInvariant();
+
+        [Fact]
+        public void WholeNumberIsSpelledFromMillionsToUnits()
+        {
+            Assert.Equal("one million two hundred thirty four thousand five hundred sixty seven.", Words(1234567).Replace(" and ", " "));
+        }
+
+        [Fact]
+        public void DecimalsAreSpelledAfterPointWithALeadingZeroKept()
+        {
+            Assert.Equal("five point zero five.", Words(5.05));
+            Assert.Equal("twelve point five.", Words(12.5));
+        }
+
         [Fact]
         public void OutOfRangeAnswers()
         {
