@@ -29,6 +29,14 @@ Public Class FrmDVSParentPage
 
 #End Region
 
+    ''' <summary>
+    ''' The content panel under its designer name "PBfrm", as the hosted screens call it.
+    ''' </summary>
+    Friend ReadOnly Property PBfrm As Panel
+        Get
+            Return ContentPanel
+        End Get
+    End Property
 
     ''' <summary>
     ''' Captured once when the form is created. Only LoadEvalutorDetails uses this copy; the other

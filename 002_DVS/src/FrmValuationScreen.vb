@@ -439,7 +439,7 @@ Partial Public Class FrmValuationScreen
         ' Any listed message resets the idle counter; the filter only watches and never consumes input.
         Select Case m.Msg
             Case _mouseMoveMessage, _keyDownMessage, _leftButtonDownMessage, _rightButtonDownMessage, _middleButtonDownMessage, _xButtonDownMessage, _mouseWheelMessage
-                NetworkStatus.intEventcount = 0
+                App.Resources.NetworkStatus.intEventcount = 0
         End Select
         Return False
     End Function

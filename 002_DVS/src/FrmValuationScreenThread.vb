@@ -440,7 +440,7 @@ Partial Public Class FrmValuationScreenThread
         ' Any listed message resets the idle counter; the filter only watches and never consumes input.
         Select Case m.Msg
             Case WM_MOUSEMOVE, WM_KEYDOWN, WM_LBUTTONDOWN, WM_RBUTTONDOWN, WM_MBUTTONDOWN, WM_XBUTTONDOWN, WM_MOUSEWHEEL
-                NetworkStatus.intEventcount = 0
+                App.Resources.NetworkStatus.intEventcount = 0
         End Select
         Return False
     End Function

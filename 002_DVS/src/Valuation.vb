@@ -98,6 +98,8 @@ Public Class Valuation
     Public Shared strApproveRechecking As String
     Public Shared strCheckforNAMandatory As String
     Public Shared strCheckAllQuestionMarkedNA, strEvaluatorReviewerRemarks As String
+    Public Const _SelectSession As String = "--Select Session--"
+    Public Const _SelectQuestionPaper As String = "--Select Question Paper--"
     Dim strSessionTimestamp, strAttendance, strAccessRights, strLoginStatus As String
 
     Private ReadOnly Logger As log4net.ILog = log4net.LogManager.GetLogger(CStr(StringTable.ReadTextAt432Len18()))

@@ -33,6 +33,7 @@ Partial Public Class Frmlogin
     Public Shared strEnableSession As String = "Yes"
     Dim iSessionManagmentResult As Boolean
     Public Shared authorpwd As String
+    Public Shared evaluationlevel As String
     Private readonly Log As ILog = LogManager.GetLogger(StringTable.StringAt49054Len16())
     Dim _500x As Integer
     Dim _500y As Integer = 0

@@ -8,6 +8,12 @@ Public Class frmOfflineEvaluationSummary
     ''' frmOfflineEvaluationSummary used to provide list of coures details.
     ''' </summary>
 #Region "Global variables declaration"
+    Private Const szPrivate_Key As String = "DVS"
+    Private Const szKeyValueDirectory As String = "KeyValue"
+    Private Const szAllocatedData As String = "AllocatedData"
+    Private Const szEvaluationData As String = "EvaluationData"
+    Private Const szPaperAllocationData As String = "PaperAllocationData"
+    Private Const szPartialyEvaluatedData As String = "PartialyEvaluatedData"
     Private ReadOnly Log As ILog = LogManager.GetLogger("frmOfflineEvaluationSummary")
     Dim xenc As New XMLEncryptor(szPrivate_Key, szPrivate_Key)
     Private sDVSPath As String

@@ -14,7 +14,7 @@ Public Class frmViewQuestionDetails
     Const WM_MBUTTONDOWN As Integer = &H207
     Const WM_XBUTTONDOWN As Integer = &H20B
     Const WM_MOUSEWHEEL As Integer = &H20A
-    Private ReadOnly Log4Net As log4net.ILog = log4net.LogManager.GetLogger("frmViewQuestionDetails")
+    Private ReadOnly Log4Net As log4net.ILog = Global.log4net.LogManager.GetLogger("frmViewQuestionDetails")
     ''' <summary>
     ''' One command, adapter and dataset serve every query on this form. Each method clears the
     ''' parameters and resets the text before use, so no two queries may run at the same time.

@@ -27,6 +27,11 @@ Public Class frmpdfconversion
     ''' </summary>
     Shared Private S_EvaluateeName As String
     Private ReadOnly Log As ILog = LogManager.GetLogger("frmpdfconversion")
+    Private Const Str_tblnamePageCntPdf As String = "tblPageCntPdf"
+    Private Const StrTbleNmeReportMapSubRp As String = "tblReportMapSubRp"
+    'Ids of 1 and 2 characters are padded to 3 with these
+    Private Const S_DefaultTextPg As String = "0"
+    Private Const S_TextZero As String = "00"
 
 Private Sub frmpdfconversion_Load(sender As Object, e As EventArgs) Handles Me.Load
 Dim StEvallevelName, strSubject, strsubjectreportname As String
