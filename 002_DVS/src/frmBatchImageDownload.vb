@@ -8,7 +8,7 @@ Imports App.Resources
 Public Class frmBatchImageDownload
     Dim objQN As QuestionNumber
     Dim CurrentRectangle As Rectangle
-    Dim objBatachImageDownload As clsBatchImageDownloading
+    Dim objBatachImageDownload As New clsBatchImageDownloading
     ''' <summary>
     ''' Shared so the progress state outlives this form; Activated uses Loaderstep and Msg to
     ''' restore the display when the screen is shown again.
