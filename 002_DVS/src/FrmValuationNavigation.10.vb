@@ -101,7 +101,7 @@ Partial Public Class FrmValuationNavigation
 
     'This method is used to clear the board
     Public Sub ClearBoard()
-        ј.ClearClipboard(Me)
+        NavigationHelper.ClearClipboard(Me)
     End Sub
 
 

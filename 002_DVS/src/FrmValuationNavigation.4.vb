@@ -117,23 +117,23 @@ Partial Public Class FrmValuationNavigation
 
 #Region "Page details"
     Public Function getfolderpathforvaluation() As Object
-        Return PageTasks.GetDataFolderPath(Me)
+        Return NavigationHelper.GetDataFolderPath(Me)
     End Function
 
     Public Sub gettotalpagecount()
-        PageTasks.LoadPrimaryCount(Me)
+        NavigationHelper.LoadPrimaryCount(Me)
     End Sub
 
     Public Sub getintialpagecount()
-        PageTasks.SetStatusToPending(Me)
+        NavigationHelper.SetStatusToPending(Me)
     End Sub
 
     Public Sub getendpagecount()
-        PageTasks.LoadSecondaryCount(Me)
+        NavigationHelper.LoadSecondaryCount(Me)
     End Sub
 
     Public Function getAnswerFile() As Object
-        Return PageTasks.EnsureQuestionFile(Me)
+        Return NavigationHelper.EnsureQuestionFile(Me)
     End Function
 #End Region
 

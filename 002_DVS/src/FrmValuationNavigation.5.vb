@@ -349,20 +349,20 @@ Partial Public Class FrmValuationNavigation
     ''' The path is returned as an Object, and callers pass it straight to Image.FromFile.
     ''' </summary>
     Public Function getQuestionOfflineImage(ByVal strQID As String) As Object
-        Return PathResolver.BuildQuestionFilePath(Me, strQID)
+        Return NavigationHelper.BuildQuestionFilePath(Me, strQID)
     End Function
 
     Public Function getQuestionImage(ByVal strimageid As String) As Object
-        Return PathResolver.EnsureFileByName(Me, strimageid)
+        Return NavigationHelper.EnsureFileByName(Me, strimageid)
     End Function
 
     'To get the directory path for Questions
     Public Function getfolderpathforquestion() As Object
-        Return PathResolver.GetBaseFolderPath(Me)
+        Return NavigationHelper.GetBaseFolderPath(Me)
     End Function
 
     Public Function getfolderpathforGraph() As Object
-        Return PathResolver.GetAlternateBaseFolderPath(Me)
+        Return NavigationHelper.GetAlternateBaseFolderPath(Me)
     End Function
 
 

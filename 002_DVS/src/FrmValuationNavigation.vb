@@ -38,7 +38,7 @@ Partial Public Class FrmValuationNavigation
     Friend WithEvents TxtFeedback As System.Windows.Forms.RichTextBox
     Friend WithEvents Label23 As System.Windows.Forms.Label
     Friend WithEvents BtnFinish As System.Windows.Forms.Button
-    Friend WithEvents Valuation As System.Windows.Forms.TabPage
+    Friend WithEvents tpValuation As System.Windows.Forms.TabPage
     Friend WithEvents lblMaxmark As System.Windows.Forms.Label
     Friend WithEvents Label15 As System.Windows.Forms.Label
     Friend WithEvents lblObtainedmark As System.Windows.Forms.Label
@@ -170,6 +170,7 @@ Partial Public Class FrmValuationNavigation
     Dim SignatureText As String
     Dim SectionTable As DataTable
     Dim ValuationRecord As Valuation
+    Dim _valuation As Valuation
     Dim QuestionNumberState As QuestionNumber
     Dim WordConverter As Number_to_Word_Conversion.NTWC
 #End Region
