@@ -249,7 +249,7 @@ Partial Public Class FrmValuationNavigation
             End Try
         ElseIf TBQuesAns.SelectedIndex = 2 Then
             If Frmlogin.isOffline = False Then
-                getQuestionpaper()
+                PrepareValuationFiles()
             Else
                 outfile = System.AppDomain.CurrentDomain.BaseDirectory & SignatureText & CStr(StringTable.ReadTextAt78788Len20()) & strQPID
             End If
@@ -641,6 +641,32 @@ Partial Public Class FrmValuationNavigation
         dtcol(0) = AnswersTable.Columns(CStr(StringTable.ReadTextAt8464Len6()))
         AnswersTable.PrimaryKey = dtcol
 
+    End Sub
+
+    ''' <summary>
+    ''' Page navigation from the keyboard and after loading: the first direction shows the next
+    ''' page, the second the previous one, and any other value the current page again. Like the
+    ''' page buttons it only sets QuestionSpacing and lets picBoxScroll show the page.
+    ''' </summary>
+    Friend Sub generateDocumentevent(ByVal direction As String)
+        If SelectedNodes.Count = 0 Then Exit Sub
+        If direction = CStr(StringTable.ReadTextAt78Len2()) And QuestionSpacing < SelectedNodes.Count - 1 Then
+            QuestionSpacing += 1
+        ElseIf direction = CStr(StringTable.ReadTextAt74Len2()) And QuestionSpacing > 0 Then
+            QuestionSpacing -= 1
+        End If
+        picBoxScroll.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Shows a question paper kept as an image in the question tab's display panel.
+    ''' </summary>
+    Private Sub DisplayQuestionImage(ByVal imagePath As String)
+        Dim questionPicture As New PictureBox()
+        questionPicture.Image = Image.FromFile(imagePath)
+        questionPicture.SizeMode = PictureBoxSizeMode.AutoSize
+        PBDisplay.Controls.Clear()
+        PBDisplay.Controls.Add(questionPicture)
     End Sub
 
 End Class

@@ -36,7 +36,7 @@ Partial Public Class FrmValuationNavigation
                     txtdispmark = New TextBox
                     txtdispmark = CType(tlp.Controls(i), TextBox)
                     If txtdispmark.Text <> "" Then
-                        validatetxtmark(txtdispmark)
+                        NavigationHelper.ValidateMarks(Me, txtdispmark)
                     End If
                 End If
             Next
@@ -47,7 +47,7 @@ Partial Public Class FrmValuationNavigation
 
     Private Sub SaveMarks()
         Try
-            ValidatePage()
+            ValidateMarkTextBoxes()
             CreateMarksTable()
             CreateDetailsTable()
 
@@ -392,7 +392,7 @@ Partial Public Class FrmValuationNavigation
                             Next
                             DeleteGeneratedFiles(currentNode)
                         Else
-                            DownloadScriptPictures(strasid + CallByName(Tag, StringTable.ReadTextAt10Len8(), CallType.Get), currentNode)
+                            DownloadAnswerImage(strasid + CallByName(Tag, StringTable.ReadTextAt10Len8(), CallType.Get), currentNode)
                         End If
                     End If
                 End If
@@ -632,6 +632,62 @@ Partial Public Class FrmValuationNavigation
 
     Public Sub storeAnnotation()
         NavigationHelper.SaveAndEncryptReport(Me)
+    End Sub
+
+    ''' <summary>
+    ''' MarksTable takes the layout of the details table (CreateDetailsTable), with its key, plus
+    ''' the ASAL id column; a new, empty table on every call.
+    ''' </summary>
+    Protected Sub CreateMarksTable()
+        CreateDetailsTable()
+        MarksTable = AnswersTable.Clone()
+        MarksTable.Columns.Add(StringTable.ReadTextAt36396Len12())
+    End Sub
+
+    ''' <summary>
+    ''' Gives ImagesTable, the per-question marks handed to the filtration rules, its columns
+    ''' before the first mark row of a save.
+    ''' </summary>
+    Private Sub InitializeMarksTable()
+        If ImagesTable.Columns.Count = 0 Then
+            For Each columnName As String In New String() {StringTable.ReadTextAt11634Len8(), StringTable.ReadTextAt11120Len22(), StringTable.ReadTextAt41686Len6(), StringTable.ReadTextAt10458Len8(), StringTable.ReadTextAt10140Len36(), StringTable.ReadTextAt40464Len32(), StringTable.ReadTextAt8140Len20(), StringTable.ReadTextAt7708Len12(), StringTable.ReadTextAt7440Len18()}
+                ImagesTable.Columns.Add(columnName)
+            Next
+            ImagesTable.Columns.Add(StringTable.ReadTextAt6808Len28(), GetType(Double))
+            ImagesTable.Columns.Add(StringTable.ReadTextAt5688Len28())
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Ends a save: the obtained mark is the total of the collected marks (the zero marker counts
+    ''' 0), and the marks are kept encrypted per examiner and course, in the file that
+    ''' ConfirmAndExportAnswers writes at log-out.
+    ''' </summary>
+    Private Sub CompleteSaveMarks()
+        Dim total As Double = 0
+        For Each markRow As DataRow In MarksTable.Rows
+            total += CDbl(markRow(StringTable.ReadTextAt18750Len30()))
+        Next
+        lblObtainedmark.Text = total.ToString()
+        Dim markPath As String = AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt52556Len36() & Frmlogin.authorid & StringTable.ReadTextAt1512Len2() & strcourseid
+        MarksTable.WriteXml(markPath & StringTable.ReadTextAt26684Len8())
+        If File.Exists(markPath & StringTable.ReadTextAt62092Len8()) Then
+            File.Delete(markPath & StringTable.ReadTextAt62092Len8())
+        End If
+        Try
+            CryptoHelp.EncryptFile(markPath & StringTable.ReadTextAt26684Len8(), markPath & StringTable.ReadTextAt62092Len8(), StringTable.ReadTextAt202Len6())
+        Finally
+            File.Delete(markPath & StringTable.ReadTextAt26684Len8())
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows how many pages were viewed against the page count, after the warning that not all
+    ''' pages were.
+    ''' </summary>
+    Private Sub ShowVisitedPages(ByVal pageInfo As String)
+        lblTotalPgs.Text = pageInfo
+        lblTotalPgs.Visible = True
     End Sub
 
 End Class

@@ -264,10 +264,10 @@ Partial Public Class FrmValuationNavigation
             If Not Directory.Exists(getfolderpathforvaluation() + StringTable.ReadTextAt5074Len2() + StringTable.ReadTextAt1492Len16()) Then
                 Directory.CreateDirectory(getfolderpathforvaluation() + StringTable.ReadTextAt5074Len2() + StringTable.ReadTextAt1492Len16())
             End If
-            inputFile = getQuestionFile()
+            inputFile = DownloadQuestionFile()
             fileName = inputFile
             Try
-                getQuestionFile()
+                DownloadQuestionFile()
                 extensionIndex = fileName.LastIndexOf(CStr(StringTable.DecodeStringAt74698Length8()))
                 ' outfile is the input path with the extension removed. If the extension is not
                 ' found, Substring(0, -1) throws and the inner Catch swallows it silently.

@@ -449,8 +449,8 @@ Partial Class FrmValuationNavigation
             Catch ex As Exception
                 instance._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt74584Len16()) & ex.Message)
             End Try
-            ' NavigateTo is outside the Try, so navigation runs even when the refresh failed.
-            instance.NavigateTo(CStr(StringTable.ReadTextAt10Len2()))
+            ' generateDocumentevent is outside the Try, so navigation runs even when the refresh failed.
+            instance.generateDocumentevent(CStr(StringTable.ReadTextAt10Len2()))
         End Sub
 
 #End Region

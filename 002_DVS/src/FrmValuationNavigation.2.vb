@@ -265,7 +265,7 @@ Partial Public Class FrmValuationNavigation
         End If
         If Frmlogin.isOffline = False Then
             calculateMarksDetails()
-            getQuestionpaper()
+            PrepareValuationFiles()
             displayquestionid()
         End If
 
@@ -496,9 +496,9 @@ Partial Public Class FrmValuationNavigation
                 AddHandler txtbox.LostFocus, AddressOf ShowMarks
                 AddHandler txtbox.KeyPress, AddressOf txtboxmark_Keypress
                 If Frmlogin.isOffline = False Then
-                    txt2.Text = "/" & getmaximunmarks(dtmarks.Rows(ColumnIndex)("dvsm2stud_uttktemp_sinumber").ToString.Trim, dtmarks.Rows(ColumnIndex)("utkq_question_type").ToString.Trim).ToString()
+                    txt2.Text = "/" & LoadQuestionMark(dtmarks.Rows(ColumnIndex)("dvsm2stud_uttktemp_sinumber").ToString.Trim, dtmarks.Rows(ColumnIndex)("utkq_question_type").ToString.Trim).ToString()
                 Else
-                    txt2.Text = "/" & getOfflinemaximunmarks(dtmarks.Rows(ColumnIndex)("dvsm2stud_uttktemp_sinumber").ToString.Trim, dtmarks.Rows(ColumnIndex)("utkq_question_type").ToString.Trim).ToString()
+                    txt2.Text = "/" & LoadQuestionMarkFromFile(dtmarks.Rows(ColumnIndex)("dvsm2stud_uttktemp_sinumber").ToString.Trim, dtmarks.Rows(ColumnIndex)("utkq_question_type").ToString.Trim).ToString()
                 End If
                 txt2.TextAlign = ContentAlignment.MiddleLeft
                 txt2.Font = New System.Drawing.Font("Arial", 12, FontStyle.Bold, GraphicsUnit.Pixel, CType(255, Byte))
@@ -573,6 +573,92 @@ Partial Public Class FrmValuationNavigation
         Catch ex As Exception
 
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The maximum mark of the paper is the third "&" part of getQuestionid (InitializeValuation
+    ''' keeps the parts in SectionNames), as in the other two marking screens.
+    ''' </summary>
+    Protected Sub assignmaxmark()
+        If SectionNames.Length > 2 Then
+            lblMaxmark.Text = SectionNames(2).Trim()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Offline, the question rows of the paper are collected in QuestionsTable, which takes the
+    ''' layout of the question table read from the local file; the template rows follow.
+    ''' </summary>
+    Protected Sub LoadOfflineTemplate()
+        QuestionsTable = _dataSet.Tables(CStr(StringTable.ReadTextAt1272Len18())).Clone()
+    End Sub
+
+    ''' <summary>
+    ''' Offline, the evaluation rows of the paper are collected in QuestionsTable, which takes the
+    ''' layout of the evaluation table read from the local file.
+    ''' </summary>
+    Protected Sub getQuestionOrder()
+        QuestionsTable = _dataSet.Tables("EvaluationDetails").Clone()
+    End Sub
+
+    ''' <summary>
+    ''' Fills the mark boxes with the marks stored for this script and totals them.
+    ''' </summary>
+    Protected Sub calculateMarksDetails()
+        CalculateObtainedMarks(strasid)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the id of the question paper being marked.
+    ''' </summary>
+    Protected Sub displayquestionid()
+        lblSC.Text = strQPID
+    End Sub
+
+    ''' <summary>
+    ''' A question label of the mark grid opens its question in the question tab. The label's Name
+    ''' is the question key "question@section@type" (as LoadQuestionMark reads it) and its text the
+    ''' question number shown.
+    ''' </summary>
+    Private Sub lblClicked(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            Dim questionLabel As LinkLabel = CType(sender, LinkLabel)
+            Dim keyParts() As String = questionLabel.Name.Split("@"c)
+            strQuestionid = keyParts(0).Trim()
+            strQsectionid = keyParts(1).Trim()
+            lblqno.Text = questionLabel.Text
+            TBQuesAns.SelectedIndex = 0
+            ShowQuestionDetails(strQsectionid, strQuestionid, keyParts(2).Trim(), "", lblqno.Text)
+        Catch ex As Exception
+            _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt1636Len4() & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' When a mark box loses focus its entry is checked, then the marks are collected again, which
+    ''' updates the obtained total.
+    ''' </summary>
+    Private Sub ShowMarks(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            Dim txtmark As TextBox = CType(sender, TextBox)
+            If txtmark.Text <> "" Then
+                NavigationHelper.ValidateMarks(Me, txtmark)
+            End If
+            SaveMarks()
+        Catch ex As Exception
+            _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt28300Len38() & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Nothing copied elsewhere can be pasted into a mark box, and Enter moves on to the next box.
+    ''' </summary>
+    Private Sub txtboxmark_Keypress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+        ClearBoard()
+        If e.KeyChar = ChrW(Keys.Enter) Then
+            e.Handled = True
+            SelectNextControl(CType(sender, Control), True, True, True, True)
+        End If
     End Sub
 
 #End Region

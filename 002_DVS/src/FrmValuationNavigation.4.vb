@@ -424,4 +424,59 @@ Partial Public Class FrmValuationNavigation
 #End Region
 #End Region
 
+#Region "Load pages"
+    ''' <summary>
+    ''' Lays out the fetched pages of the script once they are all present (loadAll): one picture
+    ''' box per readable image in the script folder, in name order, named by the page number at the
+    ''' end of the file name. The first 75 go to LeftLayout on PBPage and later ones to RightLayout
+    ''' on PBPage2, as ShowCurrentPage expects; SelectedNodes keeps each page's scroll position and
+    ''' ItemList the boxes for the annotation engines. The masked pages go to FilteredTable, which
+    ''' keeps annotation off them.
+    ''' </summary>
+    Friend Sub RefreshQuestionData()
+        Dim pageTops() As Integer = {0, 0}
+        Dim pageImage As Image
+        FilteredTable.Rows.Clear()
+        For Each maskedPage As String In Valuation.intmaskedpagedetails.Split(","c)
+            FilteredTable.Rows.Add(maskedPage)
+        Next
+        ItemList.Clear()
+        SelectedNodes.Clear()
+        LeftLayout.Controls.Clear()
+        RightLayout.Controls.Clear()
+        Dim pageFiles As New ArrayList(My.Computer.FileSystem.GetFiles(getfolderpathforvaluation() + StringTable.ReadTextAt5074Len2() + strasid))
+        pageFiles.Sort()
+        For Each pageFile As String In pageFiles
+            ' Encrypted copies and other files in the folder are not images and are skipped.
+            Try
+                pageImage = Image.FromFile(pageFile)
+            Catch ex As Exception
+                Continue For
+            End Try
+            Dim pageName As String = Path.GetFileNameWithoutExtension(pageFile)
+            Dim page As New PictureBox()
+            page.Name = pageName.Substring(pageName.Length - 3)
+            page.Image = pageImage
+            page.Size = pageImage.Size
+            AddHandler page.Click, AddressOf HandleNavigationClick
+            AddHandler page.DoubleClick, AddressOf HandlePictureDoubleClick
+            AddHandler page.Paint, AddressOf HandlePicturePaint
+            AddHandler page.MouseDown, AddressOf HandlePictureMouseDown
+            AddHandler page.MouseUp, AddressOf HandlePictureMouseUp
+            AddHandler page.MouseMove, AddressOf HandlePictureMouseMove
+            AddHandler page.MouseHover, AddressOf ApplyCustomCursor
+            AddHandler page.MouseLeave, AddressOf HandlePictureMouseLeave
+            Dim side As Integer = If(SelectedNodes.Count <= 74, 0, 1)
+            SelectedNodes.Add(New Point(0, pageTops(side)))
+            pageTops(side) += page.Height + page.Margin.Vertical
+            If side = 0 Then
+                LeftLayout.Controls.Add(page)
+            Else
+                RightLayout.Controls.Add(page)
+            End If
+            ItemList.Add(page)
+        Next
+    End Sub
+#End Region
+
 End Class

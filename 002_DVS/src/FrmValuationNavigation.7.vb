@@ -727,4 +727,12 @@ label:
     End Sub
 
 
+    ''' <summary>
+    ''' TempTable takes the layout of MarksTable (the mark columns and the ASAL id), so that
+    ''' MergeFilteredRows can copy the filtered mark rows into it.
+    ''' </summary>
+    Private Sub FindValuationdtFormat()
+        TempTable = MarksTable.Clone()
+    End Sub
+
 End Class

@@ -712,6 +712,41 @@ Partial Public Class FrmValuationNavigation
 
     End Sub
 
+    ''' <summary>
+    ''' The report tables of RebuildValuationTables, new and empty on every rebuild. ReportTable has
+    ''' the eleven mark columns of MarksTable plus the template prefix; TempTable adds the group
+    ''' total and the parent section, and the tables built from it share its layout.
+    ''' </summary>
+    Private Sub dtl()
+        ReportTable = New DataTable()
+        For Each columnName As String In New String() {StringTable.ReadTextAt27176Len8(), StringTable.ReadTextAt8464Len6(), StringTable.ReadTextAt47274Len14(), StringTable.ReadTextAt47152Len24(), StringTable.ReadTextAt19266Len20(), StringTable.ReadTextAt1352Len22(), StringTable.ReadTextAt30532Len16(), StringTable.ReadTextAt18750Len30(), StringTable.ReadTextAt18184Len20(), StringTable.ReadTextAt7150Len12(), StringTable.ReadTextAt43668Len22(), StringTable.ReadTextAt8076Len22()}
+            ReportTable.Columns.Add(columnName)
+        Next
+    End Sub
+
+    Private Sub j()
+        TempTable = ReportTable.Clone()
+        ' Totals are summed and sorted, so they are numbers.
+        TempTable.Columns.Add(StringTable.ReadTextAt32724Len36(), GetType(Double))
+        TempTable.Columns.Add(StringTable.ReadTextAt998Len22())
+    End Sub
+
+    Private Sub dtm()
+        ChoicesTable = TempTable.Clone()
+    End Sub
+
+    Private Sub dtn()
+        ScoresTable = TempTable.Clone()
+    End Sub
+
+    Private Sub dtr()
+        GradesTable = TempTable.Clone()
+    End Sub
+
+    Private Sub dto()
+        CommentsTable = TempTable.Clone()
+    End Sub
+
 #End Region
 
 

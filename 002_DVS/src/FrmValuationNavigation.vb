@@ -308,6 +308,14 @@ Partial Public Class FrmValuationNavigation
     Dim OutputName As String
     Public outfile As String
     ''' <summary>
+    ''' Base name of the encrypted annotation file that storeAnnotation writes (examiner and course).
+    ''' </summary>
+    Friend SaveFileName As String
+    ''' <summary>
+    ''' Read by FrmStatusIndication, like the same field of the other two marking screens.
+    ''' </summary>
+    Public Shared isNonSME As String
+    ''' <summary>
     ''' Non-generic Stack and ArrayList hold Object, so items need casting back, and a wrong type
     ''' fails only at run time with InvalidCastException.
     ''' </summary>
@@ -375,6 +383,129 @@ Partial Public Class FrmValuationNavigation
     Dim DragOrigin As Point
 #End Region
 #End Region
+
+    ''' <summary>
+    ''' Opened from FrmValuation with the answer script id, the course id and name, the screen flag,
+    ''' the ASAL id and the colour mode (0 colour, 1 black and white). The ASAL id is the id that
+    ''' the status, error-page and summary forms receive and that names the annotation files; the
+    ''' colour mode picks the page folder and the page routines (CompletedCount).
+    ''' </summary>
+    Public Sub New(ByVal answerScriptId As String, ByVal courseId As String, ByVal courseName As String, ByVal flag As String, ByVal asalId As String, ByVal colourMode As Integer)
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+        _logger = log4net.LogManager.GetLogger(GetType(FrmValuationNavigation))
+        strasid = answerScriptId
+        strcourseid = courseId
+        strcoursename = courseName
+        strflag = flag
+        bundletype = asalId
+        _timeStamp = asalId
+        strAStempid = asalId
+        CompletedCount = colourMode
+        SaveFileName = Frmlogin.authorid & App.Resources.StringTable.ReadTextAt1512Len2() & strcourseid
+        CurrentUser = AppDomain.CurrentDomain.BaseDirectory & App.Resources.StringTable.ReadTextAt19026Len24() & bundletype & App.Resources.StringTable.ReadTextAt26684Len8()
+        DocumentPath = ""
+
+        _valuation = New Valuation()
+        ValuationRecord = New Valuation()
+        Connection = New SqlConnection()
+        _command = New SqlCommand()
+        _adapter = New SqlDataAdapter()
+        _dataSet = New DataSet()
+        _xmlEncryptor = New CryptoXML.XMLEncryptor(App.Resources.StringTable.ReadTextAt202Len6(), App.Resources.StringTable.ReadTextAt202Len6())
+        CipherHelper = New IEEncryptDecryptLibrary.clsCmnIEEncryptDecrypt()
+        WordConverter = New Number_to_Word_Conversion.NTWC()
+        QuestionNumberState = New QuestionNumber()
+        _progressForm = New frmProgress()
+        WaitCursor = New Cursor(Cursors.Default.Handle)
+
+        ItemList = New ArrayList()
+        CachedItems = New ArrayList()
+        PendingFilters = New ArrayList()
+        Siblings = New ArrayList()
+        SelectedNodes = New ArrayList()
+        AnnotationEngine = New Annotation.Annotation_V_7(ItemList, Color.Red)
+        MaskingEngine = New Annotation.Annotation_V_7(ItemList, Color.Gray)
+
+        MarksTable = New DataTable()
+        QuestionsTable = New DataTable()
+        AnswersTable = New DataTable()
+        ImagesTable = New DataTable()
+        PagesTable = New DataTable()
+        ChoicesTable = New DataTable()
+        ScoresTable = New DataTable()
+        CommentsTable = New DataTable()
+        RubricTable = New DataTable()
+        SummaryTable = New DataTable()
+        GradesTable = New DataTable()
+        ReportTable = New DataTable()
+        TempTable = New DataTable()
+        SourceTable = New DataTable()
+        dtFiltered = New DataTable()
+        _graphData = New DataTable()
+        ' One row per masked page (RefreshQuestionData); a page found here takes no annotation.
+        FilteredTable = New DataTable(App.Resources.StringTable.DecodeStringAt87186Length24())
+        FilteredTable.Columns.Add(App.Resources.StringTable.DecodeStringAt87186Length24(), GetType(String))
+        InitializeTable()
+
+        ' The mark grid goes into PBmarkdetails (LoadMarkDetails); the pages go into the two page
+        ' panels (RefreshQuestionData).
+        BottomLayout = New TableLayoutPanel()
+        LeftLayout = New TableLayoutPanel()
+        LeftLayout.ColumnCount = 1
+        LeftLayout.AutoSize = True
+        PBPage.Controls.Add(LeftLayout)
+        RightLayout = New TableLayoutPanel()
+        RightLayout.ColumnCount = 1
+        RightLayout.AutoSize = True
+        PBPage2.Controls.Add(RightLayout)
+
+        AddHandler TFetchingASPages.Tick, AddressOf FetchAnswerPages
+        AddHandler TValuationtime.Tick, AddressOf IncrementElapsedTime
+        AddHandler tInternetConnection.Tick, AddressOf OnInternetCheckTick
+        AddHandler picBoxScroll.Tick, AddressOf ShowCurrentPage
+        AddHandler bgProgress.DoWork, AddressOf OnWorkerDoWork
+        AddHandler bgProgress.RunWorkerCompleted, AddressOf OnWorkerCompleted
+        AddHandler TBValaution.KeyDown, AddressOf TBValaution_KeyDown
+        AddHandler TBQuesAns.SelectedIndexChanged, AddressOf ShowSelectedDocument
+        AddHandler tbcImages.SelectedIndexChanged, AddressOf OnTabSelected
+        AddHandler Btnaccept.Click, AddressOf ValidateAndSubmit
+        AddHandler Btnaccept.MouseEnter, AddressOf ShowFirstIconMessage
+        AddHandler Btnaccept.MouseLeave, AddressOf ClearFirstIconMessage
+        AddHandler RejectButton.Click, AddressOf OnNotConnectedClick
+        AddHandler RejectButton.MouseEnter, AddressOf ShowSecondIconMessage
+        AddHandler RejectButton.MouseLeave, AddressOf ClearSecondIconMessage
+        AddHandler BtnZoomIn.Click, AddressOf OnCheckConnection
+        AddHandler BtnZoomIn.MouseEnter, AddressOf ShowThirdIconMessage
+        AddHandler BtnZoomIn.MouseLeave, AddressOf ClearThirdIconMessage
+        AddHandler BtnFinish.Click, AddressOf OnSubmitClicked
+        AddHandler btnLogOut.Click, AddressOf OnConfirmClick
+        AddHandler btnLogOut.MouseHover, AddressOf SetLogOutToolTip
+        AddHandler btnDownloadColor.Click, AddressOf OnShowGraphClick
+        AddHandler lblTotalPgs.Click, AddressOf OnCountMismatchClick
+        AddHandler lblcoursename.Click, AddressOf OpenTotalAnswerKey
+        AddHandler zmQuestion.Click, AddressOf OpenTotalQuestionUI
+        AddHandler lbZoomIn.LinkClicked, AddressOf OnQuestionLinkClicked
+        AddHandler PBDisplay.Paint, AddressOf OnPaintDisplay
+        AddHandler PBPage.MouseEnter, AddressOf FocusPageBox
+        AddHandler btnPen.Click, AddressOf OnPenClick
+        AddHandler btnTick.Click, AddressOf OnTickClick
+        AddHandler btnCross.Click, AddressOf OnCrossClick
+        AddHandler btnSelect.Click, AddressOf OnPointerClick
+        AddHandler btnDelete.Click, AddressOf OnDeleteClick
+        AddHandler ColorPicker.Click, AddressOf ChooseUserColor
+        AddHandler cbLinWidth.SelectedIndexChanged, AddressOf OnLineWidthChanged
+        AddHandler btnFirst.Click, AddressOf OnFirstPageClick
+        AddHandler btnPrevious.Click, AddressOf OnPreviousPageClick
+        AddHandler btnNext.Click, AddressOf OnNextPageClick
+        AddHandler btnLast.Click, AddressOf OnLastPageClick
+        AddHandler btnGoTo.Click, AddressOf OnGoToPageClick
+        AddHandler txtGoTo.KeyPress, AddressOf btnGoTo_KeyPress
+        AddHandler txtGoTo.KeyDown, AddressOf GoToKeyDown
+    End Sub
 
     ''' <summary>
     ''' The path is marshalled with the default ANSI character set, so it reaches
