@@ -434,7 +434,7 @@ Partial Public Class FrmValuationScreen
 	End Sub
 
 	Public Sub LoadPictureBoxPartialAnnotation()
-		PictureBoxHelper.RepaintPictureBoxes(Me)
+		ValuationHelper.RepaintPictureBoxes(Me)
 	End Sub
 
 	Private Sub MarkPageStatus(ByVal pageno As String)

@@ -185,7 +185,7 @@ Partial Public Class FrmValuationScreen
             objviewer.ShowDialog()
 
         Catch ex As Exception
-            _logger.Error(Frmlogin.authorid() & "Valuation_lblgraphb_Click() - " & ex.Message)
+            _logger.Error(Frmlogin.authorid & "Valuation_lblgraphb_Click() - " & ex.Message)
         End Try
     End Sub
 
@@ -221,7 +221,7 @@ Partial Public Class FrmValuationScreen
                 AxAcroPDF1.Visible = False
             End If
         Catch ex As Exception
-            _logger.Error(Frmlogin.authorid() & "Valuation_loadAnswerSheet() - " & ex.Message)
+            _logger.Error(Frmlogin.authorid & "Valuation_loadAnswerSheet() - " & ex.Message)
             lblcoursename.Visible = False
             AxAcroPDF1.Visible = False
         End Try
@@ -233,7 +233,7 @@ Partial Public Class FrmValuationScreen
             ' A failure is only logged.
             System.Diagnostics.Process.Start(filename)
         Catch ex As Exception
-            _logger.Error(Frmlogin.authorid() & "Valuation_openpdfdirectly() - " & ex.Message)
+            _logger.Error(Frmlogin.authorid & "Valuation_openpdfdirectly() - " & ex.Message)
         End Try
     End Sub
 
@@ -486,7 +486,7 @@ Partial Public Class FrmValuationScreen
             lblfinalmark.Text = lblObtainedmark.Text
             lblfinalmrkinwords.Text = _numberToWords.GetWordOfNumber(lblObtainedmark.Text)
         Catch ex As Exception
-            _logger.Error(Frmlogin.authorid() & "Valuation_getcoursename() - " & ex.Message)
+            _logger.Error(Frmlogin.authorid & "Valuation_getcoursename() - " & ex.Message)
         Finally
             If _valuation2.sqlcon.State = ConnectionState.Open Then
                 _valuation2.CloseConnection()

@@ -42,13 +42,13 @@ Partial Public Class FrmValuationScreen
     ' ''' Returns the path to the valuation folder
     ' ''' </summary>
     Function getfolderpathforvaluation()
-        getfolderpathforvaluation = ValuationHelper.GetBaseDirectoryByMode(Me)
+        getfolderpathforvaluation = ScreenHelpers.GetBaseDirectoryByMode(Me)
     End Function
     Sub gettotalpagecount()
-        ValuationHelper.LoadAssessmentIdentity(Me)
+        ScreenHelpers.LoadAssessmentIdentity(Me)
     End Sub
     Function getAnswerFile()
-        getAnswerFile = ValuationHelper.DownloadQuestionFile(Me)
+        getAnswerFile = ScreenHelpers.DownloadQuestionFile(Me)
     End Function
     ' ''' <summary>
     ' ''' This method is for checking the internet connectivity

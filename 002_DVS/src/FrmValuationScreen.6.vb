@@ -470,21 +470,21 @@ Partial Public Class FrmValuationScreen
     End Sub
 
     Public Function getQuestionOfflineImage(ByVal strQID As String)
-        Return PathHelper.BuildQuestionFilePath(Me, strQID)
+        Return ScreenHelpers.BuildQuestionFilePath(Me, strQID)
 
     End Function
 
     Public Function getQuestionImage(ByVal strimageid As String)
-        Return PathHelper.DownloadCourseFile(Me, strimageid)
+        Return ScreenHelpers.DownloadCourseFile(Me, strimageid)
 
     End Function
 
     Public Function getfolderpathforquestion()
-        Return PathHelper.GetBaseDirectoryWithSuffixA(Me)
+        Return ScreenHelpers.GetBaseDirectoryWithSuffixA(Me)
     End Function
 
     Public Function getfolderpathforGraph()
-        Return PathHelper.GetBaseDirectoryWithSuffixB(Me)
+        Return ScreenHelpers.GetBaseDirectoryWithSuffixB(Me)
     End Function
 
     ''' <summary>

@@ -448,24 +448,24 @@ Partial Public Class FrmValuationScreen
 
     ''' <summary>
     ''' Returns Object, so callers must convert the result themselves. The lookup is done by
-    ''' ScreenLogic.QueryStoredValue for this form.
+    ''' ScreenHelpers.QueryStoredValue for this form.
     ''' </summary>
     Public Function getmark(ByVal strQuestionsectionid As String, ByVal strQuestionid As String) As Object
-        Return ScreenLogic.QueryStoredValue(Me, strQuestionsectionid, strQuestionid)
+        Return ScreenHelpers.QueryStoredValue(Me, strQuestionsectionid, strQuestionid)
     End Function
 
     ''' <summary>
-    ''' The lookup by question number is done by ScreenLogic.FindRowValue for this form. The result
+    ''' The lookup by question number is done by ScreenHelpers.FindRowValue for this form. The result
     ''' is Object and needs converting by the caller.
     ''' </summary>
     Public Function getevaluatedmark(ByVal StrQuestionNum As String) As Object
-        Return ScreenLogic.FindRowValue(Me, StrQuestionNum)
+        Return ScreenHelpers.FindRowValue(Me, StrQuestionNum)
     End Function
 
     ''' <summary>
-    ''' The reload of this form's state is done entirely by ScreenLogic.RefreshScreenState.
+    ''' The reload of this form's state is done entirely by ScreenHelpers.RefreshScreenState.
     ''' </summary>
     Public Sub loadAll()
-        ScreenLogic.RefreshScreenState(Me)
+        ScreenHelpers.RefreshScreenState(Me)
     End Sub
 End Class

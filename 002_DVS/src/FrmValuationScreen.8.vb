@@ -327,7 +327,7 @@ Partial Public Class FrmValuationScreen
 #Region "ValuationFormLOadEvents"
 
     Public Sub ClearBoard()
-        е.ClearClipboard(Me)
+        ScreenHelpers.ClearClipboard(Me)
     End Sub
 
 

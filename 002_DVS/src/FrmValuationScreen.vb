@@ -38,7 +38,7 @@ Partial Public Class FrmValuationScreen
     Friend WithEvents TxtFeedback As System.Windows.Forms.RichTextBox
     Friend WithEvents Label23 As System.Windows.Forms.Label
     Friend WithEvents BtnFinish As System.Windows.Forms.Button
-    Friend WithEvents Valuation As System.Windows.Forms.TabPage
+    Friend WithEvents tpValuation As System.Windows.Forms.TabPage
     Friend WithEvents lblMaxmark As System.Windows.Forms.Label
     Friend WithEvents Label15 As System.Windows.Forms.Label
     Friend WithEvents lblObtainedmark As System.Windows.Forms.Label
@@ -206,6 +206,7 @@ Partial Public Class FrmValuationScreen
     Dim _answerFolder As String
     Dim ResultTable As DataTable
     Dim _valuationObject As Valuation
+    Dim _valuation As Valuation
     Dim _questionNumber As QuestionNumber
     Dim _numberToWords As Number_to_Word_Conversion.NTWC
 

@@ -8,41 +8,9 @@ Imports log4net
 Imports System.Xml
 Imports App.Resources
 
-Namespace Global.FormSource
 Partial Public Class FrmValuationScreen
     Inherits System.Windows.Forms.Form
 
-    Private ReadOnly _logger As log4net.ILog
-    Private _connection As SqlConnection
-    Private _command As SqlCommand
-    Private _dataAdapter As SqlDataAdapter
-    Private _dataSet As DataSet
-    Private MarksTable As DataTable
-    Private ResultTable As DataTable
-    Public strasid As String
-    Public strcourseid As String
-    Public strcoursename As String
-    Public strQPID As String
-    Public strTemplateID As String
-    Private ValuationKey As String
-    Private AnswerTable As DataTable
-    Private RuleTable As DataTable
-    Private SummaryTable As DataTable
-    Private FilteredMarksTable As DataTable
-    Private ScoredTable As DataTable
-    Private ScoredRow As DataRow
-    Private SummaryRow As DataRow
-    Private ConfirmResult As Integer
-    Private TotalMarks As Double
-    Private ValuationDate As Date
-    Private CompletionPercent As Integer
-    Private _valuation2 As Valuation
-    Private ZipPath As String
-    Private AnnotationControl As Annotation.Annotation_V_7
-    Private AnnotationTable As DataTable
-    Private IsIncomplete As Boolean
-    Public dtFiltered As DataTable
-    Public Shared grandfilteredmarks As Double
     Public Shared isNonSME As String
 
     ''' <summary>
@@ -639,4 +607,3 @@ Partial Public Class FrmValuationScreen
         End Try
     End Sub
 End Class
-End Namespace
