@@ -401,10 +401,10 @@ Partial Public Class FrmValuationScreen
         End Function
         ''Case: 41137:    Show Close window Alert msg
         Friend Shared Sub RefreshScreenState(ByVal screen As Object)
-            ' Errors from btncloseClick are logged, but F is outside the Try and runs even then.
+            ' Errors from LoadImages are logged, but F is outside the Try and runs even then.
             ' An exception from F reaches the caller.
             Try
-                DirectCast(screen, FrmValuationScreen).btncloseClick()
+                DirectCast(screen, FrmValuationScreen).LoadImages()
             Catch ex As Exception
                 DirectCast(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid + StringTable.ReadTextAt74584Len16() + ex.Message)
             End Try

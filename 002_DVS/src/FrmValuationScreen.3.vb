@@ -521,7 +521,7 @@ Partial Public Class FrmValuationScreen
         If Not Frmlogin.isOffline = True Then
             LoadAnswerFile()
             getQuestionpaper()
-            LoadGraphStripBuildGraphStripControl()
+            LoadGraphLinks()
         End If
     End Sub
 

@@ -51,6 +51,36 @@ Partial Public Class FrmValuationScreen
         getAnswerFile = ScreenHelpers.DownloadQuestionFile(Me)
     End Function
     ' ''' <summary>
+    ' ''' Returns the path of the cached question file, downloading it first when it is missing
+    ' ''' </summary>
+    Friend Function getQuestionFile()
+        Return ValuationHelper.CacheQuestionFile(Me)
+    End Function
+    ' ''' <summary>
+    ' ''' Decrypts the question paper and shows it in the question viewer
+    ' ''' </summary>
+    Function getQuestionpaper()
+        Return ValuationHelper.DecryptAndShowPdf(Me)
+    End Function
+    ' ''' <summary>
+    ' ''' Checks one mark box; a rejected entry is cleared and refocused
+    ' ''' </summary>
+    Friend Sub validatetxtmark(ByVal box As TextBox)
+        ScreenHelpers.ValidateMarkEntry(Me, box)
+    End Sub
+    ' ''' <summary>
+    ' ''' Saves the annotations of this script to their encrypted file
+    ' ''' </summary>
+    Sub storeAnnotation()
+        AnnotationExportHelper.ExportEncryptedXml(Me)
+    End Sub
+    ' ''' <summary>
+    ' ''' False when a page that must carry an annotation has none (the pages are listed to the examiner)
+    ' ''' </summary>
+    Function CheckforAnnotationRequiredinAllPages() As Boolean
+        Return ScreenHelpers.ValidateAnnotationPageSelection(Me)
+    End Function
+    ' ''' <summary>
     ' ''' This method is for checking the internet connectivity
     ' ''' </summary>
     Private Sub OnLoadCheckConnection(ByVal source As System.Object, ByVal e As System.EventArgs)

@@ -572,6 +572,13 @@ Partial Public Class FrmValuationScreen
     End Sub
 
     ''' <summary>
+    ''' A new, empty ScoredTable shaped like AnswerTable, whose rows BuildScoredRows copies into it.
+    ''' </summary>
+    Protected Sub InitializeScoredTable()
+        ScoredTable = AnswerTable.Clone()
+    End Sub
+
+    ''' <summary>
     ''' Two columns: QuestionNumber as text, and a mark column whose name and type come from
     ''' StringTable.
     ''' </summary>
