@@ -505,6 +505,11 @@ Partial Public Class FrmValuationNavigation
         AddHandler btnGoTo.Click, AddressOf OnGoToPageClick
         AddHandler txtGoTo.KeyPress, AddressOf btnGoTo_KeyPress
         AddHandler txtGoTo.KeyDown, AddressOf GoToKeyDown
+        ' Nothing else starts the screen: on load, the paper and its pages first, then the marks.
+        AddHandler Load, Sub(sender As Object, e As EventArgs)
+                             InitializeValuation()
+                             LoadMarkDetails()
+                         End Sub
     End Sub
 
     ''' <summary>
