@@ -57,7 +57,8 @@ Namespace Global.SignatureMasking
 
         Private Shared Function MaskArea(ByVal image As Bitmap, ByVal maskColor As Color, ByVal area As Rectangle) As Bitmap
             Dim masked As New Bitmap(image.Width, image.Height, PixelFormat.Format32bppArgb)
-            masked.SetResolution(image.HorizontalResolution, image.VerticalResolution)
+            ' A page read without a resolution (Mono reports 0 for JPEG, TIFF and BMP) keeps the default.
+            If image.HorizontalResolution > 0 AndAlso image.VerticalResolution > 0 Then masked.SetResolution(image.HorizontalResolution, image.VerticalResolution)
             Using g As Graphics = Graphics.FromImage(masked), brush As New SolidBrush(maskColor)
                 g.DrawImage(image, New Rectangle(0, 0, image.Width, image.Height))
                 g.FillRectangle(brush, area)
