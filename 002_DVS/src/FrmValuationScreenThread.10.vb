@@ -482,6 +482,6 @@ Partial Public Class FrmValuationScreenThread
         End If
     End Sub
     Public Sub ClearBoard()
-        ClipboardHelper.ClearClipboard(Me)
+        ScreenHelper.ClearClipboard(Me)
     End Sub
 End Class

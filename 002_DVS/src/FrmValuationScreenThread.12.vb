@@ -128,7 +128,7 @@ Partial Public Class FrmValuationScreenThread
 
     ''Validatepageid
     Public Sub validatePageid(ByVal txtvalmark As TextBox)
-        ValuationHelper.ValidateFractionInput(Me, txtvalmark)
+        ScreenActions.ValidateFractionInput(Me, txtvalmark)
     End Sub
 
     Private Sub ShowAnnotationDescription(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -268,7 +268,7 @@ Partial Public Class FrmValuationScreenThread
     End Sub
 
     Public Function CheckforAnnotationRequiredinAllPages() As Boolean
-        Return ValuationHelper.CollectAnnotatedPages(Me)
+        Return ScreenActions.CollectAnnotatedPages(Me)
     End Function
 
     ''' <summary>
@@ -432,7 +432,7 @@ Partial Public Class FrmValuationScreenThread
     End Sub
 
     Public Sub storeAnnotation()
-        ValuationHelper.SaveEncryptedValuation(Me)
+        ScreenActions.SaveEncryptedValuation(Me)
     End Sub
 
     Private Sub DeleteTemporaryPageFiles()

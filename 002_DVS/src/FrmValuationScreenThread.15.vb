@@ -38,7 +38,7 @@ Partial Public Class FrmValuationScreenThread
                 For index As Integer = 0 To (markTextBox.Text.Length - 1)
                     ' This character is refused only when strisMarksInFraction holds that setting
                     ' value.
-                    If strisMarksInFraction = CStr(StringTable.ReadTextAt10Len2()) Then
+                    If Valuation.strisMarksInFraction = CStr(StringTable.ReadTextAt10Len2()) Then
                         If markTextBox.Text(index) = CStr(StringTable.ReadTextAt82Len2()) Then
                             MessageBox.Show(CStr(StringTable.ReadTextAt64044Len46()) + fieldName.Trim + CStr(StringTable.ReadTextAt9540Len20()), CStr(StringTable.ReadTextAt25814Len18()))
                             markTextBox.Text = ""

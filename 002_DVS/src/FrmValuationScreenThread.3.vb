@@ -290,7 +290,7 @@ Partial Public Class FrmValuationScreenThread
         End Try
     End Sub
     Public Function chek_lov(ByVal aslid As String) As Boolean
-        Return FrmValuationScreenThread.Impl.CheckLov(Me, aslid)
+        Return FrmValuationScreenThread.ValuationHelper.CheckLov(Me, aslid)
     End Function
     Private Sub TabValuationChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
@@ -328,10 +328,10 @@ Partial Public Class FrmValuationScreenThread
         End Try
     End Sub
     Public Function getQuestionFile()
-        Return FrmValuationScreenThread.Impl.CacheQuestionFile(CObj(Me))
+        Return FrmValuationScreenThread.ValuationHelper.CacheQuestionFile(CObj(Me))
     End Function
     Public Function getQuestionpaper()
-        Return FrmValuationScreenThread.Impl.PrepareValuationPdf(CObj(Me))
+        Return FrmValuationScreenThread.ValuationHelper.PrepareValuationPdf(CObj(Me))
     End Function
     Private Sub OpenFile(link As String)
         Try

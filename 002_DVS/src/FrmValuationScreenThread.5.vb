@@ -442,17 +442,17 @@ Partial Public Class FrmValuationScreenThread
     End Sub
 
     Public Function getfolderpathforvaluation() As Object
-        Return Accessclass.GetLogFilePath(Me)
+        Return ScreenHelper.GetLogFilePath(Me)
 
     End Function
 
 
     Public Sub gettotalpagecount()
-        Accessclass.LoadQuestionCount(Me)
+        ScreenHelper.LoadQuestionCount(Me)
     End Sub
 
     Public Function getAnswerFile() As Object
-        Return Accessclass.DownloadQuestionFileFromDatabase(Me)
+        Return ScreenHelper.DownloadQuestionFileFromDatabase(Me)
 
     End Function
 

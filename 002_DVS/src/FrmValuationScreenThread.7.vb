@@ -266,19 +266,19 @@ Partial Public Class FrmValuationScreenThread
     ''' Builds the local path from the joined ID. No download is done.
     ''' </summary>
     Public Function getQuestionOfflineImage(ByVal strQID As String)
-        Return FileHelper.BuildQuestionFilePath(Me, strQID)
+        Return ScreenHelper.BuildQuestionFilePath(Me, strQID)
     End Function
     ''' <summary>
-    ''' Obtains the picture file through FileHelper and returns its path for Image.FromFile.
+    ''' Obtains the picture file through ScreenHelper and returns its path for Image.FromFile.
     ''' </summary>
     Public Function getQuestionImage(ByVal strimageid As String)
-        Return FileHelper.DownloadQuestionFile(Me, strimageid)
+        Return ScreenHelper.DownloadQuestionFile(Me, strimageid)
     End Function
     Public Function getfolderpathforquestion()
-        Return FileHelper.GetDataFolderPath(Me)
+        Return ScreenHelper.GetDataFolderPath(Me)
     End Function
     Public Function getfolderpathforGraph()
-        Return FileHelper.GetBackupFolderPath(Me)
+        Return ScreenHelper.GetBackupFolderPath(Me)
     End Function
     Protected Sub BuildSummaryPanel(ByVal strscheme As String, ByVal strQcount As String)
         Try

@@ -522,19 +522,19 @@ Partial Public Class FrmValuationScreenThread
 #End Region
 
     ''' <summary>
-    ''' Mark lookups and page loading are handed to Helpers with this form passed in. Results come
+    ''' Mark lookups and page loading are handed to ScreenHelper with this form passed in. Results come
     ''' back as Object, so callers must convert them.
     ''' </summary>
     Public Function getmark(ByVal strQuestionsectionid As String, ByVal strQuestionid As String) As Object
-        Return FrmValuationScreenThread.Helpers.LookupValueByIds(Me, strQuestionsectionid, strQuestionid)
+        Return FrmValuationScreenThread.ScreenHelper.LookupValueByIds(Me, strQuestionsectionid, strQuestionid)
     End Function
 
     Public Function getevaluatedmark(ByVal StrQuestionNum As String) As Object
-        Return FrmValuationScreenThread.Helpers.LookupItemValue(Me, StrQuestionNum)
+        Return FrmValuationScreenThread.ScreenHelper.LookupItemValue(Me, StrQuestionNum)
     End Function
 
     Public Sub loadAll(ByVal intPageDisplayCount As Object)
-        FrmValuationScreenThread.Helpers.LoadAllPages(Me, intPageDisplayCount)
+        FrmValuationScreenThread.ScreenHelper.LoadAllPages(Me, intPageDisplayCount)
     End Sub
 
 End Class

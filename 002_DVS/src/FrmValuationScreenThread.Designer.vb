@@ -26,7 +26,7 @@ Partial Class FrmValuationScreenThread
         Me.TxtFeedback = New System.Windows.Forms.RichTextBox
         Me.lblcname = New System.Windows.Forms.Label
         Me.TBValaution = New System.Windows.Forms.TabControl
-        Me.Valuation = New System.Windows.Forms.TabPage
+        Me.tpValuation = New System.Windows.Forms.TabPage
         Me.Panel4 = New System.Windows.Forms.Panel
         Me.Panel8 = New System.Windows.Forms.Panel
         Me.lblAnnotaionDesc = New System.Windows.Forms.Label
@@ -136,7 +136,7 @@ Partial Class FrmValuationScreenThread
         Me.Panel6.SuspendLayout()
         Me.Panel5.SuspendLayout()
         Me.TBValaution.SuspendLayout()
-        Me.Valuation.SuspendLayout()
+        Me.tpValuation.SuspendLayout()
         Me.Panel4.SuspendLayout()
         Me.Panel8.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
@@ -345,7 +345,7 @@ Partial Class FrmValuationScreenThread
         Me.TBValaution.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TBValaution.Controls.Add(Me.Valuation)
+        Me.TBValaution.Controls.Add(Me.tpValuation)
         Me.TBValaution.Controls.Add(Me.TabPage1)
         Me.TBValaution.Font = New System.Drawing.Font(StringTable.ReadTextAt59916Len14(), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TBValaution.Location = New System.Drawing.Point(2, 3)
@@ -355,21 +355,21 @@ Partial Class FrmValuationScreenThread
         Me.TBValaution.Size = New System.Drawing.Size(1034, 728)
         Me.TBValaution.TabIndex = 0
         '
-        'Valuation
+        'tpValuation
         '
-        Me.Valuation.BackColor = System.Drawing.Color.White
-        Me.Valuation.Controls.Add(Me.Panel4)
-        Me.Valuation.Controls.Add(Me.PValuationform)
-        Me.Valuation.Font = New System.Drawing.Font(StringTable.ReadTextAt59916Len14(), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Valuation.ForeColor = System.Drawing.Color.Maroon
-        Me.Valuation.Location = New System.Drawing.Point(4, 4)
-        Me.Valuation.Name = StringTable.ReadTextAt432Len18()
-        Me.Valuation.Padding = New System.Windows.Forms.Padding(3)
-        Me.Valuation.Size = New System.Drawing.Size(1026, 699)
-        Me.Valuation.TabIndex = 0
-        Me.Valuation.Text = StringTable.ReadTextAt432Len18()
-        Me.Valuation.ToolTipText = StringTable.ReadTextAt77118Len60()
-        Me.Valuation.UseVisualStyleBackColor = True
+        Me.tpValuation.BackColor = System.Drawing.Color.White
+        Me.tpValuation.Controls.Add(Me.Panel4)
+        Me.tpValuation.Controls.Add(Me.PValuationform)
+        Me.tpValuation.Font = New System.Drawing.Font(StringTable.ReadTextAt59916Len14(), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.tpValuation.ForeColor = System.Drawing.Color.Maroon
+        Me.tpValuation.Location = New System.Drawing.Point(4, 4)
+        Me.tpValuation.Name = StringTable.ReadTextAt432Len18()
+        Me.tpValuation.Padding = New System.Windows.Forms.Padding(3)
+        Me.tpValuation.Size = New System.Drawing.Size(1026, 699)
+        Me.tpValuation.TabIndex = 0
+        Me.tpValuation.Text = StringTable.ReadTextAt432Len18()
+        Me.tpValuation.ToolTipText = StringTable.ReadTextAt77118Len60()
+        Me.tpValuation.UseVisualStyleBackColor = True
         '
         'Panel4
         '
@@ -1646,7 +1646,7 @@ Partial Class FrmValuationScreenThread
         Me.Panel5.ResumeLayout(False)
         Me.Panel5.PerformLayout()
         Me.TBValaution.ResumeLayout(False)
-        Me.Valuation.ResumeLayout(False)
+        Me.tpValuation.ResumeLayout(False)
         Me.Panel4.ResumeLayout(False)
         Me.Panel4.PerformLayout()
         Me.Panel8.ResumeLayout(False)

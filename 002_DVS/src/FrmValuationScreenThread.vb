@@ -54,7 +54,7 @@ Partial Public Class FrmValuationScreenThread
     Friend WithEvents TxtFeedback As System.Windows.Forms.RichTextBox
     Friend WithEvents Label23 As System.Windows.Forms.Label
     Friend WithEvents BtnFinish As System.Windows.Forms.Button
-    Friend WithEvents Valuation As System.Windows.Forms.TabPage
+    Friend WithEvents tpValuation As System.Windows.Forms.TabPage
     Friend WithEvents lblMaxmark As System.Windows.Forms.Label
     Friend WithEvents Label15 As System.Windows.Forms.Label
     Friend WithEvents lblObtainedmark As System.Windows.Forms.Label
