@@ -484,4 +484,16 @@ Partial Public Class FrmValuationScreenThread
     Public Sub ClearBoard()
         ScreenHelper.ClearClipboard(Me)
     End Sub
+
+    ''' <summary>
+    ''' Page Down / Down moves to the next page and Page Up / Up to the previous one, as the page
+    ''' buttons do.
+    ''' </summary>
+    Private Sub NavigatePage(ByVal direction As String)
+        If direction = StringTable.ReadTextAt78Len2() Then
+            OnNextPageButton(Me, EventArgs.Empty)
+        Else
+            OnPreviousPageButton(Me, EventArgs.Empty)
+        End If
+    End Sub
 End Class

@@ -599,6 +599,63 @@ Partial Public Class FrmValuationScreenThread
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Checks one typed mark; a fault clears the box (ScreenHelper.ValidateMarkTextBox).
+    ''' </summary>
+    Friend Sub validatetxtmark(ByVal markTextBox As TextBox)
+        ScreenHelper.ValidateMarkTextBox(Me, markTextBox)
+    End Sub
+
+    ''' <summary>
+    ''' Entering marks runs the valuation clock again after a submit attempt stopped it.
+    ''' </summary>
+    Private Sub ValuationtimerStopwatchRestart()
+        TValuationtime.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Gives the examiner's mark table (ImportedTable) and the rule table their columns when they
+    ''' have none yet. A marks file read from disk brings its own columns. The mark table has the
+    ''' columns of _markDetailsTable plus the allocation id; the awarded mark of a rule row is a
+    ''' number.
+    ''' </summary>
+    Private Sub dtExaminerMarkDetailsinflation()
+        If ImportedTable.Columns.Count = 0 Then
+            ImportedTable.TableName = StringTable.ReadTextAt2650Len10()
+            For Each columnName As String In New String() {StringTable.ReadTextAt27176Len8(), StringTable.ReadTextAt8464Len6(), StringTable.ReadTextAt47274Len14(), StringTable.ReadTextAt47152Len24(), StringTable.ReadTextAt19266Len20(), StringTable.ReadTextAt1352Len22(), StringTable.ReadTextAt30532Len16(), StringTable.ReadTextAt18750Len30(), StringTable.ReadTextAt18184Len20(), StringTable.ReadTextAt7150Len12(), StringTable.ReadTextAt43668Len22(), StringTable.ReadTextAt36396Len12()}
+                ImportedTable.Columns.Add(columnName)
+            Next
+        End If
+        If _rulesTable.Columns.Count = 0 Then
+            For Each columnName As String In New String() {StringTable.ReadTextAt11634Len8(), StringTable.ReadTextAt11120Len22(), StringTable.ReadTextAt41686Len6(), StringTable.ReadTextAt10458Len8(), StringTable.ReadTextAt10140Len36(), StringTable.ReadTextAt40464Len32(), StringTable.ReadTextAt8140Len20(), StringTable.ReadTextAt7708Len12(), StringTable.ReadTextAt7440Len18(), StringTable.ReadTextAt5688Len28()}
+                _rulesTable.Columns.Add(columnName)
+            Next
+            _rulesTable.Columns.Add(StringTable.ReadTextAt6808Len28(), GetType(Double))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' At the start of each build the rows of the result table in _dataSet, the marks that
+    ''' ScreenHelper.SyncMarkTable compares with the mark rows, are dropped with the old rows.
+    ''' </summary>
+    Private Sub Deleterowsfromtable()
+        ResultTable.Rows.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Once every mark box has its row, the obtained mark is their total; the not-attempted entry
+    ''' counts as 0, as stored in the mark column.
+    ''' </summary>
+    Private Sub ValidateExaminerMarksheetSelectedControlsData()
+        Dim total As Double = 0
+        For Each markRow As DataRow In _markDetailsTable.Rows
+            If IsNumeric(markRow(StringTable.ReadTextAt18750Len30())) Then
+                total = total + CDbl(markRow(StringTable.ReadTextAt18750Len30()))
+            End If
+        Next
+        lblObtainedmark.Text = Convert.ToString(total)
+    End Sub
+
 #End Region
 
 End Class

@@ -661,4 +661,30 @@ Partial Public Class FrmValuationScreenThread
     Private Sub OnMarksPanelPlaceholder(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     End Sub
+
+    ''' <summary>
+    ''' A script with pages missing is offered once for reporting, as the reject button does.
+    ''' </summary>
+    Private Sub NotifyIncompletePages()
+        HasIncompletePages = False
+        HandleConnectionRetry(Me, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' The question panel's mark box takes the same keys as the mark grid.
+    ''' </summary>
+    Private Sub txtmarks_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+        validatemark(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Used by ScreenHelper.LoadToolStrip: redraws the chosen tool, then sets the annotation mode.
+    ''' </summary>
+    Friend Sub RefreshToolStrip(ByVal item As Object)
+        CType(item, Control).Refresh()
+    End Sub
+
+    Friend Sub SetMode(ByVal mode As String)
+        _annotationMode = mode
+    End Sub
 End Class

@@ -507,5 +507,111 @@ Partial Public Class FrmValuationScreenThread
             End If
         Next
     End Sub
+
+    ''' <summary>
+    ''' Prepare the two page columns on PBPage (pages up to index 74) and the two grids on PBPage2.
+    ''' The worker calls these directly, so they only create the panels: LoadAllPages adds them to
+    ''' the pages on the UI thread, keeping the order the Anchor handlers rely on.
+    ''' </summary>
+    Private Sub cvc()
+        LeftColumnPanel = New TableLayoutPanel
+        RightColumnPanel = New TableLayoutPanel
+    End Sub
+
+    Private Sub cvb()
+        _imageGridOne = New TableLayoutPanel
+        _imageGridTwo = New TableLayoutPanel
+    End Sub
+
+    ''' <summary>
+    ''' UI-thread steps of the page loader, run in order through Me.Invoke. cyh to cyk name the
+    ''' page tabs once every page is read (fewer than 75 pages keep only the first tab), cyl moves
+    ''' the progress bar one page on, cym hides it after a failed page, cyn to cyz record the
+    ''' download and show the timing labels, cza to cze open marking and czf to czi close it.
+    ''' </summary>
+    Private Sub cyh()
+        TabPage5.Text = StringTable.ReadTextAt702Len18() & PageCount.ToString()
+    End Sub
+    Private Sub cyi()
+        tbcImages.TabPages.RemoveAt(1)
+    End Sub
+    Private Sub cyj()
+        TabPage5.Text = StringTable.ReadTextAt702Len24()
+    End Sub
+    Private Sub cyk()
+        TabPage6.Text = StringTable.ReadTextAt256Len22() & PageCount.ToString()
+    End Sub
+    Private Sub cyl()
+        ProgressBar1.Value = ProgressBar1.Value + 1
+    End Sub
+    Private Sub cym()
+        ProgressBar1.Visible = False
+    End Sub
+    Private Sub cyn()
+        SaveAnswerScriptDownload()
+    End Sub
+    Private Sub cyo()
+        ProgressBar1.Visible = False
+    End Sub
+    Private Sub cyp()
+        lblLoaded.Visible = False
+    End Sub
+    Private Sub cyq()
+        lblstarttime.Visible = True
+    End Sub
+    Private Sub cyr()
+        lblst.Visible = True
+    End Sub
+    Private Sub cys()
+        TimeLabel.Visible = True
+    End Sub
+    Private Sub cyt()
+        lblhours.Visible = True
+    End Sub
+    Private Sub cyu()
+        lblseperator2.Visible = True
+    End Sub
+    Private Sub cyv()
+        lblminutes.Visible = True
+    End Sub
+    Private Sub cyw()
+        lblseconds.Visible = True
+    End Sub
+    Private Sub cyx()
+        lblseperator1.Visible = True
+    End Sub
+    Private Sub cyy()
+        lblTotPages.Visible = True
+    End Sub
+    Private Sub cyz()
+        lblTotalPgs.Visible = True
+    End Sub
+    Private Sub cza()
+        Btnaccept.Visible = True
+    End Sub
+    Private Sub czb()
+        PBmarkdetails.Enabled = True
+    End Sub
+    Private Sub czc()
+        BtnFinish.Enabled = True
+    End Sub
+    Private Sub czd()
+        BtnFinish.Visible = True
+    End Sub
+    Private Sub cze()
+        RejectButton.Visible = True
+    End Sub
+    Private Sub czf()
+        BtnFinish.Enabled = False
+    End Sub
+    Private Sub czg()
+        BtnFinish.Visible = False
+    End Sub
+    Private Sub czh()
+        RejectButton.Visible = False
+    End Sub
+    Private Sub czi()
+        PBmarkdetails.Enabled = False
+    End Sub
 #End Region
 End Class

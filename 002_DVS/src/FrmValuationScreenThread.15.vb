@@ -496,6 +496,104 @@ Partial Public Class FrmValuationScreenThread
         Friend Shared Sub ClearClipboard(owner As Object)
             My.Computer.Clipboard.Clear()
         End Sub
+
+        ''' <summary>
+        ''' Shows page pageIndex (0-based) of GraphDetailsTable as a picture box with its number and
+        ''' a separator line under it, as FrmValuationScreen.LoadImages does for all pages at once.
+        ''' The page loader calls this from its worker thread, so the work is handed to the UI
+        ''' thread. Indexes 0-35 go to the left and 36-74 to the right column on PBPage, 75-109 and
+        ''' 110-149 to the two grids on PBPage2 (ShowCurrentPage shows indexes up to 74 on the first
+        ''' tab); later pages are kept for annotation but not placed. Each placed page's start is
+        ''' kept in _pageList for the page buttons.
+        ''' </summary>
+        Friend Shared Sub LoadAllPages(owner As Object, pageIndex As Object)
+            Dim form As FrmValuationScreenThread = CType(owner, FrmValuationScreenThread)
+            If form.InvokeRequired Then
+                form.Invoke(New Action(Of Object, Object)(AddressOf LoadAllPages), owner, pageIndex)
+                Exit Sub
+            End If
+            Try
+                Dim index As Integer = CInt(pageIndex)
+                Dim page As New PictureBox()
+                Dim caption As New Label()
+                Dim separator As New Panel()
+                AddHandler page.Click, AddressOf form.FocusPage
+                AddHandler page.DoubleClick, AddressOf form.PopulateQuestionList
+                AddHandler page.Paint, AddressOf form.OnPagePaint
+                AddHandler page.MouseDown, AddressOf form.OnPageMouseDown
+                AddHandler page.MouseUp, AddressOf form.OnPageMouseUp
+                AddHandler page.MouseMove, AddressOf form.OnPageMouseMove
+                AddHandler page.MouseHover, AddressOf form.ApplyAnnotationCursor
+                AddHandler page.MouseLeave, AddressOf form.OnPageMouseLeave
+                ' The stream stays open, because GDI+ reads from it for as long as the image lives.
+                page.Image = Image.FromStream(New MemoryStream(CType(form.GraphDetailsTable.Rows(index)(CStr(StringTable.ReadTextAt72380Len18())), Byte())))
+                page.Width = page.Image.Width + 12
+                page.Height = page.Image.Height + 12
+                page.SizeMode = PictureBoxSizeMode.CenterImage
+                ' The page handlers and the masked-page lookups read the 1-based number from Name.
+                page.Name = CStr(index + 1)
+                caption.AutoSize = True
+                caption.Text = page.Name
+                separator.Height = 5
+                separator.Width = page.Width
+                separator.BorderStyle = BorderStyle.FixedSingle
+                separator.BackColor = Color.White
+                page.Anchor = AnchorStyles.None
+                caption.Anchor = AnchorStyles.None
+                separator.Anchor = AnchorStyles.None
+                form._pendingItems.Add(page)
+                If UCase(Valuation.strisSignatureMasked) = CStr(StringTable.ReadTextAt1378Len2()) Then
+                    form._exportRowB = form._exportTableB.NewRow()
+                    form._exportRowB(CStr(StringTable.ReadTextAt6284Len10())) = index + 1
+                    form._exportRowB(CStr(StringTable.ReadTextAt29056Len24())) = page.Name
+                    form._exportRowB(CStr(StringTable.ReadTextAt28428Len26())) = StringTable.ReadTextAt2040Len12()
+                    form._exportRowB(CStr(StringTable.ReadTextAt3350Len12())) = Valuation.intPointX
+                    form._exportRowB(CStr(StringTable.ReadTextAt3088Len12())) = Valuation.intPointy
+                    form._exportTableB.Rows.Add(form._exportRowB)
+                    form._exportRowA = form._exportTableA.NewRow()
+                    form._exportRowA(CStr(StringTable.ReadTextAt6284Len10())) = index + 1
+                    form._exportRowA(CStr(StringTable.ReadTextAt29056Len24())) = page.Name
+                    form._exportRowA(CStr(StringTable.ReadTextAt3350Len12())) = 1
+                    form._exportRowA(CStr(StringTable.ReadTextAt3088Len12())) = 1
+                    form._exportTableA.Rows.Add(form._exportRowA)
+                End If
+                Dim grid As TableLayoutPanel
+                Dim host As Panel = form.PBPage
+                Dim above As TableLayoutPanel = Nothing
+                If index < 36 Then
+                    grid = form.LeftColumnPanel
+                ElseIf index < 75 Then
+                    grid = form.RightColumnPanel
+                    above = form.LeftColumnPanel
+                ElseIf index < 110 Then
+                    grid = form._imageGridOne
+                    host = form.PBPage2
+                ElseIf index < 150 Then
+                    grid = form._imageGridTwo
+                    host = form.PBPage2
+                    above = form._imageGridOne
+                Else
+                    Exit Sub
+                End If
+                ' The second panel on each tab sits directly under the first one.
+                Dim top As Integer = 0
+                If above IsNot Nothing Then
+                    top = above.Height
+                    grid.Location = New Point(0, top)
+                End If
+                form._pageList.Add(New Point(0, top + grid.Height))
+                grid.Width = Math.Max(host.Width - 20, page.Width + 20)
+                grid.Height = grid.Height + page.Height + caption.Height + separator.Height + 5
+                ' Three rows per page: picture, number, separator.
+                grid.Controls.Add(page, 0, grid.Controls.Count)
+                grid.Controls.Add(caption, 0, grid.Controls.Count)
+                grid.Controls.Add(separator, 0, grid.Controls.Count)
+                host.Controls.Add(grid)
+                host.AutoScroll = True
+            Catch ex As Exception
+                form._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt1860Len34()) & ex.Message)
+            End Try
+        End Sub
     End Class
 
 End Class

@@ -537,4 +537,27 @@ Partial Public Class FrmValuationScreenThread
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The valuation clock starts from zero for this script; TValuationtime then counts it up.
+    ''' </summary>
+    Private Sub gettimer()
+        lblhours.Text = StringTable.ReadTextAt2000Len4()
+        lblminutes.Text = StringTable.ReadTextAt2000Len4()
+        lblseconds.Text = StringTable.ReadTextAt2000Len4()
+        TValuationtime.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Repaints every page picture box with the annotations just loaded.
+    ''' </summary>
+    Public Sub LoadPictureBoxPartialAnnotation()
+        Try
+            For Each page As PictureBox In _pendingItems
+                AnnotationView.pictureBox_Paint(page, New PaintEventArgs(page.CreateGraphics, New Rectangle))
+            Next
+        Catch ex As Exception
+            _logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt82746Length68() & ex.Message)
+        End Try
+    End Sub
+
 End Class

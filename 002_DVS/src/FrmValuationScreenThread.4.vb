@@ -584,4 +584,90 @@ Partial Public Class FrmValuationScreenThread
 
     End Sub
 
+    ''' <summary>
+    ''' Online, the marks already stored for the script are loaded into the mark boxes and totalled
+    ''' (ValuationHelper.LoadObtainedMarks). A script with no stored marks only logs the miss.
+    ''' </summary>
+    Private Sub LoadQuestionMarks()
+        ValuationHelper.LoadObtainedMarks(Me, QuestionId)
+    End Sub
+
+    ''' <summary>
+    ''' The maximum mark of one question. questionKey is "questionid@sectionid@flag" and
+    ''' questionLabel the printed question number; online it comes from the database, offline from
+    ''' the encrypted local file.
+    ''' </summary>
+    Public Function getmaximunmarks(ByVal questionKey As String, ByVal questionLabel As String) As Object
+        Return ValuationHelper.GetQuestionScore(Me, questionKey, questionLabel)
+    End Function
+
+    Public Function getOfflinemaximunmarks(ByVal questionKey As String, ByVal questionLabel As String) As Object
+        Return ValuationHelper.GetCachedQuestionScore(Me, questionKey, questionLabel)
+    End Function
+
+    ''' <summary>
+    ''' The offline file can hold a paper's rows more than once. These keep one copy of each row of
+    ''' the question index, the mark details or the question details, and give _mergedTable that
+    ''' table's columns, empty, for the rows of this paper that the caller imports next.
+    ''' </summary>
+    Private Sub RmveDupQsnIndx()
+        RemoveDuplicateRows(StringTable.ReadTextAt1272Len18())
+    End Sub
+
+    Private Sub RmveDupQsnMrkDetails()
+        RemoveDuplicateRows(StringTable.ReadTextAt4512Len28())
+    End Sub
+
+    Private Sub RmveDupQsnSubDtl()
+        RemoveDuplicateRows(StringTable.ReadTextAt22224Len30())
+    End Sub
+
+    Private Sub RemoveDuplicateRows(ByVal tableName As String)
+        Dim distinctTable As DataTable = _dataSet.Tables(tableName).DefaultView.ToTable(True)
+        _dataSet.Tables.Remove(tableName)
+        _dataSet.Tables.Add(distinctTable)
+        _mergedTable = distinctTable.Clone()
+    End Sub
+
+    ''' <summary>
+    ''' A question link of the mark grid: its Name holds "questionid@sectionid@flag" and its Text
+    ''' the printed number. The question is shown on the question tab, and the ids are kept for
+    ''' the enlarged view (OnViewQuestionLinkClicked), as QuestionUI reads them.
+    ''' </summary>
+    Private Sub linktext_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            Dim questionLink As LinkLabel = CType(sender, LinkLabel)
+            Dim keyParts() As String = questionLink.Name.Split("@"c)
+            strQsectionid = keyParts(1).Trim()
+            strQuestionid = keyParts(0).Trim()
+            strQflag = keyParts(2).Trim()
+            _examTitle = questionLink.Name
+            _examCode = questionLink.Text
+            _examVersion = strQPID
+            lblqno.Text = questionLink.Text
+            TBQuesAns.SelectedIndex = 0
+            RenderSection(strQsectionid, strQuestionid, strQflag, _questionLabeler.getquestionnumber(questionLink.Text, strQflag), StringTable.ReadTextAt8Len2())
+        Catch ex As Exception
+            _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt56424Len48() & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Leaving a mark box checks its mark, rebuilds the valuation rows and saves them encrypted
+    ''' (ValuationHelper.HandleMarkEntry).
+    ''' </summary>
+    Private Sub txtmarks_LostFocus(ByVal sender As Object, ByVal e As EventArgs)
+        ValuationHelper.HandleMarkEntry(Me, sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Typing in a mark box: digits, the point, letters (for the not-attempted entries) and
+    ''' backspace pass; anything else is dropped. The whole mark is checked when the box is left.
+    ''' </summary>
+    Private Sub validatemark(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+        If Not (Char.IsDigit(e.KeyChar) Or Char.IsLetter(e.KeyChar) Or e.KeyChar = "."c Or Asc(e.KeyChar) = 8) Then
+            e.Handled = True
+        End If
+    End Sub
+
 End Class

@@ -680,6 +680,14 @@ Partial Public Class FrmValuationScreenThread
         End If
     End Sub
 
+    ''' <summary>
+    ''' A new, empty valuation table with the columns of the examiner's mark table, for the rows
+    ''' BuildMarksTable takes over after filtering.
+    ''' </summary>
+    Private Sub Arranging()
+        _resultTable2 = ImportedTable.Clone()
+    End Sub
+
 
 #End Region
 

@@ -275,6 +275,7 @@ Partial Public Class FrmValuationScreenThread
     Dim _closeResult As Integer
 
     Private Database As Valuation
+    Private _valuation As Valuation
     Dim _sectionCount As Integer
 
     Dim LeftColumnPanel As TableLayoutPanel
@@ -422,6 +423,19 @@ Partial Public Class FrmValuationScreenThread
 
     Dim _scrollPosition As Point
 
+    ''' <summary>
+    ''' Set by the nested helpers: ScreenHelper.LookupItemValue (step found), ValuationHelper (question
+    ''' file path and type, maximum mark, the parts of the question key) and
+    ''' ScreenActions.SaveEncryptedValuation (CalibrationMode). The file type is Shared because the
+    ''' helper reads it through the class name.
+    ''' </summary>
+    Friend _isStepFound As Boolean
+    Friend _questionFilePath As String
+    Friend Shared _questionFileType As String
+    Friend _questionMark As Integer
+    Friend _questionParts As String()
+    Friend CalibrationMode As String
+
 #End Region
 
 #Region "Global cursor for pen tool"
@@ -435,6 +449,123 @@ Partial Public Class FrmValuationScreenThread
 
     End Function
 #End Region
+
+    ''' <summary>
+    ''' Builds the controls and the objects the partial files use without creating them, and joins
+    ''' the handlers, none of which has a Handles clause. OpenEvaluatorRemarkEntry also creates the
+    ''' form this way.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        _logger = log4net.LogManager.GetLogger(GetType(FrmValuationScreenThread))
+        _command = New SqlCommand
+        _dataAdapter = New SqlDataAdapter
+        _imageCommand = New SqlCommand
+        _imageAdapter = New SqlDataAdapter
+        _dataSet = New DataSet
+        _valuation = New Valuation
+        Database = New Valuation
+        _imageValuation = New Valuation
+        _xmlEncryptor = New CryptoXML.XMLEncryptor(App.Resources.StringTable.ReadTextAt202Len6(), App.Resources.StringTable.ReadTextAt202Len6())
+        Decryptor = New IEEncryptDecryptLibrary.clsCmnIEEncryptDecrypt
+        _numberToWordConverter = New Number_to_Word_Conversion.NTWC
+        _questionLabeler = New QuestionNumber
+        ' The page picture boxes are added to this list as they load, so both annotation layers
+        ' see every page.
+        _pendingItems = New ArrayList
+        AnnotationView = New Annotation.Annotation_V_7(_pendingItems, Color.Red)
+        SignatureMask = New Annotation.Annotation_V_7(_pendingItems, Color.Red)
+        ' ApplyAnnotationCursor points this object's handle at the cursor file it loads.
+        _annotationCursor = New Cursor(Cursors.Arrow.Handle)
+        ProgressForm = New frmProgress
+        ImportedTable = New DataTable
+        ResultTable = New DataTable
+        PageRowsTable = New DataTable
+        GraphTable = New DataTable
+        _mergedTable = New DataTable
+        _markDetailsTable = New DataTable
+        _rulesTable = New DataTable
+        _pendingTable = New DataTable
+        _resultTable2 = New DataTable
+        _resultTable = New DataTable
+        _questionMarksTable = New DataTable
+        _marksGrid = New TableLayoutPanel
+        _pageList = New ArrayList
+        LoadedPages = New ArrayList
+        ' The signature-mask tables, written to one XML file once every page is read. Only B has
+        ' the image column.
+        _exportDataSet = New DataSet
+        _exportTableA = New DataTable
+        _exportTableB = New DataTable
+        For Each columnName As String In New String() {App.Resources.StringTable.ReadTextAt6284Len10(), App.Resources.StringTable.ReadTextAt29056Len24(), App.Resources.StringTable.ReadTextAt28428Len26(), App.Resources.StringTable.ReadTextAt3350Len12(), App.Resources.StringTable.ReadTextAt3088Len12()}
+            _exportTableB.Columns.Add(columnName)
+            If columnName <> App.Resources.StringTable.ReadTextAt28428Len26() Then _exportTableA.Columns.Add(columnName)
+        Next
+        ' Not done yet: the first stored annotation clears the page files of other scripts.
+        CalibrationMode = App.Resources.StringTable.ReadTextAt10Len2()
+
+        AddHandler Me.Load, AddressOf HandleFormLoad
+        AddHandler Me.Shown, AddressOf OnShownPlaceholder
+        AddHandler Me.Activated, AddressOf OnActivatePlaceholder
+        AddHandler Me.Resize, AddressOf OnResizePlaceholder
+        AddHandler Me.KeyDown, AddressOf HandleShortcutKeys
+        AddHandler Me.FormClosing, AddressOf CloseFormWithConfirmation
+        AddHandler BackgroundWorker.DoWork, AddressOf ProcessValuationPages
+        AddHandler bgProgress.DoWork, AddressOf BackgroundWorker2_DoWork
+        AddHandler bgProgress.RunWorkerCompleted, AddressOf OnWorkerCompleted
+        AddHandler TValuationtime.Tick, AddressOf OnClockTick
+        AddHandler tInternetConnection.Tick, AddressOf OnInternetCheckTick
+        AddHandler picBoxScroll.Tick, AddressOf ShowCurrentPage
+        AddHandler TBValaution.SelectedIndexChanged, AddressOf TabValuationChanged
+        AddHandler TBQuesAns.SelectedIndexChanged, AddressOf OnTabChanged
+        AddHandler tbcImages.SelectedIndexChanged, AddressOf OnTabIndexChanged
+        AddHandler PBPage.Paint, AddressOf PBPage_Paint
+        AddHandler PBPage.Click, AddressOf FocusPage
+        AddHandler Btnaccept.Click, AddressOf ValidateAndSubmit2
+        AddHandler BtnFinish.Click, AddressOf ValidateAndSubmit
+        AddHandler RejectButton.Click, AddressOf HandleConnectionRetry
+        AddHandler btnLogOut.Click, AddressOf HandleSubmitClick
+        AddHandler btnLogOut.MouseHover, AddressOf SetLogOutToolTip
+        AddHandler BtnZoomIn.Click, AddressOf OnValidateClick
+        AddHandler Lbtntotalquestioncount.Click, AddressOf OpenTotalQuestionView
+        AddHandler lbZoomIn.LinkClicked, AddressOf OnViewQuestionLinkClicked
+        AddHandler TickCross.Click, AddressOf ShowAnnotationDescription
+        AddHandler btnTick.Click, AddressOf ApplyTickAnnotation
+        AddHandler btnCross.Click, AddressOf ApplyCrossAnnotation
+        AddHandler btnPen.Click, AddressOf ApplyPenAnnotation
+        AddHandler btnSelect.Click, AddressOf ApplyPointerAnnotation
+        AddHandler btnDelete.Click, AddressOf ApplyDeleteAnnotation
+        AddHandler ColorPicker.Click, AddressOf PickAnnotationColor
+        AddHandler cbLinWidth.SelectedIndexChanged, AddressOf SetLineWidthFromText
+        AddHandler btnASLeft.Click, AddressOf AnchorControlsLeft
+        AddHandler btnASCenter.Click, AddressOf AnchorControlsNone
+        AddHandler btnASRight.Click, AddressOf AnchorControlsRight
+        AddHandler btnFirst.Click, AddressOf OnPreviousPageClicked
+        AddHandler btnPrevious.Click, AddressOf OnPreviousPageButton
+        AddHandler btnNext.Click, AddressOf OnNextPageButton
+        AddHandler btnLast.Click, AddressOf OnLastPageButton
+        AddHandler btnGoTo.Click, AddressOf OnGoToPageClicked
+        AddHandler txtGoTo.KeyPress, AddressOf txtGoTo_KeyPress
+        AddHandler txtGoTo.KeyDown, AddressOf OnGoToKeyDown
+        AddHandler ddlQuestionNo.SelectedIndexChanged, AddressOf OnQuestionNoChanged
+        AddHandler btnQuestionMarkUpdate.Click, AddressOf SaveMarksToPage
+        AddHandler FrmCancel.Click, AddressOf HideQuestionPanel
+    End Sub
+
+    ''' <summary>
+    ''' The screen FrmValuation opens: asid is the 20-character script id, asalId the full
+    ''' allocation id (QuestionId, whose characters from index 20 give the recheck level) and
+    ''' colourMode 0 for colour or 1 for black-and-white page images (_maskMode).
+    ''' </summary>
+    Public Sub New(ByVal asid As String, ByVal courseId As String, ByVal courseName As String, ByVal flag As String, ByVal asalId As String, ByVal colourMode As Integer)
+        Me.New()
+        strasid = asid
+        strcourseid = courseId
+        strcoursename = courseName
+        strflag = flag
+        QuestionId = asalId
+        _maskMode = colourMode
+    End Sub
 
     Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
         ' Any listed message resets the idle counter; the filter only watches and never consumes input.
