@@ -350,13 +350,5 @@ Partial Public Class FrmValuationScreenThread
             End If
         End Sub
 
-        ''' <summary>
-        ''' chek_lov: the same check of the allocation level as the login's chklal_level, which
-        ''' FrmValuationScreen calls directly.
-        ''' </summary>
-        Friend Shared Function CheckLov(ByVal form As Object, ByVal aslid As String) As Boolean
-            Return Frmlogin.chklal_level(aslid)
-        End Function
-
     End Class
 End Class

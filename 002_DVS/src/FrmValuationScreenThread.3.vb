@@ -290,7 +290,7 @@ Partial Public Class FrmValuationScreenThread
         End Try
     End Sub
     Public Function chek_lov(ByVal aslid As String) As Boolean
-        Return FrmValuationScreenThread.ValuationHelper.CheckLov(Me, aslid)
+        Return FrmValuationScreenThread.ValuationHelper.LoadObtainedMarks(Me, aslid)
     End Function
     Private Sub TabValuationChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
