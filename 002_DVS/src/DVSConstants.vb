@@ -1,10 +1,10 @@
 '*****************************************************************************************************/
 'DVSConstants.vb
-'Values used by the status dialog: the upper-case "YES" flag (compared with UCase of settings),
+'Values used by the status dialog: the yes flag (compared with UCase of settings and IsNonSme),
 'its log texts and the temporary marks file under the application folder.
 '*****************************************************************************************************/
 Public Class DVSConstants
-    Public Const Yes_Latest As String = "YES"
+    Public Shared ReadOnly Yes_Latest As String = App.Resources.StringTable.ReadTextAt1378Len2()
 
     Public Class ResponseConstants
         Public Const INSERTION_STATUS As String = ": final mark was not saved"
