@@ -1,8 +1,8 @@
 // Stand-in for SAP Crystal Reports for Visual Studio (CrystalDecisions.CrystalReports.Engine.ReportDocument and
 // CrystalDecisions.Windows.Forms.CrystalReportViewer). That runtime is commercial, isn't served on NuGet and needs
 // a native Windows engine, so it can't be had here, and .rpt files can't be rendered. This file holds only what
-// DVS calls (FrmSummaryReport): the report document keeps the path it was loaded from, its data source and its
-// parameter values, and the viewer shows them plainly: the parameter values above the data source's rows.
+// DVS calls (FrmSummaryReport): the report document keeps its data source and its parameter values, and the viewer
+// shows them plainly: the parameter values above the data source's rows.
 using System.Collections.Specialized;
 using System.Data;
 using System.Windows.Forms;
@@ -11,7 +11,6 @@ namespace CrystalDecisions.CrystalReports.Engine
 {
     public class ReportDocument
     {
-        internal string FileName;
         internal DataTable DataSource;
         internal readonly OrderedDictionary ParameterValues =
             new OrderedDictionary(System.StringComparer.OrdinalIgnoreCase);
@@ -19,7 +18,6 @@ namespace CrystalDecisions.CrystalReports.Engine
         /// <summary>Takes the report file; a newly loaded report has no data and no parameter values yet.</summary>
         public void Load(string filename)
         {
-            FileName = filename;
             DataSource = null;
             ParameterValues.Clear();
         }

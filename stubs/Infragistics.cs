@@ -222,15 +222,8 @@ namespace Infragistics.Win.UltraWinGrid
 
     public class UltraGridBand
     {
-        internal readonly string Key;
-        internal readonly int ParentIndex;
-
         /// <param name="parentIndex">the index of the parent band, -1 for the first band</param>
-        public UltraGridBand(string key, int parentIndex)
-        {
-            Key = key;
-            ParentIndex = parentIndex;
-        }
+        public UltraGridBand(string key, int parentIndex) { }
 
         public ColumnsCollection Columns { get; } = new ColumnsCollection();
         public ExcludeFromColumnChooser ExcludeFromColumnChooser { get; set; }
@@ -258,19 +251,16 @@ namespace Infragistics.Win.UltraWinGrid
 
     public class UltraGridColumn
     {
-        internal readonly string Key;
-        internal SortIndicator SortIndicator;
         private DataGridViewColumn view;
         private bool hidden;
         private int width;
 
-        public UltraGridColumn(string key) { Key = key; }
+        public UltraGridColumn(string key) { }
 
         /// <param name="valueList">a value list for the cells' drop-down; DVS gives none</param>
         public UltraGridColumn(string key, int index, object valueList, int sortIndex, SortIndicator sortIndicator,
             bool hidden) : this(key)
         {
-            SortIndicator = sortIndicator;
             this.hidden = hidden;
         }
 

@@ -85,7 +85,7 @@ Namespace Global.EncDecFIles
         End Function
 
         Private Shared Sub DeriveKeys(ByVal key As String, ByVal salt As Byte(), ByRef aesKey As Byte(), ByRef macKey As Byte())
-            Using kdf As New Rfc2898DeriveBytes(Encoding.UTF8.GetBytes(If(key, String.Empty)), salt, Rounds)
+            Using kdf As New Rfc2898DeriveBytes(Encoding.UTF8.GetBytes(key), salt, Rounds)
                 aesKey = kdf.GetBytes(32)
                 macKey = kdf.GetBytes(32)
             End Using

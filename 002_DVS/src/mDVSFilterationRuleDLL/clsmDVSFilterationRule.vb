@@ -4,8 +4,8 @@ Namespace Global.mDVSFilterationRuleDLL
     '*****************************************************************************************************/
     'clsmDVSFilterationRule.vb
     'Rule engine for non-SME scripts: applies the question paper's choice rules to the marks entered.
-    'The template table (QuestionNumber, Narrative, Max_Mark, as the screens select it; by position 0 and 2
-    'when named otherwise) gives the question tree: a question's parent is the longest other question
+    'The template table (question number, narrative, maximum mark, in that order, as the screens select it)
+    'gives the question tree: a question's parent is the longest other question
     'number that begins it (01 -> 01a -> 01a1). Where the children's maximum marks add up to more than the
     'parent's, the examinee chose: the best-marked children count as long as their maximum marks fit in the
     'parent's (best N of M). The rule table holds one row per mark entered, written by the screens with
@@ -31,12 +31,10 @@ Namespace Global.mDVSFilterationRuleDLL
                 If Not awarded.ContainsKey(question) Then awarded.Add(question, CDbl(rule(StringTable.ReadTextAt6808Len28())))
             Next
 
-            Dim numberColumn As Integer = If(_template.Columns.Contains("QuestionNumber"), _template.Columns.IndexOf("QuestionNumber"), 0)
-            Dim maxColumn As Integer = If(_template.Columns.Contains("Max_Mark"), _template.Columns.IndexOf("Max_Mark"), 2)
             Dim maxMark As New Dictionary(Of String, Double)
             For Each question As DataRow In _template.Rows
-                Dim number As String = question(numberColumn).ToString().Trim()
-                If Not maxMark.ContainsKey(number) Then maxMark.Add(number, If(IsDBNull(question(maxColumn)), 0.0, CDbl(question(maxColumn))))
+                Dim number As String = question(0).ToString().Trim()
+                If Not maxMark.ContainsKey(number) Then maxMark.Add(number, If(IsDBNull(question(2)), 0.0, CDbl(question(2))))
             Next
 
             Dim children As New Dictionary(Of String, List(Of String))
