@@ -493,10 +493,10 @@ Partial Public Class FrmValuationScreenThread
         _pageList = New ArrayList
         LoadedPages = New ArrayList
         ' The signature-mask tables, written to one XML file once every page is read. Only B has
-        ' the image column.
+        ' the image column. SignatureMask.LoadXMLGraphics finds them by these table names.
         _exportDataSet = New DataSet
-        _exportTableA = New DataTable
-        _exportTableB = New DataTable
+        _exportTableA = New DataTable("GraphicsDetails")
+        _exportTableB = New DataTable("ImageDetails")
         For Each columnName As String In New String() {App.Resources.StringTable.ReadTextAt6284Len10(), App.Resources.StringTable.ReadTextAt29056Len24(), App.Resources.StringTable.ReadTextAt28428Len26(), App.Resources.StringTable.ReadTextAt3350Len12(), App.Resources.StringTable.ReadTextAt3088Len12()}
             _exportTableB.Columns.Add(columnName)
             If columnName <> App.Resources.StringTable.ReadTextAt28428Len26() Then _exportTableA.Columns.Add(columnName)
