@@ -33,6 +33,8 @@ Public Class frmAppsettings
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         dgvSettings.EndEdit()
+        ' The edited row stays pending in the table until its binding commits it.
+        If dtSettings IsNot Nothing Then BindingContext(dtSettings).EndCurrentEdit()
         If dtSettings Is Nothing OrElse dtSettings.GetChanges(DataRowState.Modified) Is Nothing Then
             MessageBox.Show("No setting has been changed", "DVS", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub

@@ -23,10 +23,11 @@ Namespace Global.DVSComponents
         ''' so the counters still meet at the end.
         ''' </summary>
         Public Sub btnDownload_Click(ByVal authorId As String, ByVal bitonal As Integer)
+            ' Unequal until the query has returned, so frmBatchImageDownload's timer keeps waiting.
+            ImagesDownloaded = -1
+            totalImageTobeDownloaded = 0
             Dim database As New Valuation()
             Dim images As New DataTable()
-            ImagesDownloaded = 0
-            totalImageTobeDownloaded = 0
             Try
                 database.OpenWriterConnection()
                 Using command As New SqlCommand(), adapter As New SqlDataAdapter(command)
@@ -39,12 +40,14 @@ Namespace Global.DVSComponents
                 End Using
             Catch ex As Exception
                 _logger.Error(authorId & ": clsBatchImageDownloading.btnDownload_Click: " & ex.Message)
+                ImagesDownloaded = 0
                 Exit Sub
             Finally
                 If database.sqlcon.State = ConnectionState.Open Then database.CloseConnection()
             End Try
 
             totalImageTobeDownloaded = images.Rows.Count
+            ImagesDownloaded = 0
             Dim valuationFolder As String = CStr(New clsOfflineEvaluation().getfolderpathforvaluation())
             For Each page As DataRow In images.Rows
                 Try
