@@ -427,8 +427,9 @@ Partial Public Class FrmValuationNavigation
         PendingFilters = New ArrayList()
         Siblings = New ArrayList()
         SelectedNodes = New ArrayList()
-        AnnotationEngine = New Annotation.Annotation_V_7(ItemList, Color.Red)
-        MaskingEngine = New Annotation.Annotation_V_7(ItemList, Color.Gray)
+        ' The tick, cross and mask stamps are drawn from the image files beside DVS.exe.
+        AnnotationEngine = New Annotation.Annotation_V_7(ItemList, Color.Red, AppDomain.CurrentDomain.BaseDirectory & "Tick.png", AppDomain.CurrentDomain.BaseDirectory & "Cross.png")
+        MaskingEngine = New Annotation.Annotation_V_7(ItemList, Color.Gray, AppDomain.CurrentDomain.BaseDirectory & "Masked.png")
 
         MarksTable = New DataTable()
         QuestionsTable = New DataTable()
@@ -505,10 +506,17 @@ Partial Public Class FrmValuationNavigation
         AddHandler btnGoTo.Click, AddressOf OnGoToPageClick
         AddHandler txtGoTo.KeyPress, AddressOf btnGoTo_KeyPress
         AddHandler txtGoTo.KeyDown, AddressOf GoToKeyDown
-        ' Nothing else starts the screen: on load, the paper and its pages first, then the marks.
+        ' Nothing else starts the screen: on load, as the other marking screens start theirs, the
+        ' idle filter and the page count, the paper and its pages, the marks, then the clock, the
+        ' S3 download where pages come from there, and the page fetch.
         AddHandler Load, Sub(sender As Object, e As EventArgs)
+                             Application.AddMessageFilter(Me)
+                             gettotalpagecount()
                              InitializeValuation()
                              LoadMarkDetails()
+                             TValuationtime.Enabled = True
+                             If Valuation.strAWSDownload.ToUpper() = App.Resources.StringTable.ReadTextAt1378Len2() Then bgProgress.RunWorkerAsync()
+                             TFetchingASPages.Enabled = True
                          End Sub
     End Sub
 

@@ -246,6 +246,14 @@ Partial Public Class FrmValuationScreenThread
         ScreenHelper.ShowStatusAndOpenSummary(Me)
     End Sub
 
+    ''' <summary>
+    ''' Called late-bound by frmEvaluatorRemarkEntry once a reviewer's remark is saved; the
+    ''' submission then goes on as it does without a remark.
+    ''' </summary>
+    Public Sub sp_RefreshApproverScreen()
+        StatusIndication()
+    End Sub
+
 #End Region
 
 #Region "Method"

@@ -473,8 +473,8 @@ Partial Public Class FrmValuationScreenThread
         ' The page picture boxes are added to this list as they load, so both annotation layers
         ' see every page.
         _pendingItems = New ArrayList
-        AnnotationView = New Annotation.Annotation_V_7(_pendingItems, Color.Red)
-        SignatureMask = New Annotation.Annotation_V_7(_pendingItems, Color.Red)
+        AnnotationView = New Annotation.Annotation_V_7(_pendingItems, Color.Red, AppDomain.CurrentDomain.BaseDirectory & "Tick.png", AppDomain.CurrentDomain.BaseDirectory & "Cross.png")
+        SignatureMask = New Annotation.Annotation_V_7(_pendingItems, Color.Red, AppDomain.CurrentDomain.BaseDirectory & "Masked.png")
         ' ApplyAnnotationCursor points this object's handle at the cursor file it loads.
         _annotationCursor = New Cursor(Cursors.Arrow.Handle)
         ProgressForm = New frmProgress
@@ -522,12 +522,19 @@ Partial Public Class FrmValuationScreenThread
         AddHandler PBPage.Paint, AddressOf PBPage_Paint
         AddHandler PBPage.Click, AddressOf FocusPage
         AddHandler Btnaccept.Click, AddressOf ValidateAndSubmit2
+        AddHandler Btnaccept.MouseEnter, AddressOf OnFirstIconEnter
+        AddHandler Btnaccept.MouseLeave, AddressOf OnFirstIconLeave
         AddHandler BtnFinish.Click, AddressOf ValidateAndSubmit
         AddHandler RejectButton.Click, AddressOf HandleConnectionRetry
+        AddHandler RejectButton.MouseEnter, AddressOf OnSecondIconEnter
+        AddHandler RejectButton.MouseLeave, AddressOf OnSecondIconLeave
         AddHandler btnLogOut.Click, AddressOf HandleSubmitClick
         AddHandler btnLogOut.MouseHover, AddressOf SetLogOutToolTip
         AddHandler BtnZoomIn.Click, AddressOf OnValidateClick
-        AddHandler Lbtntotalquestioncount.Click, AddressOf OpenTotalQuestionView
+        AddHandler BtnZoomIn.MouseEnter, AddressOf OnThirdIconEnter
+        AddHandler BtnZoomIn.MouseLeave, AddressOf OnThirdIconLeave
+        AddHandler lblcoursename.Click, AddressOf OpenTotalAnswerKey
+        AddHandler zmQuestion.Click, AddressOf OpenTotalQuestionView
         AddHandler lbZoomIn.LinkClicked, AddressOf OnViewQuestionLinkClicked
         AddHandler TickCross.Click, AddressOf ShowAnnotationDescription
         AddHandler btnTick.Click, AddressOf ApplyTickAnnotation

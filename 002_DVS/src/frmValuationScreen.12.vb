@@ -109,10 +109,14 @@ Partial Public Class FrmValuationScreen
         AnnotationTable = New DataTable()
         AnnotationTable.Columns.Add("QuestionID")
         AnnotationTable.Columns.Add("ClickCount")
+        ' Read by ValidateSubmission's grace check.
+        AnnotationTable.Columns.Add("Grace Mark Type")
+        AnnotationTable.Columns.Add("Narrative")
         _pointerCursor = New Cursor(Cursors.Default.Handle)
-        ' Both work on the page picture boxes that LoadImages puts into _pendingItems.
-        AnnotationControl = New Annotation.Annotation_V_7(_pendingItems, Color.Red)
-        _signatureHandler = New Annotation.Annotation_V_7(_pendingItems, Color.Red)
+        ' Both work on the page picture boxes that LoadImages puts into _pendingItems, and draw
+        ' their tick, cross and mask stamps from the image files beside DVS.exe.
+        AnnotationControl = New Annotation.Annotation_V_7(_pendingItems, Color.Red, AppDomain.CurrentDomain.BaseDirectory & "Tick.png", AppDomain.CurrentDomain.BaseDirectory & "Cross.png")
+        _signatureHandler = New Annotation.Annotation_V_7(_pendingItems, Color.Red, AppDomain.CurrentDomain.BaseDirectory & "Masked.png")
 
         AddHandler Me.Load, AddressOf HandleFormLoad
         AddHandler TBValaution.SelectedIndexChanged, AddressOf OnTabSelectedIndexChanged
@@ -124,15 +128,36 @@ Partial Public Class FrmValuationScreen
         AddHandler BtnFinish.Click, AddressOf ValidateSubmission
         AddHandler btnLogOut.Click, AddressOf OnConfirmClick
         AddHandler BtnZoomIn.Click, AddressOf OnLoadCheckConnection
-        AddHandler Lbtntotalquestioncount.Click, AddressOf OpenAnswerKey
+        AddHandler lblcoursename.Click, AddressOf OpenAnswerKey
         AddHandler PBPage.MouseEnter, AddressOf FocusPage
         ' Hints for the three controls beside lbliconmessage, in their tab order.
         AddHandler Btnaccept.MouseEnter, AddressOf ShowFirstIconMessage
         AddHandler Btnaccept.MouseLeave, AddressOf ClearFirstIconMessage
         AddHandler RejectButton.MouseEnter, AddressOf ShowSecondIconMessage
         AddHandler RejectButton.MouseLeave, AddressOf ClearSecondIconMessage
-        AddHandler pnlAnnotation.MouseEnter, AddressOf ShowThirdIconMessage
-        AddHandler pnlAnnotation.MouseLeave, AddressOf ClearThirdIconMessage
+        AddHandler BtnZoomIn.MouseEnter, AddressOf ShowThirdIconMessage
+        AddHandler BtnZoomIn.MouseLeave, AddressOf ClearThirdIconMessage
+        ' The annotation tools, page buttons and question panel.
+        AddHandler TickCross.Click, AddressOf OnTickCrossClick
+        AddHandler btnTick.Click, AddressOf OnTickClick
+        AddHandler btnCross.Click, AddressOf OnCrossClick
+        AddHandler btnPen.Click, AddressOf OnPenClick
+        AddHandler btnSelect.Click, AddressOf OnPointerClick
+        AddHandler btnDelete.Click, AddressOf OnDeleteClick
+        AddHandler ColorPicker.Click, AddressOf OnColorPickerClick
+        AddHandler cbLinWidth.SelectedIndexChanged, AddressOf OnLineWidthChanged
+        AddHandler btnASLeft.Click, Sub() AlignPages(AnchorStyles.Left)
+        AddHandler btnASCenter.Click, Sub() AlignPages(AnchorStyles.None)
+        AddHandler btnASRight.Click, Sub() AlignPages(AnchorStyles.Right)
+        AddHandler btnFirst.Click, Sub() F("")
+        AddHandler btnPrevious.Click, Sub() F(StringTable.ReadTextAt74Len2())
+        AddHandler btnNext.Click, Sub() F(StringTable.ReadTextAt78Len2())
+        AddHandler btnLast.Click, AddressOf OnLastPageClick
+        AddHandler btnGoTo.Click, AddressOf OnGoToPageClick
+        AddHandler txtGoTo.KeyDown, AddressOf OnGoToKeyDown
+        AddHandler ddlQuestionNo.SelectedIndexChanged, AddressOf OnQuestionNoChanged
+        AddHandler btnQuestionMarkUpdate.Click, AddressOf OnQuestionMarkUpdate
+        AddHandler FrmCancel.Click, Sub() pnlQuestion.Visible = False
     End Sub
 #End Region
 
@@ -153,6 +178,13 @@ Partial Public Class FrmValuationScreen
         Else
             _pageIndex = 0
         End If
+        ShowPage()
+    End Sub
+
+    ''' <summary>
+    ''' Scrolls to the page at _pageIndex and shows its number.
+    ''' </summary>
+    Private Sub ShowPage()
         If _historyList.Count = 0 Then Exit Sub
         Dim pagePosition As Point = CType(_historyList(_pageIndex), Point)
         If _pageIndex < 74 Then
@@ -459,6 +491,135 @@ Partial Public Class FrmValuationScreen
     End Sub
 #End Region
 
-#Region "Fields"
+#Region "Annotation tools and page buttons"
+    ' As FrmValuationScreenThread's handlers for the same controls: each tool shows its
+    ' description, sets the state OnImageHover and the mouse handlers read, and selects the tool
+    ' on AnnotationControl.
+
+    Private Sub OnTickCrossClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        lblAnnotaionDesc.Text = CStr(StringTable.ReadTextAt55446Len112())
+        lblAnnotaionDesc.Visible = True
+        ' The only switch into OnImageMouseDown's left-tick, right-cross mode; every tool leaves it.
+        _isAnnotationMode = True
+        Me.Cursor = Cursors.Arrow
+    End Sub
+
+    Private Sub SelectTool(ByVal description As String, ByVal state As String, ByVal mode As String)
+        lblAnnotaionDesc.Text = description
+        lblAnnotaionDesc.Visible = True
+        _isAnnotationMode = False
+        _annotationState = state
+        _annotationText = mode
+    End Sub
+
+    Private Sub OnTickClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SelectTool(CStr(StringTable.ReadTextAt52774Len62()), StringTable.ReadTextAt14360Len8(), StringTable.ReadTextAt14360Len8())
+        AnnotationControl.btnTick_Click(sender, e)
+    End Sub
+
+    Private Sub OnCrossClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SelectTool(CStr(StringTable.ReadTextAt16944Len64()), StringTable.ReadTextAt16966Len10(), StringTable.ReadTextAt16966Len10())
+        AnnotationControl.btnCross_Click(sender, e)
+    End Sub
+
+    Private Sub OnPenClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SelectTool(CStr(StringTable.ReadTextAt49728Len78()), StringTable.ReadTextAt5626Len6(), StringTable.ReadTextAt5626Len6())
+        AnnotationControl.btnPen_Click(sender, e)
+    End Sub
+
+    Private Sub OnPointerClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SelectTool(CStr(StringTable.ReadTextAt47820Len72()), "", StringTable.ReadTextAt48380Len18())
+        AnnotationControl.btnPointer_Click(sender, e)
+    End Sub
+
+    Private Sub OnDeleteClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _isAnnotationMode = False
+        _annotationState = ""
+        _annotationText = StringTable.ReadTextAt18Len12()
+        AnnotationControl.btnDelete_Click(sender, e)
+    End Sub
+
+    Private Sub OnColorPickerClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _isAnnotationMode = False
+        ColorDialog1.ShowDialog()
+        AnnotationControl.UserColor(ColorDialog1.Color)
+    End Sub
+
+    Private Sub OnLineWidthChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        AnnotationControl.LineWidth(CInt(cbLinWidth.Text))
+    End Sub
+
+    ''' <summary>
+    ''' Aligns every page, its number and its separator in their cells: Left and Right pin them to
+    ''' that side, None centres them.
+    ''' </summary>
+    Private Sub AlignPages(ByVal side As AnchorStyles)
+        For Each pagePanel As TableLayoutPanel In New TableLayoutPanel() {_answerLayoutPanel, _markLayoutPanel, _mainLayoutPanel, _bottomLayoutPanel}
+            If pagePanel Is Nothing Then Continue For
+            For Each pageControl As Control In pagePanel.Controls
+                pageControl.Anchor = side
+            Next
+        Next
+    End Sub
+
+    Private Sub OnLastPageClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _pageIndex = _historyList.Count - 1
+        ShowPage()
+    End Sub
+
+    ''' <summary>
+    ''' Goes to the one-based page number typed in txtGoTo; an empty, zero or too large number is
+    ''' refused with the message the page buttons give.
+    ''' </summary>
+    Private Sub OnGoToPageClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim pageNumber As Integer = If(IsNumeric(txtGoTo.Text), CInt(txtGoTo.Text), 0)
+        If txtGoTo.Text = "" Then
+            MessageBox.Show(CStr(StringTable.ReadTextAt8642Len50()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        ElseIf pageNumber < 1 Then
+            MessageBox.Show(CStr(StringTable.ReadTextAt37140Len62()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OK, MessageBoxIcon.Information)
+        ElseIf pageNumber > _historyList.Count Then
+            MessageBox.Show(CStr(StringTable.ReadTextAt42018Len46()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Else
+            _pageIndex = pageNumber - 1
+            ShowPage()
+        End If
+    End Sub
+
+    Private Sub OnGoToKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+        If e.KeyCode = Keys.Enter Then btnGoTo.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' The mark box in the marks grid (displaytime) of the question chosen in the question panel;
+    ''' Nothing while the list's placeholder is chosen.
+    ''' </summary>
+    Private Function SelectedMarkBox() As TextBox
+        If ddlQuestionNo.SelectedIndex < 1 Then Return Nothing
+        Dim question As String = CType(ddlQuestionNo.SelectedItem, DataRowView)(StringTable.ReadTextAt41686Len6()).ToString()
+        Return PBmarkdetails.Controls(1).Controls.OfType(Of TextBox)().FirstOrDefault(Function(box) CStr(box.Tag) = question)
+    End Function
+
+    Private Sub OnQuestionNoChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim markBox As TextBox = SelectedMarkBox()
+        txtmarks.Enabled = markBox IsNot Nothing
+        txtmarks.Text = If(markBox Is Nothing, "", markBox.Text)
+        ' The box keeps the question's maximum mark in Name.
+        lblQuestionMarks.Text = If(markBox Is Nothing, "", StringTable.ReadTextAt47328Len4() & markBox.Name)
+    End Sub
+
+    ''' <summary>
+    ''' Puts the mark into the question's box of the marks grid, which checks and collects it as
+    ''' leaving the box does, and closes the panel; an empty mark keeps the panel open.
+    ''' </summary>
+    Private Sub OnQuestionMarkUpdate(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If txtmarks.Text = "" Then
+            MessageBox.Show(CStr(StringTable.ReadTextAt21796Len44()) & ddlQuestionNo.Text.Trim() & CStr(StringTable.ReadTextAt9540Len20()), CStr(StringTable.ReadTextAt25814Len18()))
+            Exit Sub
+        End If
+        Dim markBox As TextBox = SelectedMarkBox()
+        markBox.Text = txtmarks.Text
+        ValuationHelper.ProcessMarkEntry(Me, markBox, e)
+        pnlQuestion.Visible = False
+    End Sub
 #End Region
 End Class
