@@ -428,8 +428,8 @@ Partial Public Class FrmValuationNavigation
         Siblings = New ArrayList()
         SelectedNodes = New ArrayList()
         ' The tick, cross and mask stamps are drawn from the image files beside DVS.exe.
-        AnnotationEngine = New Annotation.Annotation_V_7(ItemList, Color.Red, AppDomain.CurrentDomain.BaseDirectory & "Tick.png", AppDomain.CurrentDomain.BaseDirectory & "Cross.png")
-        MaskingEngine = New Annotation.Annotation_V_7(ItemList, Color.Gray, AppDomain.CurrentDomain.BaseDirectory & "Masked.png")
+        AnnotationEngine = New Annotation.Annotation_V_7(ItemList, Color.Red, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tick.png"), Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Cross.png"))
+        MaskingEngine = New Annotation.Annotation_V_7(ItemList, Color.Gray, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Masked.png"))
 
         MarksTable = New DataTable()
         QuestionsTable = New DataTable()

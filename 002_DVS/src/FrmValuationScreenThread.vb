@@ -473,8 +473,8 @@ Partial Public Class FrmValuationScreenThread
         ' The page picture boxes are added to this list as they load, so both annotation layers
         ' see every page.
         _pendingItems = New ArrayList
-        AnnotationView = New Annotation.Annotation_V_7(_pendingItems, Color.Red, AppDomain.CurrentDomain.BaseDirectory & "Tick.png", AppDomain.CurrentDomain.BaseDirectory & "Cross.png")
-        SignatureMask = New Annotation.Annotation_V_7(_pendingItems, Color.Red, AppDomain.CurrentDomain.BaseDirectory & "Masked.png")
+        AnnotationView = New Annotation.Annotation_V_7(_pendingItems, Color.Red, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tick.png"), Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Cross.png"))
+        SignatureMask = New Annotation.Annotation_V_7(_pendingItems, Color.Red, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Masked.png"))
         ' ApplyAnnotationCursor points this object's handle at the cursor file it loads.
         _annotationCursor = New Cursor(Cursors.Arrow.Handle)
         ProgressForm = New frmProgress

@@ -115,8 +115,8 @@ Partial Public Class FrmValuationScreen
         _pointerCursor = New Cursor(Cursors.Default.Handle)
         ' Both work on the page picture boxes that LoadImages puts into _pendingItems, and draw
         ' their tick, cross and mask stamps from the image files beside DVS.exe.
-        AnnotationControl = New Annotation.Annotation_V_7(_pendingItems, Color.Red, AppDomain.CurrentDomain.BaseDirectory & "Tick.png", AppDomain.CurrentDomain.BaseDirectory & "Cross.png")
-        _signatureHandler = New Annotation.Annotation_V_7(_pendingItems, Color.Red, AppDomain.CurrentDomain.BaseDirectory & "Masked.png")
+        AnnotationControl = New Annotation.Annotation_V_7(_pendingItems, Color.Red, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tick.png"), Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Cross.png"))
+        _signatureHandler = New Annotation.Annotation_V_7(_pendingItems, Color.Red, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Masked.png"))
 
         AddHandler Me.Load, AddressOf HandleFormLoad
         AddHandler TBValaution.SelectedIndexChanged, AddressOf OnTabSelectedIndexChanged

@@ -1,0 +1,47 @@
+'*****************************************************************************************************/
+'MarkingScreenTests.vb
+'Marking a page on FrmValuationScreen as FrmValuation opens it: with the tick-or-cross tool chosen, a
+'left click stamps a tick and a right click a cross, drawn from the image files beside DVS.exe
+'*****************************************************************************************************/
+<Collection("DVS forms")>
+Public Class MarkingScreenTests
+
+    Private Shared Sub Click(ByVal page As PictureBox, ByVal button As MouseButtons, ByVal x As Integer, ByVal y As Integer)
+        Dim press As New MouseEventArgs(button, 1, x, y, 0)
+        For Each raise As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(raise, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(page, {press})
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub TickCross_LeftClickStampsATick_RightClickACross()
+        Dim screenType As Type = GetType(DVS.FrmValuationScreen)
+        Using screen As New DVS.FrmValuationScreen("AS1", "C1", "Physics", "", "KEY", 0)
+            'The page handlers look the page up in this table by a hidden filter: here a column of that name
+            CType(Member(screenType, screen, "_annotationTable"), DataTable).Columns.Add(App.Resources.StringTable.ReadTextAt88864Len28() & "0" & App.Resources.StringTable.ReadTextAt784Len2(), GetType(Boolean))
+            Dim pages As New DataTable()
+            pages.Columns.Add(App.Resources.StringTable.ReadTextAt72380Len18(), GetType(Byte()))
+            Using white As New Bitmap(400, 300), stream As New MemoryStream()
+                Graphics.FromImage(white).Clear(Color.White)
+                white.Save(stream, Imaging.ImageFormat.Png)
+                pages.Rows.Add(stream.ToArray())
+            End Using
+            SetMember(screenType, screen, "_fileTable", pages)
+            Member(screenType, screen, "LoadImages")
+            Dim page As PictureBox = CType(CType(Member(screenType, screen, "_pendingItems"), ArrayList)(0), PictureBox)
+
+            'Not shown, so PerformClick would do nothing
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(screen.TickCross, {EventArgs.Empty})
+            Click(page, MouseButtons.Left, 100, 100)
+            Click(page, MouseButtons.Right, 250, 150)
+
+            Using stampImage As New Bitmap(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tick.png")), shown As New Bitmap(page.Width, page.Height)
+                Dim stamp As Color = stampImage.GetPixel(0, 0)
+                page.DrawToBitmap(shown, New Rectangle(0, 0, page.Width, page.Height))
+                Assert.Equal(stamp.ToArgb(), shown.GetPixel(125, 125).ToArgb())
+                Assert.Equal(stamp.ToArgb(), shown.GetPixel(275, 175).ToArgb())
+                Assert.Equal(Color.White.ToArgb(), shown.GetPixel(200, 250).ToArgb())
+            End Using
+        End Using
+    End Sub
+End Class
