@@ -507,14 +507,14 @@ Partial Public Class FrmValuationNavigation
         AddHandler txtGoTo.KeyPress, AddressOf btnGoTo_KeyPress
         AddHandler txtGoTo.KeyDown, AddressOf GoToKeyDown
         ' Nothing else starts the screen: on load, as the other marking screens start theirs, the
-        ' idle filter and the page count, the paper and its pages, the marks, then the clock, the
+        ' idle filter, the page count and the clock, the paper and its pages, the marks, then the
         ' S3 download where pages come from there, and the page fetch.
         AddHandler Load, Sub(sender As Object, e As EventArgs)
                              Application.AddMessageFilter(Me)
                              gettotalpagecount()
+                             TValuationtime.Enabled = True
                              InitializeValuation()
                              LoadMarkDetails()
-                             TValuationtime.Enabled = True
                              If Valuation.strAWSDownload.ToUpper() = App.Resources.StringTable.ReadTextAt1378Len2() Then bgProgress.RunWorkerAsync()
                              TFetchingASPages.Enabled = True
                          End Sub

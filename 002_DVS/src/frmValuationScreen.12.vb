@@ -489,9 +489,7 @@ Partial Public Class FrmValuationScreen
         lblObtainedmark.Text = totalMark.ToString()
         lbtnevaluatedcount.Text = AnswerTable.Rows.Count.ToString()
     End Sub
-#End Region
 
-#Region "Annotation tools and page buttons"
     ' As FrmValuationScreenThread's handlers for the same controls: each tool shows its
     ' description, sets the state OnImageHover and the mouse handlers read, and selects the tool
     ' on AnnotationControl.
@@ -621,5 +619,8 @@ Partial Public Class FrmValuationScreen
         ValuationHelper.ProcessMarkEntry(Me, markBox, e)
         pnlQuestion.Visible = False
     End Sub
+#End Region
+
+#Region "Fields"
 #End Region
 End Class
