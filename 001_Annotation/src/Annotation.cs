@@ -222,7 +222,7 @@ namespace Annotation
                         }
                         if (checkFlag)
                         {
-                            // The entry is swapped for pointArray instead of being removed, which
+                            // The entry is swapped for an empty list instead of being removed, which
                             // keeps the index pairing with FinalList. Draw skips lists with fewer
                             // than two points.
                             DeleteSelection(i);
@@ -256,7 +256,7 @@ namespace Annotation
             // RemoveAt followed by Insert at the same index keeps the count unchanged. This
             // preserves the one-to-one index match with FinalList.
             graphicsList.RemoveAt(index);
-            graphicsList.Insert(index, pointArray);
+            graphicsList.Insert(index, new ArrayList());
             flag = true;
             return flag;
         }
@@ -487,13 +487,15 @@ namespace Annotation
         {
             int count = graphicsList.Count;
             // FinalList and graphicsList are always inserted at the same index, so FinalList[i] is
-            // the picture box that owns graphicsList[i]. Every mouse up appends a pair, whatever
-            // the tool, so both lists only grow.
-            FinalList.Insert(count, sender);
-            // This stores the same list object that pointArray refers to. The next mouse down
-            // gives pointArray a fresh list, so this entry keeps its points. A mouse up with no
-            // prior mouse down adds a null entry here.
-            graphicsList.Insert(count, pointArray);
+            // the picture box that owns graphicsList[i]. Every left mouse up that ends a recorded
+            // press appends a pair, whatever the tool, so both lists only grow.
+            if (e.Button == MouseButtons.Left && pointArray != null)
+            {
+                FinalList.Insert(count, sender);
+                // This stores the same list object that pointArray refers to. The next mouse down
+                // gives pointArray a fresh list, so this entry keeps its points.
+                graphicsList.Insert(count, pointArray);
+            }
 
             if (m_SelectedToolButton == "Pointer")
             {
@@ -547,6 +549,16 @@ namespace Annotation
 
                 // Create a Region object from the path.
                 AreaRegion = new System.Drawing.Region(AreaPath);
+                // Widening turns the stroke into its drawn outline, which is added to the region,
+                // so a straight stroke, which encloses no area, can be hit as well.
+                if (AreaPath.PointCount > 0)
+                {
+                    using (Pen widenPen = new Pen(Color.Black, myPenWidth))
+                    {
+                        AreaPath.Widen(widenPen);
+                    }
+                    AreaRegion.Union(AreaPath);
+                }
             
         }
        
