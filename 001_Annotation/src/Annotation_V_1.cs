@@ -57,7 +57,7 @@ namespace Annotation
 
         /// <summary>
         /// Deletes only strokes that belong to the picture box last used for a Pointer selection
-        /// and whose enclosed area meets the selection rectangle. A zero-width rectangle means no
+        /// and whose line or enclosed area meets the selection rectangle. A zero-width rectangle means no
         /// selection was made.
         /// </summary>
         public void btnDelete_Click(object sender, EventArgs e)
@@ -85,7 +85,7 @@ namespace Annotation
                 {
                     CreateObjects((ArrayList)graphicsList[i]);
                     // AreaRegion is the closed figure built by CreateObjects, so a hit means the
-                    // rectangle meets the area enclosed by the stroke, not just its line.
+                    // rectangle meets the area enclosed by the stroke, or its line.
                     flag = AreaRegion.IsVisible(NetRectangle);
                     HasSelection = false;
                     if (flag)
@@ -132,9 +132,9 @@ namespace Annotation
         {
             bool _isValid = false;
             graphicsList.RemoveAt(index);
-            // The replacement is the current pointArray. Draw skips any list with one point or
+            // The replacement is an empty list. Draw skips any list with one point or
             // fewer.
-            graphicsList.Insert(index, pointArray);
+            graphicsList.Insert(index, new ArrayList());
             startPoint.X = 0;
             startPoint.Y = 0;
             lastPoint.X = 0;
@@ -163,6 +163,8 @@ namespace Annotation
         private ArrayList FinalList = new ArrayList();
 
         private int loopCount = 0;
+
+        private ArrayList loadedBoxes = new ArrayList();
 
         private ArrayList objRectangle = new ArrayList();
 
@@ -205,12 +207,15 @@ namespace Annotation
         public void pictureBox_MouseUp(object sender, MouseEventArgs e)
         {
             // Appends the sender and the finished stroke at the same index. This keeps
-            // FinalList[i] as the owner of graphicsList[i]. It runs on every mouse-up, including
-            // in Pointer mode.
+            // FinalList[i] as the owner of graphicsList[i]. It runs on every left mouse-up, including
+            // in Pointer mode, but only for the left button that started the stroke.
             int Index = graphicsList.Count;
-            FinalList.Insert(Index, sender);
+            if (e.Button == MouseButtons.Left && pointArray != null)
+            {
+                FinalList.Insert(Index, sender);
 
-            graphicsList.Insert(Index, pointArray);
+                graphicsList.Insert(Index, pointArray);
+            }
 
             if (m_SelectedToolButton == "Pointer")
             {
@@ -288,8 +293,8 @@ namespace Annotation
                 // picture box.
                 DrawGraphics(e.Graphics, ar, Color.Red);
                 // Reloading runs inside Paint while the "GenerateAnnotations" mode is set.
-                // loopCount is never changed here, so this runs on every paint in that mode.
-                if ((m_SelectedToolButton == "GenerateAnnotations") && (loopCount == 0))
+                // Each picture box loads its saved strokes only once per View click.
+                if ((m_SelectedToolButton == "GenerateAnnotations") && (loopCount == 0) && !loadedBoxes.Contains(sender))
                 {
                     for (int i = 0; i < PictureboxID.Count; i++)
                     {
@@ -300,6 +305,7 @@ namespace Annotation
                         // only the sender's strokes.
                         LoadAnnotations(pictureBox.Name, pictureBox.CreateGraphics(), Color.Black, sender);
                     }
+                    loadedBoxes.Add(sender);
                 }
 
                 if (graphicsList.Count > 0)
@@ -480,6 +486,16 @@ namespace Annotation
 
             AreaPath.CloseFigure();
             AreaRegion = new Region(AreaPath);
+            // The widened outline is added, so a straight stroke, which encloses no area, can be
+            // hit as well.
+            if (AreaPath.PointCount > 0)
+            {
+                using (Pen widenPen = new Pen(Color.Black, 2.0f))
+                {
+                    AreaPath.Widen(widenPen);
+                }
+                AreaRegion.Union(AreaPath);
+            }
         }
 
         #endregion Create GraphicsPath Object
@@ -593,8 +609,12 @@ namespace Annotation
             }
             // The table schema must exist before ReadXml so the saved columns map onto it.
             CreateXMLTable();
-            dtGraphicsDetails.ReadXml(AppDomain.CurrentDomain.BaseDirectory + @"\GraphicsPoints.XML");
+            if (File.Exists(AppDomain.CurrentDomain.BaseDirectory + @"\GraphicsPoints.XML"))
+            {
+                dtGraphicsDetails.ReadXml(AppDomain.CurrentDomain.BaseDirectory + @"\GraphicsPoints.XML");
+            }
             dtGraphicPointsDetails = dtGraphicsDetails;
+            loadedBoxes.Clear();
         }
 
         #endregion Read Xml
