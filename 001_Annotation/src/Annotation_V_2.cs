@@ -56,6 +56,7 @@ namespace Annotation
 
         private ArrayList ar;
         private int loopCount = 0;
+        private ArrayList loadedBoxes = new ArrayList();
         private Rectangle NetRectangle;
 
         private ArrayList graphicsList = new ArrayList();                   // This variable is to maintain drawed objects
@@ -193,9 +194,10 @@ namespace Annotation
             {
                 // This mode makes pictureBox_Paint load the annotations for each box it paints.
                 m_SelectedToolButton = "GenerateAnnotations";
+                loadedBoxes.Clear();
 
                 // Strokes already in memory are dropped before the load. If the read fails, the
-                // exception is swallowed and the list stays empty.
+                // user is shown the error and the list stays empty.
                 graphicsList.Clear();
 
                 CreateXMLTable();
@@ -225,8 +227,9 @@ namespace Annotation
             }
 
 
-            catch (Exception )
+            catch (Exception ex)
             {
+                MessageBox.Show("Unable to load annotations: " + ex.Message);
                 
             }
 
@@ -248,10 +251,10 @@ namespace Annotation
                 int graphicsListCount = graphicsList.Count;
 
                 // The entry is replaced rather than removed, so graphicsList keeps its length and
-                // stays index-aligned with FinalList. The stroke vanishes only if the current
-                // pointArray has at most one point, since Draw skips such lists.
+                // stays index-aligned with FinalList. An empty list takes its place, and Draw
+                // skips such lists.
                 graphicsList.RemoveAt(index);
-                graphicsList.Insert(index, pointArray);
+                graphicsList.Insert(index, new ArrayList());
 
                 startPoint.X = 0;
                 startPoint.Y = 0;
@@ -478,7 +481,14 @@ namespace Annotation
                         }
                     }
 
-                    dtGraphicsDetails.WriteXml(FilePath);
+                    try
+                    {
+                        dtGraphicsDetails.WriteXml(FilePath);
+                    }
+                    catch (Exception ex)
+                    {
+                        MessageBox.Show("Unable to save annotations: " + ex.Message);
+                    }
                  
                     
                 }
@@ -746,6 +756,16 @@ namespace Annotation
                 // the area enclosed by the stroke, which is what IsVisible tests against.
                 AreaPath.CloseFigure();
                 AreaRegion = new Region(AreaPath);
+                // The widened outline is added, so a straight stroke, which encloses no area, can
+                // be hit as well.
+                if (AreaPath.PointCount > 0)
+                {
+                    using (Pen widenPen = new Pen(Color.Black, 2))
+                    {
+                        AreaPath.Widen(widenPen);
+                    }
+                    AreaRegion.Union(AreaPath);
+                }
 
             }
             catch (Exception)
@@ -769,6 +789,9 @@ namespace Annotation
             SelectAt(sender);
             CurrentLocationX = e.X;
             CurrentLocationY = e.Y;
+            // lastPoint goes back to the click, so the first move starts there.
+            lastPoint.X = e.X;
+            lastPoint.Y = e.Y;
                     }
 
         /// <summary>
@@ -822,13 +845,16 @@ namespace Annotation
         {
             try
             {
-                int storeIndex = graphicsList.Count;
-                // FinalList and graphicsList grow together at the same index. This keeps the owner
-                // box and its point list paired for drawing, hit testing, moving and saving.
-                FinalList.Insert(storeIndex, sender);
-                // The list stored here is the same pointArray that addPoint fills during the drag.
-                // It is not a copy, and a new list is made only on the next mouse down.
-                graphicsList.Insert(storeIndex, pointArray);
+                if (m_SelectedToolButton == "Line" && e.Button == MouseButtons.Left)
+                {
+                    int storeIndex = graphicsList.Count;
+                    // FinalList and graphicsList grow together at the same index. This keeps the owner
+                    // box and its point list paired for drawing, hit testing, moving and saving.
+                    FinalList.Insert(storeIndex, sender);
+                    // The list stored here is the same pointArray that addPoint fills during the drag.
+                    // It is not a copy, and a new list is made only on the next mouse down.
+                    graphicsList.Insert(storeIndex, pointArray);
+                }
                 PictureBox pb = null;
                 if (m_SelectedToolButton == "Pointer")
                 {
@@ -953,8 +979,8 @@ namespace Annotation
                 // Draw current graphics to picturebox
                 DrawGraphics(e.Graphics, ar, Color.Red);
 
-                //After loading annotations, create them for the painted picturebox
-                if (m_SelectedToolButton == "GenerateAnnotations" && loopCount == 0)
+                //After loading annotations, create them for the painted picturebox, once per load
+                if (m_SelectedToolButton == "GenerateAnnotations" && loopCount == 0 && !loadedBoxes.Contains(sender))
                 {
                     for (int i = 0; i < PictureboxID.Count; i++)
                     {
@@ -963,6 +989,7 @@ namespace Annotation
                         // only when pb.Name matches that box.
                         LoadAnnotations(pb.Name, pb.CreateGraphics(), Color.Black, sender);
                     }
+                    loadedBoxes.Add(sender);
                 }
 
 
