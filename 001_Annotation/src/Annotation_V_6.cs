@@ -337,6 +337,7 @@ namespace Annotation
 
                 FinalList.Clear();
                 graphicsList.Clear();
+                PictureboxGenerated.Clear();
                 CreateXMLTable();
                 DataSet ds = new DataSet();
                 XmlReaderSettings settings = new XmlReaderSettings();
@@ -416,8 +417,8 @@ namespace Annotation
                 graphicsList.RemoveAt(index);
                 // The entry is replaced in place rather than removed, so graphicsList stays
                 // index-aligned with FinalList, whose entry at the same index names the picture
-                // box of the stroke.
-                graphicsList.Insert(index, pointArray);
+                // box of the stroke. An empty list takes its place.
+                graphicsList.Insert(index, new ArrayList());
 
                 startPoint.X = 0;
                 startPoint.Y = 0;
@@ -882,6 +883,10 @@ namespace Annotation
                             Color myColor = Color.FromArgb(rgb);
                             p = new Pen(myColor, 2.0f); //Code to set pen width
                         }
+                        else if (p == null)
+                        {
+                            p = new Pen(clr, 2.0f); //Code to set pen width
+                        }
                     }
                     else
                     {
@@ -931,6 +936,16 @@ namespace Annotation
                 // a filled area and a click anywhere inside it counts as a hit.
                 AreaPath.CloseFigure();
                 AreaRegion = new Region(AreaPath);
+                // The widened outline is added, so a straight stroke, which encloses no area, can
+                // be hit as well.
+                if (AreaPath.PointCount > 0)
+                {
+                    using (Pen widenPen = new Pen(Color.Black, 2.0f))
+                    {
+                        AreaPath.Widen(widenPen);
+                    }
+                    AreaRegion.Union(AreaPath);
+                }
             }
             catch (Exception ex)
             {
@@ -972,10 +987,18 @@ namespace Annotation
                         _imgHeight = 75;
                     }
 
-                    Image _img = Image.FromFile(imgPath);
-                    _originalImage = (Bitmap)_img;
-                    Bitmap resized = new Bitmap(_originalImage, new Size(_imgWidth, _imgHeight));
-                    _image = (Bitmap)resized.Clone();
+                    using (Image _img = Image.FromFile(imgPath))
+                    {
+                        _originalImage = (Bitmap)_img;
+                        using (Bitmap resized = new Bitmap(_originalImage, new Size(_imgWidth, _imgHeight)))
+                        {
+                            if (_image != null)
+                            {
+                                _image.Dispose();
+                            }
+                            _image = (Bitmap)resized.Clone();
+                        }
+                    }
 
                     int imgX = 0;
                     int ImgY = 0;
@@ -1056,6 +1079,9 @@ namespace Annotation
                 lastPoint.X = CurrentLocationX + 35;
                 lastPoint.Y = CurrentLocationY + 35;
                 NetRectangle = DrawRectangle.GetNormalizedRectangle(startPoint, lastPoint);
+                // lastPoint goes back to the click, so the first move starts there.
+                lastPoint.X = CurrentLocationX;
+                lastPoint.Y = CurrentLocationY;
 
                 PictureBox s = (PictureBox)sender;
 
@@ -1232,9 +1258,12 @@ namespace Annotation
                 // falls back to Line, so each stamp button places one stamp.
                 if (m_SelectedToolButton != "Text")
                 {
-                    FinalList.Insert(count, sender);
-                    graphicsList.Insert(count, pointArray);
-
+                    // A release with no stroke begun, such as a right click, stores nothing.
+                    if (e.Button == MouseButtons.Left && pointArray != null)
+                    {
+                        FinalList.Insert(count, sender);
+                        graphicsList.Insert(count, pointArray);
+                    }
                 }
                 else
                     m_SelectedToolButton = "Line";
