@@ -398,7 +398,7 @@ namespace Annotation
             CrossPath = strCrossPath;
             this.clr = clrUserSelectedColor;
             // Only this constructor creates the GraphicsDetails table. With the others, the table
-            // exists only after LoadXMLGraphics or Graphics_WriteXML.
+            // is created by LoadXMLGraphics, Graphics_WriteXML or the first recorded point.
             this.CreateXMLTable();
         }
 
@@ -573,10 +573,12 @@ namespace Annotation
                 // GenerateAnnotations String used to Create X-Y Point.
                 m_SelectedToolButton = "GenerateAnnotations";
 
-                // Strokes are not rebuilt in this method; the next Paint does it, provided
-                // loopCount is still 0.
+                // Strokes are not rebuilt in this method; the next Paint of each box does it,
+                // as loopCount and the list of loaded boxes are reset here.
                 FinalList.Clear();
                 this.graphicsList.Clear();
+                this.PictureboxGenerated.Clear();
+                this.loopCount = 0;
 
                 this.CreateXMLTable();
                 DataSet ds = new DataSet();
@@ -655,9 +657,10 @@ namespace Annotation
             {
                 int ctr = this.graphicsList.Count;
                 // Removing and reinserting at the same index keeps graphicsList as long as
-                // FinalList, so every later index still pairs with its picture box.
+                // FinalList, so every later index still pairs with its picture box. An empty list
+                // takes its place.
                 this.graphicsList.RemoveAt(index);
-                this.graphicsList.Insert(index, this.pointArray);
+                this.graphicsList.Insert(index, new ArrayList());
                 this.startPoint.X = 0;
                 this.startPoint.Y = 0;
                 this.lastPoint.X = 0;
@@ -874,6 +877,7 @@ namespace Annotation
                 {
                     // A fresh table replaces the live one. After saving, DrawGraphics looks up
                     // colours only in the rows written here.
+                    DataTable dtRecordedColors = this.dtGraphicsDetails;
                     this.CreateXMLTable();
                     for (int i = 0; i < this.graphicsList.Count; i++)
                     {
@@ -897,8 +901,16 @@ namespace Annotation
                                 this.drGraphicsRow["PictureBoxID"] = item.Name;
                                 this.drGraphicsRow["pointX"] = pointx;
                                 this.drGraphicsRow["pointY"] = pointy;
-                                // Every row is written with the colour current at save time.
-                                this.drGraphicsRow["RGB"] = this.UserSelectedColor.ToArgb();
+                                // Each row keeps the colour recorded for its point; the colour
+                                // current at save time is used only when none was recorded.
+                                object objRGB = this.UserSelectedColor.ToArgb();
+                                if (dtRecordedColors != null)
+                                {
+                                    DataRow[] drColor = dtRecordedColors.Select("pointX='" + pointx + "' and pointY= '" + pointy + "'");
+                                    if (drColor.Length > 0)
+                                        objRGB = drColor[0].ItemArray[4];
+                                }
+                                this.drGraphicsRow["RGB"] = objRGB;
                                 this.dtGraphicsDetails.Rows.Add(this.drGraphicsRow);
                             }
                         }
@@ -956,6 +968,7 @@ namespace Annotation
             }
             catch (Exception ex)
             {
+                blnWritten = false;
                 this.HandledException(MethodBase.GetCurrentMethod().Name, ex);
             }
             return blnWritten;
@@ -1219,6 +1232,16 @@ namespace Annotation
                 // circle, for example, is hit anywhere inside, not only on its line.
                 this.AreaPath.CloseFigure();
                 this.AreaRegion = new Region(this.AreaPath);
+                // The widened outline is added, so a straight stroke, which encloses no area, can
+                // be hit as well.
+                if (this.AreaPath.PointCount > 0)
+                {
+                    using (Pen widenPen = new Pen(Color.Black, this.iPenSize))
+                    {
+                        this.AreaPath.Widen(widenPen);
+                    }
+                    this.AreaRegion.Union(this.AreaPath);
+                }
             }
             catch (Exception ex)
             {
@@ -1263,7 +1286,13 @@ namespace Annotation
                     Image img = Image.FromFile(strTilte);
                     _originalImage = (Bitmap)img;
                     Bitmap bm = new Bitmap(_originalImage, new Size(DrawWidth, DrawHeight));
+                    if (_image != null)
+                    {
+                        _image.Dispose();
+                    }
                     _image = (Bitmap)bm.Clone();
+                    bm.Dispose();
+                    img.Dispose();
 
                     //Location for Tick and Cross Image
                     int locX = 0;
@@ -1348,11 +1377,13 @@ namespace Annotation
                 // for determining intersectsWith in if even if the Points are mentioned in Different Order.
                 this.startPoint.X = CurrentLocationX;
                 this.startPoint.Y = CurrentLocationY;
-                // This overwrites the startPoint and lastPoint that SelectAt set. lastPoint keeps
-                // the click offset by 35 until the next MouseMove.
+                // This overwrites the startPoint and lastPoint that SelectAt set. Once the click
+                // box is built, lastPoint is set back to the click, so the first move starts there.
                 this.lastPoint.X = CurrentLocationX + 35;
                 this.lastPoint.Y = CurrentLocationY + 35;
                 NetRectangle = DrawRectangle.GetNormalizedRectangle(this.startPoint, this.lastPoint);
+                this.lastPoint.X = CurrentLocationX;
+                this.lastPoint.Y = CurrentLocationY;
 
                 PictureBox item = (PictureBox)sender;
                 for (int i = 0; i < ImageSenderArray.Count; i++)
@@ -1478,6 +1509,10 @@ namespace Annotation
         /// <param name="RGB">Color</param>
         private void addGraphicsColor(int X, int Y, int Index, string PictureBoxID, long RGB)
         {
+                if (this.dtGraphicsDetails == null)
+                {
+                    this.CreateXMLTable();
+                }
                 drGraphicsRow = this.dtGraphicsDetails.NewRow();
                 drGraphicsRow["Index"] = Index;
                 drGraphicsRow["PictureBoxID"] = PictureBoxID;
@@ -1554,9 +1589,10 @@ namespace Annotation
             {
                 // FinalList and graphicsList run in parallel. Entry i of graphicsList is a stroke
                 // and FinalList[i] is the box it belongs to. Both are inserted at the same index
-                // on every release outside Text mode, including presses that drew nothing.
+                // on every left release outside Text mode once a stroke has been started,
+                // including presses that drew nothing.
                 int index = graphicsList.Count;
-                if (m_SelectedToolButton != "Text")
+                if (m_SelectedToolButton != "Text" && e.Button == MouseButtons.Left && this.pointArray != null)
                 {
                     FinalList.Insert(index, sender);
                     graphicsList.Insert(index, this.pointArray);
@@ -1712,9 +1748,9 @@ namespace Annotation
 
                 this.DrawGraphics(e.Graphics, this.ar, this.UserSelectedColor);
 
-                // Strokes read by LoadXMLGraphics become graphicsList entries here, on the first
-                // Paint after loading, not in LoadXMLGraphics itself. loopCount is never set back
-                // to 0, so this runs at most once per instance.
+                // Strokes read by LoadXMLGraphics become graphicsList entries here, on each box's
+                // first Paint after loading, not in LoadXMLGraphics itself. loopCount is set once
+                // every box has loaded, and LoadXMLGraphics sets it back to 0.
                 if (m_SelectedToolButton == "GenerateAnnotations" && loopCount == 0)
                 {
                     for (int tmpCtr = 0; tmpCtr < PictureboxID.Count; tmpCtr++)
@@ -1727,7 +1763,19 @@ namespace Annotation
                             LoadAnnotations(item.Name, item.CreateGraphics(), Color.Black,sender);
                         }
                     }
+                    string strPaintedBox = ((System.Windows.Forms.PictureBox)sender).Name;
+                    if (!PictureboxGenerated.Contains(strPaintedBox))
+                    {
+                        PictureboxGenerated.Add(strPaintedBox);
+                    }
                     loopCount = 1;
+                    for (int tmpCtr = 0; tmpCtr < PictureboxID.Count; tmpCtr++)
+                    {
+                        if (!PictureboxGenerated.Contains(((System.Windows.Forms.PictureBox)PictureboxID[tmpCtr]).Name))
+                        {
+                            loopCount = 0;
+                        }
+                    }
                 }
 
                 if (graphicsList.Count > 0)
