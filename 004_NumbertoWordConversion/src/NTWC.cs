@@ -52,18 +52,18 @@ namespace Number_to_Word_Conversion
                     if (Number - n >= 0.009)
                     {
                         string des = "";
-                        des = Number.ToString().Substring(Number.ToString().IndexOf(".") + 1);
+                        des = Number.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf(".") + 1);
                         int lddes;
                         // One or two decimal digits are parsed whole, and longer tails are cut to
-                        // their first two digits. The text comes from the culture-formatted
+                        // their first two digits. The text comes from the invariant-culture
                         // Number.ToString() and is split at ".".
                         if (des.Trim().Length < 3)
                         {
-                            lddes = Convert.ToInt32(Number.ToString().Substring(Number.ToString().IndexOf(".") + 1));
+                            lddes = Convert.ToInt32(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf(".") + 1));
                         }
                         else
                         {
-                            lddes = Convert.ToInt32(Number.ToString().Substring(Number.ToString().IndexOf(".") + 1, 2));
+                            lddes = Convert.ToInt32(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf(".") + 1, 2));
                         }
 
                         string InWords = GetBillions(n) + " " + GetMillions(n) + " " + GetThousands(n) + " " + GetHundreds(n) + " " + GetTens(n) + " " + GetUnits(n); string destr = GetTens(lddes) + " " + GetUnits(lddes);
