@@ -92,16 +92,22 @@ namespace XMLBinaryWriter
             {
                 xtr = new XmlTextReader(m_strXmlFilename);
                 xtr.XmlResolver = null;
-                // At most 1024 decoded bytes are read from the element.
+                // Decoded bytes are read from the element in chunks of 1024.
                 int length = 1024;
                 byte[] binary = new byte[length];
+                MemoryStream ms = new MemoryStream();
                 while (xtr.Read())
                 {
                     if (xtr.NodeType == XmlNodeType.Element)
                     {
                         if (xtr.LocalName.Equals(NodeName))
                         {
-                            xtr.ReadBase64(binary, 0, length);
+                            ms.SetLength(0);
+                            int read;
+                            while ((read = xtr.ReadBase64(binary, 0, length)) > 0)
+                            {
+                                ms.Write(binary, 0, read);
+                            }
                         }
                     }
                 }
@@ -109,7 +115,7 @@ namespace XMLBinaryWriter
                 xtr.Close();
                 xtr = null;
 
-                MemoryStream ms = new MemoryStream(binary);
+                ms.Position = 0;
                 // The stream is never closed, because Icon can read from it after construction.
                 ico = new Icon(ms);
 
