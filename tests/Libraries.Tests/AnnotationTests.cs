@@ -1,6 +1,7 @@
 using System.Collections;
 using System.Drawing;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using Xunit;
 
@@ -40,6 +41,59 @@ namespace Libraries.Tests
             pen.btnPen_Click(null, null);
             Stroke(pen, box, new Point(5, 5));
             Assert.False(pen.Graphics_WriteXML(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())));
+        }
+
+        static void Paint(Annotation.Annotation_V_7 pen, PictureBox box)
+        {
+            using (var bitmap = new Bitmap(200, 200))
+            using (var g = Graphics.FromImage(bitmap))
+                pen.pictureBox_Paint(box, new PaintEventArgs(g, Rectangle.Empty));
+        }
+
+        [Fact]
+        public void SavedStrokesOfEveryBoxComeBackOnEachLoadInTheirOwnColours()
+        {
+            var page1 = new PictureBox { Name = "Page1" };
+            var page2 = new PictureBox { Name = "Page2" };
+            var pen = new Annotation.Annotation_V_7(new ArrayList { page1, page2 }, Color.Red, "tick.png", "cross.png");
+            pen.btnPen_Click(null, null);
+            Stroke(pen, page1, new Point(10, 10), new Point(20, 20), new Point(30, 30));
+            pen.UserColor(Color.Blue);
+            Stroke(pen, page2, new Point(50, 50), new Point(60, 60), new Point(70, 70));
+            string xml = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName());
+            Assert.True(pen.Graphics_WriteXML(xml));
+            var saved = new System.Data.DataSet();
+            saved.ReadXml(xml);
+            Assert.All(saved.Tables["GraphicsDetails"].Select("PictureBoxID='Page1'"), r => Assert.Equal(Color.Red.ToArgb().ToString(), r["RGB"]));
+
+            var reader = new Annotation.Annotation_V_7(new ArrayList { page1, page2 }, Color.Red, "tick.png", "cross.png");
+            for (int load = 0; load < 2; load++)
+            {
+                reader.LoadXMLGraphics(xml);
+                Paint(reader, page1);
+                Paint(reader, page2);
+                Assert.Equal(new[] { "Page1", "Page2" }, reader.GetPictureBoxID().Select().Select(r => (string)r["PictureBoxID"]).OrderBy(n => n));
+            }
+            Assert.False(reader.Graphics_WriteXML(Path.GetTempPath()));
+        }
+
+        [Fact]
+        public void DoubleClickedStampFollowsThePointerFromTheClick()
+        {
+            var box = new PictureBox { Name = "Page1" };
+            var pen = new Annotation.Annotation_V_7(new ArrayList { box }, Color.Red, "tick.png", "cross.png");
+            pen.btnTick_Click(null, null);
+            pen.pictureBox_MouseDown(box, new MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0));
+            pen.pictureBox_MouseUp(box, new MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0));
+            pen.pictureBox_MouseDoubleClick(box, new MouseEventArgs(MouseButtons.Left, 2, 110, 110, 0));
+            pen.pictureBox_MouseMove(box, new MouseEventArgs(MouseButtons.None, 0, 112, 113, 0));
+
+            string xml = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName());
+            Assert.True(pen.Graphics_WriteXML(xml));
+            var saved = new System.Data.DataSet();
+            saved.ReadXml(xml);
+            var stamp = saved.Tables["ImageDetails"].Rows[0];
+            Assert.Equal(("102", "103"), ((string)stamp["pointX"], (string)stamp["pointY"]));
         }
 
         [Fact]

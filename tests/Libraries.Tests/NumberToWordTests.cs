@@ -19,6 +19,17 @@ namespace Libraries.Tests
         {
             Assert.Equal("five point zero five.", Words(5.05));
             Assert.Equal("twelve point five.", Words(12.5));
+
+            var culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+            try
+            {
+                Assert.Equal("five point zero five.", Words(5.05));
+            }
+            finally
+            {
+                System.Threading.Thread.CurrentThread.CurrentCulture = culture;
+            }
         }
 
         [Fact]
