@@ -5,7 +5,6 @@ Imports log4net
 Imports CryptoXML
 Imports System.ComponentModel
 Imports App.Resources
-Imports Framework
 
 
 ''' <summary>
@@ -76,7 +75,7 @@ Public Class FrmStatusIndication
         ' This modal dialog blocks until it is closed, and the sync then runs regardless of the
         ' outcome.
         If NetworkStatus.IsConnected() = False And Frmlogin.isOffline = False Then
-            AppHost.Forms.frmConnectionFailure.ShowDialog()
+            My.Forms.frmConnectionFailure.ShowDialog()
         End If
         ' From here on, keyboard and mouse input anywhere in the application resets the
         ' idle-logout counter.
@@ -281,7 +280,7 @@ Public Class FrmStatusIndication
     ''' </summary>
     Private Sub BtnSubmit_Click(sender As System.Object, e As System.EventArgs) Handles BtnSubmit.Click
         If NetworkStatus.IsConnected() = False And Frmlogin.isOffline = False Then
-            AppHost.Forms.frmConnectionFailure.ShowDialog()
+            My.Forms.frmConnectionFailure.ShowDialog()
         End If
         PBRotation.Visible = True
         BtnSubmit.Visible = False

@@ -26,7 +26,7 @@ Public Class FrmSummaryForEvaluator
     ''' Read once, when the form is constructed, so later edits to the login box do not change whose
     ''' summary is fetched.
     ''' </summary>
-    Dim varFetchUserID As String = Framework.AppHost.Forms.Frmlogin.txtUsername.Text.Trim
+    Dim varFetchUserID As String = My.Forms.Frmlogin.txtUsername.Text.Trim
     Dim interviewrow As Integer
     Private ReadOnly myLogger As ILog = LogManager.GetLogger(CStr((ChrW(2488) + ChrW(2474) + ChrW(2509) + ChrW(2455) + ChrW(2495) + ChrW(2472) + ChrW(2478) + ChrW(2494) + ChrW(2480) + ChrW(2509) + ChrW(2453) + ChrW(2495) + ChrW(2434) + ChrW(2482))))
 

@@ -1,7 +1,6 @@
 Imports System.Windows.Forms
 Imports System.Data.SqlClient
 Imports App.Resources
-Imports Framework
 Public Class FrmValuation
     Implements IMessageFilter
     ''' <summary>
@@ -280,7 +279,7 @@ Public Class FrmValuation
             ' The dialog is modal, and the handler continues afterwards whatever the dialog's
             ' result.
             If Not NetworkStatus.IsConnected() And Not Frmlogin.isOffline Then
-                AppHost.Forms.frmConnectionFailure.ShowDialog()
+                My.Forms.frmConnectionFailure.ShowDialog()
             End If
 
             If Not Frmlogin.isOffline Then
@@ -585,7 +584,7 @@ Public Class FrmValuation
 
     Private Sub FrmValuation_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not NetworkStatus.IsConnected() And Not Frmlogin.isOffline Then
-            AppHost.Forms.frmConnectionFailure.ShowDialog()
+            My.Forms.frmConnectionFailure.ShowDialog()
         End If
         rbColor.Checked = True
 
@@ -613,7 +612,7 @@ Public Class FrmValuation
     Private Sub ddlAnswerScript_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ddlAnswerScript.SelectedIndexChanged
         Try
             If Not NetworkStatus.IsConnected() And Not Frmlogin.isOffline Then
-                AppHost.Forms.frmConnectionFailure.ShowDialog()
+                My.Forms.frmConnectionFailure.ShowDialog()
             End If
             ' Both dropdowns must be past the placeholder before details are shown.
             If Me.ddlCourse.SelectedIndex > 0 And Me.ddlAnswerScript.SelectedIndex > 0 Then
@@ -744,11 +743,11 @@ Public Class FrmValuation
             ' After the modal dialog, a fresh instance of this form is opened in the parent's
             ' panel, and the click is abandoned.
             If Not NetworkStatus.IsConnected() And Not Frmlogin.isOffline Then
-                AppHost.Forms.frmConnectionFailure.ShowDialog()
+                My.Forms.frmConnectionFailure.ShowDialog()
                 Dim objFrmvaluation As New FrmValuation
-                objFrmvaluation.MdiParent = AppHost.Forms.FrmDVSParentPage
+                objFrmvaluation.MdiParent = My.Forms.FrmDVSParentPage
                 objFrmvaluation.WindowState = Windows.Forms.FormWindowState.Maximized
-                AppHost.Forms.FrmDVSParentPage.PBfrm.Controls.Add(objFrmvaluation)
+                My.Forms.FrmDVSParentPage.PBfrm.Controls.Add(objFrmvaluation)
                 objFrmvaluation.Show()
                 Exit Sub
             End If
@@ -789,12 +788,12 @@ Public Class FrmValuation
                 Frmlogin.strCourseCode = Me.ddlCourse.SelectedValue.ToString.Trim()
                 ' The session timer and the parent's navigation are disabled before the marking
                 ' screen opens. Only then is the parent hidden.
-                AppHost.Forms.FrmDVSParentPage.TSessionTime.Enabled = False
-                AppHost.Forms.FrmDVSParentPage.BtnAllocation.Enabled = False
-                AppHost.Forms.FrmDVSParentPage.BtnProfile.Enabled = False
-                AppHost.Forms.FrmDVSParentPage.BtnStartValuation.Enabled = False
-                AppHost.Forms.FrmDVSParentPage.BtnSummary.Enabled = False
-                AppHost.Forms.FrmDVSParentPage.PBHome.Enabled = False
+                My.Forms.FrmDVSParentPage.TSessionTime.Enabled = False
+                My.Forms.FrmDVSParentPage.BtnAllocation.Enabled = False
+                My.Forms.FrmDVSParentPage.BtnProfile.Enabled = False
+                My.Forms.FrmDVSParentPage.BtnStartValuation.Enabled = False
+                My.Forms.FrmDVSParentPage.BtnSummary.Enabled = False
+                My.Forms.FrmDVSParentPage.PBHome.Enabled = False
                 Dim intcolor As Integer
                 ' 0 means colour and 1 means bitonal. If neither option is checked, the value
                 ' stays 0.
@@ -813,20 +812,20 @@ Public Class FrmValuation
                     Dim FVN As New FrmValuationNavigation(IStrEncryptedAnswerScriptID, Me.ddlCourse.SelectedValue.ToString.Trim, Me.ddlCourse.Text.Trim, StringTable.ReadTextAt78Len2(), strASALID, intcolor) 'ValuationScreen
                     FVN.WindowState = FormWindowState.Maximized
                     FVN.Show()
-                    AppHost.Forms.FrmDVSParentPage.Hide()
+                    My.Forms.FrmDVSParentPage.Hide()
                 ElseIf strEnableSessionTime = StringTable.ReadTextAt10Len2() And strsessiontime = StringTable.ReadTextAt10Len2() Then
                     ' Both session settings are passed as strings to the marking screens along
                     ' with the course, the script value and the colour choice.
                     Dim FVS As New FrmValuationScreen(IStrEncryptedAnswerScriptID, Me.ddlCourse.SelectedValue.ToString.Trim, Me.ddlCourse.Text.Trim, StringTable.ReadTextAt78Len2(), strASALID, intcolor) 'ValuationScreen
                     FVS.WindowState = FormWindowState.Maximized
                     FVS.Show()
-                    AppHost.Forms.FrmDVSParentPage.Hide()
+                    My.Forms.FrmDVSParentPage.Hide()
                 ElseIf strEnableSessionTime = StringTable.ReadTextAt10Len2() And strsessiontime = StringTable.ReadTextAt1378Len2() Then
                     Frmlogin.strEnableSession = StringTable.ReadTextAt10Len2()
                     Dim FVS As New FrmValuationScreenThread(IStrEncryptedAnswerScriptID, Me.ddlCourse.SelectedValue.ToString.Trim, Me.ddlCourse.Text.Trim, StringTable.ReadTextAt78Len2(), strASALID, intcolor) 'ValuationScreen
                     FVS.WindowState = FormWindowState.Maximized
                     FVS.Show()
-                    AppHost.Forms.FrmDVSParentPage.Hide()
+                    My.Forms.FrmDVSParentPage.Hide()
                 End If
 
             Else

@@ -2,7 +2,6 @@
 Imports System.Data.SqlClient
 Imports System.IO
 Imports App.Resources
-Imports Framework
 
 #End Region
 
@@ -309,7 +308,7 @@ Partial Public Class FrmValuationScreen
             ' In offline mode the connection dialog is skipped. The dialog is modal, and
             ' processing continues after it closes.
             If (Not NetworkStatus.IsConnected() And Frmlogin.isOffline <> True) Then
-                AppHost.Forms.frmConnectionFailure.ShowDialog()
+                My.Forms.frmConnectionFailure.ShowDialog()
             End If
             Me.Cursor = Cursors.WaitCursor
             Try

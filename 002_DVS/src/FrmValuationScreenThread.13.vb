@@ -416,16 +416,16 @@ Partial Public Class FrmValuationScreenThread
                     If (PageCount < 75) Then
                         ' Invoke runs the callback on the UI thread and blocks this worker until
                         ' it returns, so the callbacks run strictly in the order written.
-                        Me.Invoke(New UiCallback(AddressOf cyh))
-                        Me.Invoke(New UiCallback(AddressOf cyi))
+                        Me.Invoke(New MethodInvoker(AddressOf cyh))
+                        Me.Invoke(New MethodInvoker(AddressOf cyi))
                     Else
-                        Me.Invoke(New UiCallback(AddressOf cyj))
-                        Me.Invoke(New UiCallback(AddressOf cyk))
+                        Me.Invoke(New MethodInvoker(AddressOf cyj))
+                        Me.Invoke(New MethodInvoker(AddressOf cyk))
                     End If
                 End If
                 'End Added : Jira DVS-754
                 If _currentIndex < PageCount Then
-                    Me.Invoke(New UiCallback(AddressOf cyl))
+                    Me.Invoke(New MethodInvoker(AddressOf cyl))
                 End If
                 ' This runs only after the first page, assuming _currentIndex started at 0.
                 If _currentIndex = 1 Then
@@ -465,7 +465,7 @@ Partial Public Class FrmValuationScreenThread
             Catch ex As Exception
                 ProgressForm.Close()
                 ProgressForm.Dispose()
-                Me.Invoke(New UiCallback(AddressOf cym))
+                Me.Invoke(New MethodInvoker(AddressOf cym))
                 loadAll(_currentIndex - 1)
                 _logger.Error(Frmlogin.authorid + StringTable.ReadTextAt76718Len48() + ex.Message)
             End Try
@@ -477,32 +477,32 @@ Partial Public Class FrmValuationScreenThread
                 _elapsed = _endTime.Subtract(_startTime)
                 Dim elapsedSeconds As Double = _elapsed.TotalSeconds
                 _elapsedText = elapsedSeconds.ToString(StringTable.ReadTextAt75586Len16())
-                Me.Invoke(New UiCallback(AddressOf cyn))
-                Me.Invoke(New UiCallback(AddressOf cyo))
-                Me.Invoke(New UiCallback(AddressOf cyp))
-                Me.Invoke(New UiCallback(AddressOf cyq))
-                Me.Invoke(New UiCallback(AddressOf cyr))
-                Me.Invoke(New UiCallback(AddressOf cys))
-                Me.Invoke(New UiCallback(AddressOf cyt))
-                Me.Invoke(New UiCallback(AddressOf cyu))
-                Me.Invoke(New UiCallback(AddressOf cyv))
-                Me.Invoke(New UiCallback(AddressOf cyw))
-                Me.Invoke(New UiCallback(AddressOf cyx))
-                Me.Invoke(New UiCallback(AddressOf cyy))
-                Me.Invoke(New UiCallback(AddressOf cyz))
+                Me.Invoke(New MethodInvoker(AddressOf cyn))
+                Me.Invoke(New MethodInvoker(AddressOf cyo))
+                Me.Invoke(New MethodInvoker(AddressOf cyp))
+                Me.Invoke(New MethodInvoker(AddressOf cyq))
+                Me.Invoke(New MethodInvoker(AddressOf cyr))
+                Me.Invoke(New MethodInvoker(AddressOf cys))
+                Me.Invoke(New MethodInvoker(AddressOf cyt))
+                Me.Invoke(New MethodInvoker(AddressOf cyu))
+                Me.Invoke(New MethodInvoker(AddressOf cyv))
+                Me.Invoke(New MethodInvoker(AddressOf cyw))
+                Me.Invoke(New MethodInvoker(AddressOf cyx))
+                Me.Invoke(New MethodInvoker(AddressOf cyy))
+                Me.Invoke(New MethodInvoker(AddressOf cyz))
                 ' Only one of these two sets of final callbacks runs, chosen by
                 ' _useAlternateSequence.
                 If _useAlternateSequence = True Then
-                    Me.Invoke(New UiCallback(AddressOf cza))
-                    Me.Invoke(New UiCallback(AddressOf czb))
-                    Me.Invoke(New UiCallback(AddressOf czc))
-                    Me.Invoke(New UiCallback(AddressOf czd))
-                    Me.Invoke(New UiCallback(AddressOf cze))
+                    Me.Invoke(New MethodInvoker(AddressOf cza))
+                    Me.Invoke(New MethodInvoker(AddressOf czb))
+                    Me.Invoke(New MethodInvoker(AddressOf czc))
+                    Me.Invoke(New MethodInvoker(AddressOf czd))
+                    Me.Invoke(New MethodInvoker(AddressOf cze))
                 Else
-                    Me.Invoke(New UiCallback(AddressOf czf))
-                    Me.Invoke(New UiCallback(AddressOf czg))
-                    Me.Invoke(New UiCallback(AddressOf czh))
-                    Me.Invoke(New UiCallback(AddressOf czi))
+                    Me.Invoke(New MethodInvoker(AddressOf czf))
+                    Me.Invoke(New MethodInvoker(AddressOf czg))
+                    Me.Invoke(New MethodInvoker(AddressOf czh))
+                    Me.Invoke(New MethodInvoker(AddressOf czi))
                 End If
             End If
         Next

@@ -513,7 +513,7 @@ Partial Public Class FrmValuationScreenThread
     ''' </summary>
     Private Sub SaveMarkStatus(ByVal strstatus As String)
         If Not NetworkStatus.IsConnected() And Not Frmlogin.isOffline Then
-            Framework.AppHost.Forms.frmConnectionFailure.ShowDialog()
+            My.Forms.frmConnectionFailure.ShowDialog()
         End If
         Try
             If Not Frmlogin.isOffline Then

@@ -2,7 +2,6 @@ Imports log4net
 Imports System.IO
 Imports System.Data.SqlClient
 Imports mDVSFilterationRuleDLL
-Imports Framework
 Imports App.Resources
 
 Partial Public Class FrmValuationScreenThread
@@ -52,7 +51,7 @@ Partial Public Class FrmValuationScreenThread
                 ' This only shows the connection-failure dialog. The checks below still run after
                 ' it closes.
                 If NetworkStatus.IsConnected() = False And Frmlogin.isOffline = False Then
-                    AppHost.Forms.frmConnectionFailure.ShowDialog()
+                    My.Forms.frmConnectionFailure.ShowDialog()
                 End If
                 If ImportedTable.Rows.Count = 0 Then
                     MessageBox.Show(StringTable.ReadTextAt44834Len200(), StringTable.ReadTextAt25814Len18(), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -169,7 +168,7 @@ Partial Public Class FrmValuationScreenThread
             ' A result of 1 is OK. Any other result cancels and restarts the timer.
             If _messageResult = 1 Then
                 If NetworkStatus.IsConnected() = False And Frmlogin.isOffline = False Then
-                    AppHost.Forms.frmConnectionFailure.ShowDialog()
+                    My.Forms.frmConnectionFailure.ShowDialog()
                 End If
                 If _dataTableValuation.Rows.Count > 0 Then
                     ' This starts at 0 and is recomputed only on the non-SME path. On the other

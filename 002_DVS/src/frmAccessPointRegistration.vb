@@ -265,7 +265,7 @@ Public Class frmAccessPointRegistration
     End Sub
 
     Private Sub FormClosingFunc()
-        Framework.AppHost.Forms.Frmlogin.Close()
+        My.Forms.Frmlogin.Close()
     End Sub
     ''' <summary>
     ''' Returning False lets every message continue to its control. Any of the listed message

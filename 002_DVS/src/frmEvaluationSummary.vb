@@ -5,7 +5,6 @@ Imports CoreBase.Managers
 Imports CoreBase.Types
 Imports CoreBase.Forms
 Imports App.Resources
-Imports Framework
 
 ''' <summary>
 ''' Screen that cascades exam, then course, then date, each list loaded by a stored procedure, and
@@ -44,7 +43,7 @@ Public Class frmEvaluationSummary
     Private Sub frmEvaluationSummary_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         ' The failure dialog is modal, but loading still continues after it is closed.
         If NetworkStatus.IsConnected() = False And Frmlogin.isOffline = False Then
-            AppHost.Forms.frmConnectionFailure.ShowDialog()
+            My.Forms.frmConnectionFailure.ShowDialog()
         End If
         Application.AddMessageFilter(Me)
         Try
@@ -102,7 +101,7 @@ Public Class frmEvaluationSummary
 
     Private Sub cbExams_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cbExams.SelectedIndexChanged
         If NetworkStatus.IsConnected() = False And Frmlogin.isOffline = False Then
-            AppHost.Forms.frmConnectionFailure.ShowDialog()
+            My.Forms.frmConnectionFailure.ShowDialog()
         End If
         If Frmlogin.isOffline = False Then
             ' Index 0 is handled as the Select placeholder and clears the course list instead of
@@ -161,7 +160,7 @@ Public Class frmEvaluationSummary
 
     Private Sub ddlCourses_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ddlCourses.SelectedIndexChanged
         If NetworkStatus.IsConnected() = False And Frmlogin.isOffline = False Then
-            AppHost.Forms.frmConnectionFailure.ShowDialog()
+            My.Forms.frmConnectionFailure.ShowDialog()
         End If
         If Frmlogin.isOffline = False Then
             If ddlCourses.SelectedIndex > 0 Then
@@ -219,7 +218,7 @@ Public Class frmEvaluationSummary
 
     Private Sub btnView_Click(sender As System.Object, e As System.EventArgs) Handles btnView.Click
         If NetworkStatus.IsConnected() = False And Frmlogin.isOffline = False Then
-            AppHost.Forms.frmConnectionFailure.ShowDialog()
+            My.Forms.frmConnectionFailure.ShowDialog()
         End If
         If Frmlogin.isOffline = False Then
             ' Exam, course and date must each be past index 0; the first one missing is the only
