@@ -299,23 +299,23 @@ Public Class Valuation
 
     Private Sub Directorydeletioninimage(ByVal strDirectoryPath As String)
         Try
-            Dim extractedfile01 As String
-            Dim extractedfile02 As String
+            Dim filePath As String
+            Dim subDirectoryPath As String
             If Directory.Exists(strDirectoryPath) Then
-                Dim Files01() As String = Directory.GetFiles(strDirectoryPath)
-                Dim intcount01 As Integer = 0
-                While intcount01 < Files01.Length
-                    extractedfile01 = Files01(intcount01)
-                    File.Delete(extractedfile01)
-                    intcount01 = intcount01 + 1
+                Dim files() As String = Directory.GetFiles(strDirectoryPath)
+                Dim fileIndex As Integer = 0
+                While fileIndex < files.Length
+                    filePath = files(fileIndex)
+                    File.Delete(filePath)
+                    fileIndex = fileIndex + 1
                 End While
 
-                Dim Dirs02() As String = Directory.GetDirectories(strDirectoryPath)
-                Dim Dirs12 As Integer = 0
-                While Dirs12 < Dirs02.Length
-                    extractedfile02 = Dirs02(Dirs12)
-                    Directorydeletioninimage(extractedfile02)
-                    Dirs12 = Dirs12 + 1
+                Dim subDirectories() As String = Directory.GetDirectories(strDirectoryPath)
+                Dim subDirectoryIndex As Integer = 0
+                While subDirectoryIndex < subDirectories.Length
+                    subDirectoryPath = subDirectories(subDirectoryIndex)
+                    Directorydeletioninimage(subDirectoryPath)
+                    subDirectoryIndex = subDirectoryIndex + 1
                 End While
 
                 Directory.Delete(strDirectoryPath)
@@ -438,47 +438,47 @@ Public Class Valuation
             Dim p3 As String = ""
             Dim l As Integer = strTxt.Length
             If l = 6 Then
-                strResult = srtreturn(strTxt)
+                strResult = ShuffleSixChars(strTxt)
             ElseIf l = 7 Then
                 strTxt1 = strTxt.Substring(0, 6)
-                Dim strenvalue = srtreturn(strTxt1)
+                Dim strenvalue = ShuffleSixChars(strTxt1)
                 Dim wd As String = strTxt.Substring(6, 1)
                 p1 = strenvalue.Substring(0, 3)
                 p2 = strenvalue.Substring(3, 3)
                 strResult = p2 + wd + p1
             ElseIf l = 8 Then
                 strTxt1 = strTxt.Substring(0, 6)
-                Dim strenvalue = srtreturn(strTxt1)
+                Dim strenvalue = ShuffleSixChars(strTxt1)
                 Dim wd As String = strTxt.Substring(6, 2)
                 p1 = strenvalue.Substring(0, 3)
                 p2 = strenvalue.Substring(3, 3)
                 strResult = p2 + wd + p1
             ElseIf l = 9 Then
                 strTxt1 = strTxt.Substring(0, 6)
-                Dim strenvalue = srtreturn(strTxt1)
+                Dim strenvalue = ShuffleSixChars(strTxt1)
                 Dim wd As String = strTxt.Substring(6, 3)
                 p1 = strenvalue.Substring(0, 3)
                 p2 = strenvalue.Substring(3, 3)
                 strResult = p2 + wd + p1
             ElseIf l = 10 Then
                 strTxt1 = strTxt.Substring(0, 6)
-                Dim strenvalue = srtreturn(strTxt1)
+                Dim strenvalue = ShuffleSixChars(strTxt1)
                 Dim wd As String = strTxt.Substring(6, 4)
                 p1 = strenvalue.Substring(0, 3)
                 p2 = strenvalue.Substring(3, 3)
                 strResult = p2 + wd + p1
             ElseIf l = 11 Then
                 strTxt1 = strTxt.Substring(0, 6)
-                Dim strenvalue = srtreturn(strTxt1)
+                Dim strenvalue = ShuffleSixChars(strTxt1)
                 Dim wd As String = strTxt.Substring(6, 5)
                 p1 = strenvalue.Substring(0, 3)
                 p2 = strenvalue.Substring(3, 3)
                 strResult = p2 + wd + p1
             ElseIf l = 12 Then
                 strTxt1 = strTxt.Substring(0, 6)
-                Dim strenvalue = srtreturn(strTxt1)
+                Dim strenvalue = ShuffleSixChars(strTxt1)
                 Dim strenvalue2 As String = strTxt.Substring(6, 6)
-                Dim strenvalue1 = srtreturn(strenvalue2)
+                Dim strenvalue1 = ShuffleSixChars(strenvalue2)
                 p1 = strenvalue.Substring(0, 3)
                 p2 = strenvalue.Substring(3, 3)
                 p3 = strenvalue1.Substring(0, 3)
@@ -492,7 +492,7 @@ Public Class Valuation
         End Try
     End Function
 
-    Public Function srtreturn(ByVal strTxt As String) As String
+    Public Function ShuffleSixChars(ByVal strTxt As String) As String
         Try
             Dim strtxt1 As String
             Dim strtxt2 As String
