@@ -14,12 +14,12 @@ Public Class QuestionNumber
     Dim strValue As String
     Dim strResult As String
     Dim intCount As Integer
-    Dim obj As New WebReference.EMSAuthentication
+    Dim authenticationService As New WebReference.EMSAuthentication
     Function VerifyApplicationVersion() As DataSet
-        obj.Url = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText271()))
-        NetworkStatus.strIPAdress = obj.GetIPAddress()
-        obj.Url = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText271()))
-        Dim dsVersion As DataSet = obj.VersionConutrolentry(CStr(StringTable.ReadTextAt202Len6()), VersionInfo.VersionNo)
+        authenticationService.Url = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText271()))
+        NetworkStatus.strIPAdress = authenticationService.GetIPAddress()
+        authenticationService.Url = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText271()))
+        Dim dsVersion As DataSet = authenticationService.VersionConutrolentry(CStr(StringTable.ReadTextAt202Len6()), VersionInfo.VersionNo)
         Return dsVersion
     End Function
     Public Function GetReaderConnectionString() As String
@@ -29,8 +29,8 @@ Public Class QuestionNumber
             Dim objencrypt As New Object
             Dim strKey As String
             strKey = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText281()))
-            obj.Url = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText271()))
-            STRConn.AddRange(obj.CallEncrypt(strKey, CStr(StringTable.ReadTextAt4Len2()), CStr(StringTable.DecodeText257()), CStr(StringTable.DecodeText264()), ""))
+            authenticationService.Url = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText271()))
+            STRConn.AddRange(authenticationService.CallEncrypt(strKey, CStr(StringTable.ReadTextAt4Len2()), CStr(StringTable.DecodeText257()), CStr(StringTable.DecodeText264()), ""))
             If STRConn.Count > 0 Then
                 For intCount = 0 To STRConn.Count - 1
                     STRConnString.Add(Startup.RijndaelCipher.Decrypt(STRConn(intCount).ToString, CStr(StringTable.DecodeText272()), CStr(StringTable.DecodeText273()), CStr(StringTable.DecodeText236()), 2, CStr(StringTable.DecodeText274()), 256))
@@ -47,8 +47,8 @@ Public Class QuestionNumber
             Dim objencrypt As New Object
             Dim strKey As String
             strKey = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText280()))
-            obj.Url = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText271()))
-            STRConn.AddRange(obj.CallEncrypt(strKey, CStr(StringTable.ReadTextAt4Len2()), CStr(StringTable.DecodeText257()), CStr(StringTable.DecodeText264()), ""))
+            authenticationService.Url = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText271()))
+            STRConn.AddRange(authenticationService.CallEncrypt(strKey, CStr(StringTable.ReadTextAt4Len2()), CStr(StringTable.DecodeText257()), CStr(StringTable.DecodeText264()), ""))
             If STRConn.Count > 0 Then
                 For intCount = 0 To STRConn.Count - 1
                     STRConnString.Add(Startup.RijndaelCipher.Decrypt(STRConn(intCount).ToString, CStr(StringTable.DecodeText272()), CStr(StringTable.DecodeText273()), CStr(StringTable.DecodeText236()), 2, CStr(StringTable.DecodeText274()), 256))
@@ -70,8 +70,8 @@ Public Class QuestionNumber
             Else
                 strKey = locationcode
             End If
-            obj.Url = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText271()))
-            STRConn.AddRange(obj.CallEncrypt(strKey, CStr(StringTable.ReadTextAt4Len2()), CStr(StringTable.DecodeText257()), CStr(StringTable.DecodeText264()), ""))
+            authenticationService.Url = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText271()))
+            STRConn.AddRange(authenticationService.CallEncrypt(strKey, CStr(StringTable.ReadTextAt4Len2()), CStr(StringTable.DecodeText257()), CStr(StringTable.DecodeText264()), ""))
             If STRConn.Count > 0 Then
                 For intCount = 0 To STRConn.Count - 1
                     STRConnString.Add(Startup.RijndaelCipher.Decrypt(STRConn(intCount).ToString, CStr(StringTable.DecodeText272()), CStr(StringTable.DecodeText273()), CStr(StringTable.DecodeText236()), 2, CStr(StringTable.DecodeText274()), 256))
