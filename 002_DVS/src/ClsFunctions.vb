@@ -8,10 +8,10 @@ Imports log4net
 ''' </summary>
 Public Class ClsFunctions
 
-    Dim v As New Valuation
+    Dim database As New Valuation
     Dim bulkcopy As SqlBulkCopy
     Dim sqlcmd As New SqlCommand
-    Dim adpater As New SqlDataAdapter
+    Dim adapter As New SqlDataAdapter
     Dim ds As New DataSet
     Dim CQuery As String
     Dim errorquery As String
@@ -19,34 +19,34 @@ Public Class ClsFunctions
 
     ''This method used to Bulk Inserting the Answer XML 
     Public Sub BulkInsert(ByVal dttable As DataTable, ByVal strcourseid As String, ByVal intbatchsize As Integer)
-        ' The writer connection must be open before SqlBulkCopy is built on v.sqlcon, and it is
+        ' The writer connection must be open before SqlBulkCopy is built on database.sqlcon, and it is
         ' closed only after the copy finishes.
-        v.OpenWriterConnection()
+        database.OpenWriterConnection()
 
-        bulkcopy = New SqlBulkCopy(v.sqlcon)
+        bulkcopy = New SqlBulkCopy(database.sqlcon)
         bulkcopy.BatchSize = intbatchsize
         ' Each course has its own upload table, for example course id 101 writes to
         ' UploadTemp_101.
         bulkcopy.DestinationTableName = "UploadTemp_" & strcourseid
         bulkcopy.WriteToServer(getdistinctrecords(dttable))
         bulkcopy.Close()
-        v.CloseConnection()
+        database.CloseConnection()
     End Sub
 
     ''This function used to get the course id
     Public Function getCourseID(ByVal strcourseid As String)
-        v.OpenConnection()
+        database.OpenConnection()
         sqlcmd.Parameters.Clear()
         sqlcmd.CommandTimeout = 300
         sqlcmd.CommandType = CommandType.StoredProcedure
         sqlcmd.CommandText = "USP_IsBulkInsertionEnabled"
         sqlcmd.Parameters.AddWithValue("@VcCourseId", strcourseid)
-        adpater.SelectCommand = sqlcmd
-        sqlcmd.Connection = v.sqlcon
+        adapter.SelectCommand = sqlcmd
+        sqlcmd.Connection = database.sqlcon
         ' The parameter is reused to hold the procedure's scalar result, so the caller gets what
         ' USP_IsBulkInsertionEnabled returns, not the id passed in.
         strcourseid = sqlcmd.ExecuteScalar
-        v.CloseConnection()
+        database.CloseConnection()
         Return strcourseid
     End Function
     Public Sub IndividualInsertion(ByVal dttable As DataTable, ByVal strcourseid As String)
@@ -58,7 +58,7 @@ Public Class ClsFunctions
             ' this order; the column names are not checked.
             For intcount = 0 To dttable.Rows.Count - 1
                 ' A connection is opened and closed for every row.
-                v.OpenWriterConnection()
+                database.OpenWriterConnection()
                 sqlcmd.Parameters.Clear()
                 sqlcmd.CommandTimeout = 300
                 sqlcmd.CommandType = CommandType.StoredProcedure
@@ -77,16 +77,16 @@ Public Class ClsFunctions
 
 
                 sqlcmd.Parameters.AddWithValue("@CourseID", strcourseid)
-                adpater.SelectCommand = sqlcmd
-                sqlcmd.Connection = v.sqlcon
+                adapter.SelectCommand = sqlcmd
+                sqlcmd.Connection = database.sqlcon
                 sqlcmd.ExecuteNonQuery()
-                v.CloseConnection()
+                database.CloseConnection()
             Next
         Catch ex As Exception
             ' The error is logged and not rethrown, so rows inserted before the failure stay and
             ' the remaining rows are skipped.
             log.Error(Frmlogin.authorid + " " + "In ClsFunctions IndividualInsertion Method :" + ex.Message)
-            v.CloseConnection()
+            database.CloseConnection()
 
 
         End Try
