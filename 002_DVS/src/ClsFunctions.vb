@@ -91,7 +91,6 @@ Public Class ClsFunctions
 
         End Try
     End Sub
-    ''For the bug id : 3375
     Public Function getdistinctrecords(ByVal dttable As DataTable)
         Dim view As DataView = dttable.DefaultView
         view.ToTable(True, "vcQuestionID")
