@@ -76,7 +76,7 @@ Public Class clsOfflineEvaluation
 
     End Sub
 
-    Private Sub getValuationFieldValues()
+    Private Sub getEvaluatorDetails()
         Try
             ObjValuation.OpenConnection()
             sqlcmd.Parameters.Clear()
@@ -99,7 +99,7 @@ Public Class clsOfflineEvaluation
         End Try
     End Sub
 
-    Private Sub getValuationFieldnames()
+    Private Sub getEvaluatorCourses()
         Try
             ObjValuation.OpenConnection()
             sqlcmd.Parameters.Clear()
@@ -280,7 +280,7 @@ Public Class clsOfflineEvaluation
     ''' Saves one image per row to the question folder, then a subfolder named from one column, then
     ''' a file named from another column plus an extension. Each subfolder is created on demand.
     ''' </summary>
-    Public Sub getGetQuestionImages()
+    Public Sub getQuestionImages()
         Try
             Dim mds As New DataSet
             Dim folderpath As String = String.Empty
@@ -628,7 +628,7 @@ Public Class clsOfflineEvaluation
     End Sub
 
     ''' <summary>
-    ''' Works like getGetQuestionImages, but keeps the image rows in dsoffevaluation and saves under
+    ''' Works like getQuestionImages, but keeps the image rows in dsoffevaluation and saves under
     ''' the valuation folder. A bad row here also ends the loop for all later rows.
     ''' </summary>
     Private Sub getValuationImages()
@@ -685,15 +685,15 @@ Public Class clsOfflineEvaluation
     Public Function getOfflineEvaluationDataset() As DataSet
         getgetValuationFieldValues()
         getValuationImages()
-        getValuationFieldValues()
-        getValuationFieldnames()
+        getEvaluatorDetails()
+        getEvaluatorCourses()
         Getoffvaluationtemplates()
         GetQuestionPapercountInstitution()
         GetQuestionPapercount()
         getQuestionid()
         getQuestionCategory()
         getSubjectiveQuestion()
-        getGetQuestionImages()
+        getQuestionImages()
         GetOfflineQpDetails()
         getQOfflinetemplatedetails()
         getOfflinemarkforquestions()
