@@ -26,7 +26,6 @@ Public Class QuestionNumber
         If STRReadConnString = "" Then
             Dim STRConn As New ArrayList
             Dim STRConnString As New ArrayList
-            Dim objencrypt As New Object
             Dim strKey As String
             strKey = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText281()))
             authenticationService.Url = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText271()))
@@ -44,7 +43,6 @@ Public Class QuestionNumber
         If STRWriteConnString = "" Then
             Dim STRConn As New ArrayList
             Dim STRConnString As New ArrayList
-            Dim objencrypt As New Object
             Dim strKey As String
             strKey = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText280()))
             authenticationService.Url = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText271()))
@@ -63,7 +61,6 @@ Public Class QuestionNumber
             STRLocationCode = locationcode
             Dim STRConn As New ArrayList
             Dim STRConnString As New ArrayList
-            Dim objencrypt As New Object
             Dim strKey As String
             If locationcode.Length = 0 Then
                 strKey = System.Configuration.ConfigurationSettings.AppSettings(CStr(StringTable.DecodeText270()))

@@ -1415,8 +1415,7 @@ Public Class Valuation
             sqlcmd.CommandType = CommandType.StoredProcedure
             sqlcmd.CommandText = CStr(StringTable.DecodeText011())
             sqlcmd.Parameters.AddWithValue(CStr(StringTable.ReadTextAt86440Len18()), strauthorid)
-            Dim intconf As Integer = Valuation.intattendance
-            sqlcmd.Parameters.AddWithValue(CStr(StringTable.DecodeStringAt85456Length10()), intconf)
+            sqlcmd.Parameters.AddWithValue(CStr(StringTable.DecodeStringAt85456Length10()), Valuation.intattendance)
             sqlda.SelectCommand = sqlcmd
             sqlcmd.Connection = sqlcon
             strAttendance = sqlcmd.ExecuteScalar

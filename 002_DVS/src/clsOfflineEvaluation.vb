@@ -220,7 +220,6 @@ Public Class clsOfflineEvaluation
     Public Sub getQuestionCategory()
 
         Try
-            Dim mds As New DataSet
             ObjValuation.OpenWriterConnection()
             sqlcmd.Parameters.Clear()
             sqlcmd.CommandTimeout = 300
@@ -462,8 +461,6 @@ Public Class clsOfflineEvaluation
         filename = AppDomain.CurrentDomain.BaseDirectory
         filename = filename + CStr(StringTable.ReadTextAt79086Len6())
         Try
-            Dim myds As New DataSet
-            Dim savename As String = String.Empty
             ObjValuation.OpenWriterConnection()
             sqlcmd.Parameters.Clear()
             sqlcmd.CommandTimeout = 300
@@ -538,8 +535,6 @@ Public Class clsOfflineEvaluation
         filename = AppDomain.CurrentDomain.BaseDirectory
         filename = filename + CStr(StringTable.DecodeStringAt10718Length18())
         Try
-            Dim myds As New DataSet
-            Dim savename As String = String.Empty
             ObjValuation.OpenWriterConnection()
             sqlcmd.Parameters.Clear()
             sqlcmd.CommandTimeout = 300
