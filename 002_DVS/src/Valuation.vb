@@ -699,7 +699,7 @@ Public Class Valuation
 
 
     Public Function getAppsettingsValues(Optional ByVal path As String = Nothing) As Object
-        Dim ss As String
+        Dim missingSettings As String
         Try
             If Frmlogin.isOffline = False Then
                 OpenConnection()
@@ -724,35 +724,35 @@ Public Class Valuation
                 If rows.Length <> 0 Then
                     intMinValuationtime = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText020())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText020())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText021()))
                 If rows.Length <> 0 Then
                     intAutomaticLogout = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText022())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText022())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText023()))
                 If rows.Length <> 0 Then
                     intAutomaticLock = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText024())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText024())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText025()))
                 If rows.Length <> 0 Then
                     strEnableAutologout = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText026())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText026())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText027()))
                 If rows.Length <> 0 Then
                     strEnableAutolock = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText028())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText028())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText029()))
@@ -760,56 +760,56 @@ Public Class Valuation
                     intmaxslotduration = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText030())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText030())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText031()))
                 If rows.Length <> 0 Then
                     intEvaluationTimePerpaper = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText032())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText032())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText033()))
                 If rows.Length <> 0 Then
                     intmaxpapercount = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText034())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText034())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText035()))
                 If rows.Length <> 0 Then
                     intmaskedpagedetails = rows(0).ItemArray(0).ToString.Trim()
                     intTempmaskedpagedetails = intmaskedpagedetails
                 Else
-                    ss = ss + CStr(StringTable.DecodeText036())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText036())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText037()))
                 If rows.Length <> 0 Then
                     intattendance = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText038())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText038())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText039()))
                 If rows.Length <> 0 Then
                     strUniversityname = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText040())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText040())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText041()))
                 If rows.Length <> 0 Then
                     strReviwerlogin = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText042())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText042())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText043()))
                 If rows.Length <> 0 Then
                     strinitialpageofanswerscript = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText044())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText044())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText045()))
@@ -817,42 +817,42 @@ Public Class Valuation
                     intASDownloadTime = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText046())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText046())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText047()))
                 If rows.Length <> 0 Then
                     strFirstLevelEvalMarks = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText048())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText048())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText049()))
                 If rows.Length <> 0 Then
                     strFirstLevelEvalMarksForIndexPage = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText050())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText050())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText051()))
                 If rows.Length <> 0 Then
                     strFirstLevelEvalIDAndName = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText052())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText052())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText053()))
                 If rows.Length <> 0 Then
                     strisMarksInFraction = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText054())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText054())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText055()))
                 If rows.Length <> 0 Then
                     strDrawingsheetsAllowed = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText056())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText056())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText057()))
@@ -860,58 +860,58 @@ Public Class Valuation
                     strViewBEReport = rows(0).ItemArray(0).ToString.Trim()
 
                 Else
-                    ss = ss + CStr(StringTable.DecodeText058())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText058())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText059()))
                 If rows.Length <> 0 Then
                     intPointX = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText060())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText060())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText061()))
                 If rows.Length <> 0 Then
                     intPointy = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText062())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText062())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText063()))
                 If rows.Length <> 0 Then
                     strisSignatureMasked = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText064())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText064())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText065()))
                 If rows.Length <> 0 Then
                     strCreateEMDTable = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText066())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText066())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText067()))
                 If rows.Length <> 0 Then
                     strLoadAnswerScripts = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText068())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText068())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText069()))
                 If rows.Length <> 0 Then
                     strAWSDownload = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText070())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText070())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText071()))
                 If rows.Length <> 0 Then
                     strisOfflineEvaluationAllowed = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText072())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText072())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText073()))
                 If rows.Length <> 0 Then
                     intMarksUploadInterval = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText074())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText074())
                 End If
 
 
@@ -919,145 +919,145 @@ Public Class Valuation
                 If rows.Length <> 0 Then
                     strISAnnotationAllowed = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText076())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText076())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText077()))
                 If rows.Length <> 0 Then
                     strisStripMasking = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText078())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText078())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText079()))
                 If rows.Length <> 0 Then
                     intStripMaskingHeight = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText080())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText080())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText081()))
                 If rows.Length <> 0 Then
                     intStripMaskingWidth = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText082())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText082())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText083()))
                 If rows.Length <> 0 Then
                     intStripMaskingX = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText084())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText084())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText085()))
                 If rows.Length <> 0 Then
                     intStripMaskingY = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText086())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText086())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText087()))
                 If rows.Length <> 0 Then
                     intBitonal = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText088())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText088())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText089()))
                 If rows.Length <> 0 Then
                     intInternetCheck = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText090())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText090())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText091()))
                 If rows.Length <> 0 Then
                     strEnableAuthorLogin = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText092())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText092())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText093()))
                 If rows.Length <> 0 Then
                     strEnableDownloadOption = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText094())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText094())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText095()))
                 If rows.Length <> 0 Then
                     strOTPOnLogin = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText096())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText096())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText097()))
                 If rows.Length <> 0 Then
                     SMSURL = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText098())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText098())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText099()))
                 If rows.Length <> 0 Then
                     SMSUid = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText100())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText100())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText101()))
                 If rows.Length <> 0 Then
                     SMSPwd = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText102())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText102())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText103()))
                 If rows.Length <> 0 Then
                     SMSSender = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText104())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText104())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText105()))
                 If rows.Length <> 0 Then
                     intOTPExpiryInMins = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText106())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText106())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText107()))
                 If rows.Length <> 0 Then
                     intOTPResendCounter = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText108())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText108())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText109()))
                 If rows.Length <> 0 Then
                     strEnableSessionManagement = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText110())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText110())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText111()))
                 If rows.Length <> 0 Then
                     intSessionDuration = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText112())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText112())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText113()))
                 If rows.Length <> 0 Then
                     intSessionTimeOut = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText114())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText114())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText115()))
                 If rows.Length <> 0 Then
                     strAnnotationinAllPages = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText116())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText116())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText117()))
                 If rows.Length <> 0 Then
                     strAllowScrollingNews = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText118())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText118())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText119()))
                 If rows.Length <> 0 Then
                     strContactDetails = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText120())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText120())
                 End If
 
 
@@ -1065,52 +1065,52 @@ Public Class Valuation
                 If rows.Length <> 0 Then
                     intMaxASAllowedForAllocation = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText122())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText122())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText123()))
                 If rows.Length <> 0 Then
                     strIsSelfAllocationAllowed = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText124())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText124())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText125()))
                 If rows.Length <> 0 Then
                     strIsSelfDeAllocationAllowed = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText126())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText126())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText127()))
                 If rows.Length <> 0 Then
                     strIsSelfDownloadAllowed = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText128())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText128())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText129()))
                 If rows.Length <> 0 Then
                     strMandatoryTimeEvaluation = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText130())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText130())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText131()))
                 If rows.Length <> 0 Then
                     strFAQ = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText132())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText132())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText133()))
                 If rows.Length <> 0 Then
                     strIsModeratorSelfAllocationAllowed = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText134())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText134())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText135()))
                 If rows.Length <> 0 Then
                     strIsModeratorSelfDeAllocationAllowed = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText136())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText136())
                 End If
 
 
@@ -1118,236 +1118,236 @@ Public Class Valuation
                 If rows.Length <> 0 Then
                     strAllowMissMatchPageIDForValuation = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText138())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText138())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText139()))
                 If rows.Length <> 0 Then
                     intStripMaskingR = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText140())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText140())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText141()))
                 If rows.Length <> 0 Then
                     intStripMaskingG = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText142())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText142())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText143()))
                 If rows.Length <> 0 Then
                     intStripMaskingB = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText144())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText144())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText145()))
                 If rows.Length <> 0 Then
                     intGraphBarCodeMaskingHeight = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText146())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText146())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText147()))
                 If rows.Length <> 0 Then
                     intGraphBarCodeMaskingWidth = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText148())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText148())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText149()))
                 If rows.Length <> 0 Then
                     intStripGraphBarCodeMaskingX = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText150())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText150())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText151()))
                 If rows.Length <> 0 Then
                     intGraphBarCodeMaskingY = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText152())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText152())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText153()))
                 If rows.Length <> 0 Then
                     strViewAnnotationAsModerator = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText154())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText154())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText155()))
                 If rows.Length <> 0 Then
                     strAllowPagesForMandatoryAnnotation = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText156())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText156())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText157()))
                 If rows.Length <> 0 Then
                     strDisableAutoRejection = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText158())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText158())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText159()))
                 If rows.Length <> 0 Then
                     strAnnotationColorPicker = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText160())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText160())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText161()))
                 If rows.Length <> 0 Then
                     strEnableRecheckingSummary = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText162())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText162())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText163()))
                 If rows.Length <> 0 Then
                     strInsertionofMarksXMLFile = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText164())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText164())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText165()))
                 If rows.Length <> 0 Then
                     strEnableDownloadButton = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText166())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText166())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText167()))
                 If rows.Length <> 0 Then
                     strEnableFAQButton = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText168())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText168())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText169()))
                 If rows.Length <> 0 Then
                     strEditAllMarksAtModeration = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText170())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText170())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText171()))
                 If rows.Length <> 0 Then
                     strMandatoryHardwareAuthentication = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText172())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText172())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText173()))
                 If rows.Length <> 0 Then
                     strDisableCurrentAvailableASCount = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText174())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText174())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText175()))
                 If rows.Length <> 0 Then
                     strAllowReviwerToAllocate = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText176())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText176())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText177()))
                 If rows.Length <> 0 Then
                     strAutomaticAllocation = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText178())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText178())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText179()))
                 If rows.Length <> 0 Then
                     strAllocationofMultipleSubjects = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText180())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText180())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText181()))
                 If rows.Length <> 0 Then
                     strLoadCrystalReport = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText182())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText182())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText183()))
                 If rows.Length <> 0 Then
                     strFacultyEvaluationSameCenter = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText184())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText184())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText185()))
                 If rows.Length <> 0 Then
                     strCenterWiseSubjectASCount = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText186())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText186())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText187()))
                 If rows.Length <> 0 Then
                     strMaskLastPage = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText188())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText188())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText189()))
                 If rows.Length <> 0 Then
                     strAutoASPulish = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText190())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText190())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText191()))
                 If rows.Length <> 0 Then
                     strDisplayASID = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText192())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText192())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText193()))
                 If rows.Length <> 0 Then
                     intASImageBufferSize = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText194())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText194())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText195()))
                 If rows.Length <> 0 Then
                     strEnableRecheckingQuestions = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText196())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText196())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText197()))
                 If rows.Length <> 0 Then
                     strEnableLevelofRecheckingQuestion = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText198())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText198())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText199()))
                 If rows.Length <> 0 Then
                     strEditLevelofRecheckingQuestionMarks = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText200())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText200())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText201()))
                 If rows.Length <> 0 Then
                     strEnablePhotoCopyStudentsView = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText202())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText202())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText203()))
                 If rows.Length <> 0 Then
                     strApproveRechecking = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText204())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText204())
                 End If
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText205()))
                 If rows.Length <> 0 Then
                     strCheckforNAMandatory = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText206())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText206())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText207()))
                 If rows.Length <> 0 Then
                     strCheckAllQuestionMarkedNA = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText208())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText208())
                 End If
 
                 rows = ds.Tables(CStr(StringTable.DecodeText018())).Select(CStr(StringTable.DecodeText209()))
                 If rows.Length <> 0 Then
                     strEvaluatorReviewerRemarks = rows(0).ItemArray(0).ToString.Trim()
                 Else
-                    ss = ss + CStr(StringTable.DecodeText210())
+                    missingSettings = missingSettings + CStr(StringTable.DecodeText210())
                 End If
 
             End If
-            Logger.Info(ss)
+            Logger.Info(missingSettings)
 
 
         Catch sqlEx As Exception
