@@ -181,7 +181,7 @@ namespace Annotation
             if (NetRectangle.Width != 0)
             {
                 int count = graphicsList.Count;
-                bool flagCheck = false;
+                bool hitsSelection = false;
                 int iDel = 0;
                 deleteIndexAt = new ArrayList();
 
@@ -205,22 +205,22 @@ namespace Annotation
                     // The stroke's closed region is tested against the selection rectangle. Any
                     // overlap counts, so a stroke that only touches the rectangle is still
                     // removed.
-                    flagCheck = AreaRegion.IsVisible(NetRectangle);
+                    hitsSelection = AreaRegion.IsVisible(NetRectangle);
                     
-                    bool checkFlag = false;
-                    if (flagCheck)
+                    bool ownedBySelectedBox = false;
+                    if (hitsSelection)
                     {
                         // Only strokes owned by the picture box that was last marked with the
                         // pointer may be removed. A stroke on another box that overlaps the same
                         // coordinates is left alone.
-                        foreach (int enumTrave in deleteIndexAt)
+                        foreach (int ownedIndex in deleteIndexAt)
                         {
-                            if (enumTrave == i)
+                            if (ownedIndex == i)
                             {
-                                checkFlag = true;
+                                ownedBySelectedBox = true;
                             }
                         }
-                        if (checkFlag)
+                        if (ownedBySelectedBox)
                         {
                             // The entry is swapped for an empty list instead of being removed, which
                             // keeps the index pairing with FinalList. Draw skips lists with fewer
@@ -522,8 +522,8 @@ namespace Annotation
 
             int intX = 0;
             int intY = 0;
-                int i = 0;
-                int j = 0;
+                int x = 0;
+                int y = 0;
 
                 System.Collections.IEnumerator enumerator = pArray.GetEnumerator();
                 {
@@ -536,11 +536,11 @@ namespace Annotation
 
                     while (enumerator.MoveNext())
                     {
-                        i = ((Point)enumerator.Current).X;
-                        j = ((Point)enumerator.Current).Y;
-                        AreaPath.AddLine(intX, intY, i, j);
-                        intX = i;
-                        intY = j;
+                        x = ((Point)enumerator.Current).X;
+                        y = ((Point)enumerator.Current).Y;
+                        AreaPath.AddLine(intX, intY, x, y);
+                        intX = x;
+                        intY = y;
                     }
                 }
                 // Closing the figure joins the last point back to the first. This gives an open

@@ -65,16 +65,16 @@ namespace Annotation
             if (NetRectangle.Size.Width != 0)
             {
                 int Index = graphicsList.Count;
-                bool flag;
-                bool HasSelection;
+                bool hitsSelection;
+                bool ownedBySelectedBox;
                 // Collects the graphicsList indices whose owner in the parallel FinalList is the
                 // selected picture box.
                 deleteIndexAt = new ArrayList();
                 for (int o = 0; o < FinalList.Count; o++)
                 {
                     PictureBox pi = (PictureBox)FinalList[o];
-                    string ss = pi.Name;
-                    if (strCurrentPictureBox == ss)
+                    string boxName = pi.Name;
+                    if (strCurrentPictureBox == boxName)
                     {
                         deleteIndexAt.Add(o);
                     }
@@ -86,19 +86,19 @@ namespace Annotation
                     CreateObjects((ArrayList)graphicsList[i]);
                     // AreaRegion is the closed figure built by CreateObjects, so a hit means the
                     // rectangle meets the area enclosed by the stroke, or its line.
-                    flag = AreaRegion.IsVisible(NetRectangle);
-                    HasSelection = false;
-                    if (flag)
+                    hitsSelection = AreaRegion.IsVisible(NetRectangle);
+                    ownedBySelectedBox = false;
+                    if (hitsSelection)
                     {
-                        foreach (int x in deleteIndexAt)
+                        foreach (int ownedIndex in deleteIndexAt)
                         {
-                            if (x == i)
+                            if (ownedIndex == i)
                             {
-                                HasSelection = true;
+                                ownedBySelectedBox = true;
                             }
                         }
 
-                        if (HasSelection)
+                        if (ownedBySelectedBox)
                         {
                             DeleteSelection(i);
                         }
@@ -301,7 +301,7 @@ namespace Annotation
                         PictureBox pictureBox = (PictureBox)PictureboxID[i];
 
                         // Each box is passed by name along with the box being painted.
-                        // CreatePoints1 only loads rows when the two match, so each paint loads
+                        // CreatePoints only loads rows when the two match, so each paint loads
                         // only the sender's strokes.
                         LoadAnnotations(pictureBox.Name, pictureBox.CreateGraphics(), Color.Black, sender);
                     }
@@ -324,7 +324,7 @@ namespace Annotation
 
         private void LoadAnnotations(string PictureboxName, Graphics g, Color clr, object sender)
         {
-            CreatePoints1(PictureboxName, g, clr, sender);
+            CreatePoints(PictureboxName, g, clr, sender);
         }
 
         #endregion Zoom Event handl;er
@@ -344,10 +344,10 @@ namespace Annotation
 
         #region Create XML Points
 
-        private void CreatePoints1(string PictureboxName, Graphics g, Color clr, object sender)
+        private void CreatePoints(string PictureboxName, Graphics g, Color clr, object sender)
         {
-            PictureBox pro = (PictureBox)sender;
-            string PBName = pro.Name;
+            PictureBox paintedBox = (PictureBox)sender;
+            string PBName = paintedBox.Name;
             if (PBName == PictureboxName)
             {
                 DataRow[] dr = null;
@@ -358,9 +358,9 @@ namespace Annotation
                 DataRow[] drPic = dtGraphicPointsDetails.Select("PictureBoxID='" + safeName + "'");
                 dtPoint = new DataTable();
                 dtPoint.Columns.Add("Index");
-                foreach (DataRow QuestionRow in drPic)
+                foreach (DataRow pointRow in drPic)
                 {
-                    dtPoint.ImportRow(QuestionRow);
+                    dtPoint.ImportRow(pointRow);
                 }
 
                 DataView view = dtPoint.DefaultView;
@@ -395,14 +395,14 @@ namespace Annotation
 
         public void Draw(Graphics g, object sender)
         {
-            PictureBox pro = (PictureBox)sender;
+            PictureBox paintedBox = (PictureBox)sender;
             // indexAt holds the graphicsList indices owned by the box being painted.
             indexAt = new ArrayList();
             for (int i = 0; i < FinalList.Count; i++)
             {
                 PictureBox p1 = (PictureBox)FinalList[i];
                 string PBName = p1.Name;
-                if (pro.Name == PBName)
+                if (paintedBox.Name == PBName)
                 {
                     indexAt.Add(i);
                     if (strCurrentPictureBox == PBName)
@@ -531,7 +531,7 @@ namespace Annotation
                     // same index is used for both.
                     if (FinalList.Count > 0)
                     {
-                        PictureBox pro = (PictureBox)FinalList[i];
+                        PictureBox ownerBox = (PictureBox)FinalList[i];
 
                         ArrayList ar = (ArrayList)graphicsList[i];
                         IEnumerator enumerator = ar.GetEnumerator();
@@ -543,7 +543,7 @@ namespace Annotation
                             y = ((Point)enumerator.Current).Y;
                             drGraphicsRow = dtGraphicsDetails.NewRow();
                             drGraphicsRow["Index"] = i + 1;
-                            drGraphicsRow["PictureBoxID"] = pro.Name;
+                            drGraphicsRow["PictureBoxID"] = ownerBox.Name;
                             drGraphicsRow["pointX"] = x;
                             drGraphicsRow["pointY"] = y;
                             dtGraphicsDetails.Rows.Add(drGraphicsRow);
@@ -562,7 +562,7 @@ namespace Annotation
 
         /// <summary>
         /// All four columns are untyped, so their values are stored and read back as strings. This
-        /// is why Index is compared as a quoted string in CreatePoints1.
+        /// is why Index is compared as a quoted string in CreatePoints.
         /// </summary>
         private void CreateXMLTable()
         {

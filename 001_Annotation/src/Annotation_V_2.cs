@@ -119,7 +119,7 @@ namespace Annotation
             if (NetRectangle.Size.Width != 0)
             {
                 int graphicsListCount = graphicsList.Count;
-                bool deleteobjectcontains = false;
+                bool hitsSelection = false;
                 int selectedtextBoxIndex = 0;
                 // This list is rebuilt on each call to hold every graphicsList index whose owner
                 // box has the selected name.
@@ -145,20 +145,20 @@ namespace Annotation
                     // AreaRegion comes from CreateObjects for stroke i. The test is true when the
                     // selection rectangle overlaps the closed area the stroke outlines, not only
                     // its drawn line.
-                    deleteobjectcontains = AreaRegion.IsVisible(NetRectangle);
-                    bool foundDuplicate = false;
-                    if (deleteobjectcontains)
+                    hitsSelection = AreaRegion.IsVisible(NetRectangle);
+                    bool ownedBySelectedBox = false;
+                    if (hitsSelection)
                     {
                         // Only strokes owned by the box that was last selected in Pointer mode are
                         // deleted. Hits on strokes of other boxes are ignored.
-                        foreach (int j in deleteIndexAt)
+                        foreach (int ownedIndex in deleteIndexAt)
                         {
-                            if (j == i)
+                            if (ownedIndex == i)
                             {
-                                foundDuplicate = true;
+                                ownedBySelectedBox = true;
                             }
                         }
-                        if (foundDuplicate == true)
+                        if (ownedBySelectedBox == true)
                         { 
                             DeleteSelection(i);
                         }
@@ -365,7 +365,7 @@ namespace Annotation
                 MoveIndex = -1;
                 PictureBox pb = (PictureBox)sender;
                 int graphicsListCount = graphicsList.Count;
-                bool inputContains = false;
+                bool hitsSelection = false;
                 int intSelectedObj = 0;
                 
                 deleteIndexAt = new ArrayList();
@@ -392,19 +392,19 @@ namespace Annotation
                     lastPoint.Y = CurrentLocationY + 15;
                     NetRectangle = DrawRectangle.GetNormalizedRectangle(startPoint, lastPoint);
 
-                    inputContains = AreaRegion.IsVisible(NetRectangle);
-                    bool foundDuplicate = false;
-                    if (inputContains)
+                    hitsSelection = AreaRegion.IsVisible(NetRectangle);
+                    bool ownedByClickedBox = false;
+                    if (hitsSelection)
                     {
-                        foreach (int j in deleteIndexAt)
+                        foreach (int ownedIndex in deleteIndexAt)
                         {
-                            if (j == i)
+                            if (ownedIndex == i)
                             {
-                                foundDuplicate = true;
+                                ownedByClickedBox = true;
                             }
                         }
 
-                        if (foundDuplicate == true)
+                        if (ownedByClickedBox == true)
                         {
                             // The loop runs downward and overwrites MoveIndex on each hit. After
                             // the loop it holds the lowest matching index in this box, or -1 if
@@ -565,21 +565,21 @@ namespace Annotation
 
                     dtPoint = new DataTable();
                     dtPoint.Columns.Add("Index");
-                    foreach (DataRow Index in dr)
+                    foreach (DataRow pointRow in dr)
                     {
-                        dtPoint.ImportRow(Index);
+                        dtPoint.ImportRow(pointRow);
                     }
                     DataView view = dtPoint.DefaultView;
 
                     // ToTable with distinct set to true gives one row per Index value. Each row
                     // here stands for one saved stroke of this box.
-                    DataTable Point = view.ToTable(true, new string[] { "Index" });
+                    DataTable strokeNumbers = view.ToTable(true, new string[] { "Index" });
 
-                    for (int j = 0; j < Point.Rows.Count; j++)
+                    for (int j = 0; j < strokeNumbers.Rows.Count; j++)
                     {
                         // Index is compared as text, since CreateXMLTable leaves the columns
                         // untyped.
-                        dr = dtGraphicPointsDetails.Select("PictureBoxID='" + escapedName + "' and Index= '" + Point.Rows[j].ItemArray[0] + "'");
+                        dr = dtGraphicPointsDetails.Select("PictureBoxID='" + escapedName + "' and Index= '" + strokeNumbers.Rows[j].ItemArray[0] + "'");
 
                         if (dr.Length > 0)
                         {

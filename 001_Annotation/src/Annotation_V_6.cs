@@ -198,7 +198,7 @@ namespace Annotation
                 if (NetRectangle.Size.Width != 0)
                 {
                     int count = graphicsList.Count;
-                    bool foundAt = false;
+                    bool hitsSelection = false;
                     int indAt = 0;
                     deleteIndexAt = new ArrayList();
 
@@ -218,20 +218,20 @@ namespace Annotation
                     for (int i = count - 1; i >= 0; --i)
                     {
                         CreateObjects((ArrayList)graphicsList[i]);
-                        foundAt = AreaRegion.IsVisible(NetRectangle);//Check if the selected points are with in the drawn annotation
+                        hitsSelection = AreaRegion.IsVisible(NetRectangle);//Check if the selected points are with in the drawn annotation
 
-                        bool indexExit = false;
-                        if (foundAt == true)//Check if the selected index is in the arraylist of already drawn annotations
+                        bool ownedBySelectedBox = false;
+                        if (hitsSelection == true)//Check if the selected index is in the arraylist of already drawn annotations
                         {
-                            foreach (int index in deleteIndexAt)
+                            foreach (int ownedIndex in deleteIndexAt)
                             {
-                                if (index == i)
+                                if (ownedIndex == i)
                                 {
-                                    indexExit = true;
+                                    ownedBySelectedBox = true;
                                 }
                             }
 
-                            if (indexExit == true)
+                            if (ownedBySelectedBox == true)
                             {
                                 if (DeleteSelection(i) == true)//Remove point array from the list of the selected annotation index
                                 {
@@ -441,8 +441,8 @@ namespace Annotation
             {
                 if (MoveIndex != -1)
                 {
-                    ArrayList ar = (ArrayList)graphicsList[MoveIndex];
-                    int cnt = ar.Count;
+                    ArrayList strokePoints = (ArrayList)graphicsList[MoveIndex];
+                    int cnt = strokePoints.Count;
 
                     for (int i = 0; i < cnt; ++i)
                     {
@@ -452,13 +452,13 @@ namespace Annotation
                         // by (4, -3).
                         int x = deltaX - lastPoint.X;
                         int y = deltaY - lastPoint.Y;
-                        Point p = new Point(((Point)ar[i]).X + x, ((Point)ar[i]).Y + y);
-                        ar[i] = p;
+                        Point p = new Point(((Point)strokePoints[i]).X + x, ((Point)strokePoints[i]).Y + y);
+                        strokePoints[i] = p;
 
                     }
 
                     graphicsList.RemoveAt(MoveIndex);
-                    graphicsList.Insert(MoveIndex, ar);
+                    graphicsList.Insert(MoveIndex, strokePoints);
 
                     PictureBox pBox = (PictureBox)PictureboxID[MoveIndex];
                     pBox.Invalidate();
@@ -508,7 +508,7 @@ namespace Annotation
                 PictureBox s = (PictureBox)sender;
 
                 int count = graphicsList.Count;
-                bool foundAt = false;
+                bool hitsSelection = false;
                 int indAt = 0;
                 deleteIndexAt = new ArrayList();
 
@@ -534,20 +534,20 @@ namespace Annotation
                     lastPoint.Y = CurrentLocationY + 20;
                     NetRectangle = DrawRectangle.GetNormalizedRectangle(startPoint, lastPoint);
 
-                    foundAt = AreaRegion.IsVisible(NetRectangle);//Check if the selected points are with in the drawn annotation
+                    hitsSelection = AreaRegion.IsVisible(NetRectangle);//Check if the selected points are with in the drawn annotation
 
-                    bool indexExit = false;
-                    if (foundAt == true)
+                    bool ownedByClickedBox = false;
+                    if (hitsSelection == true)
                     {
-                        foreach (int index in deleteIndexAt)
+                        foreach (int ownedIndex in deleteIndexAt)
                         {
-                            if (index == i)
+                            if (ownedIndex == i)
                             {
-                                indexExit = true;
+                                ownedByClickedBox = true;
                             }
                         }
 
-                        if (indexExit == true)
+                        if (ownedByClickedBox == true)
                         {
                             // The loop counts down and never breaks, so MoveIndex ends on the
                             // lowest matching index, the earliest stroke on this box that the
@@ -756,9 +756,9 @@ namespace Annotation
                     dtPoint = new DataTable();
                     dtPoint.Columns.Add("Index");
 
-                    foreach (DataRow drr in drPBID)
+                    foreach (DataRow pointRow in drPBID)
                     {
-                        dtPoint.ImportRow(drr);
+                        dtPoint.ImportRow(pointRow);
                     }
 
                     DataView dv = dtPoint.DefaultView;
@@ -766,11 +766,11 @@ namespace Annotation
                     // dtPoint has only an Index column, so ImportRow keeps just each row's Index,
                     // and the distinct view yields one value per stroke. Rows with Index 1, 1, 1,
                     // 2, 2 for one box give strokes 1 and 2, with three and two points.
-                    DataTable dt = dv.ToTable(true, "Index");
+                    DataTable strokeNumbers = dv.ToTable(true, "Index");
 
-                    for (int i = 0; i < dt.Rows.Count; i++)
+                    for (int i = 0; i < strokeNumbers.Rows.Count; i++)
                     {
-                        dr = dtGraphicPointsDetails.Select("PictureBoxID='" + PictureboxName + "' and Index= '" + dt.Rows[i].ItemArray[0] + "'");
+                        dr = dtGraphicPointsDetails.Select("PictureBoxID='" + PictureboxName + "' and Index= '" + strokeNumbers.Rows[i].ItemArray[0] + "'");
 
                         if (dr.Length > 0)
                         {
@@ -829,12 +829,12 @@ namespace Annotation
                 int index = graphicsList.Count;
                 for (int i = 0; i < indexAt.Count; i++)
                 {
-                    int deleteIndex = (int)indexAt[i];
-                    ArrayList arValue = (ArrayList)graphicsList[deleteIndex];
+                    int strokeIndex = (int)indexAt[i];
+                    ArrayList arValue = (ArrayList)graphicsList[strokeIndex];
                     // Strokes of one point or fewer produce no line and are skipped.
                     if (arValue.Count > 1)
                     {
-                        DrawGraphics(g, (ArrayList)graphicsList[deleteIndex], UserSelectedColor);
+                        DrawGraphics(g, (ArrayList)graphicsList[strokeIndex], UserSelectedColor);
                     }
                 }
             }

@@ -454,11 +454,11 @@ namespace Annotation
                     for (int j = 0; j < FinalList.Count; j++)
                     {
                         PictureBox item = (PictureBox)FinalList[j];
-                         string pic = item.Name;
+                         string boxName = item.Name;
 
                         // strCurrentPictureBox is the box of the last Pointer release, so only
                         // strokes on that box can be deleted.
-                        if (strCurrentPictureBox == pic)
+                        if (strCurrentPictureBox == boxName)
                         {
                             deleteIndexAt.Add(j);
                         }
@@ -474,13 +474,13 @@ namespace Annotation
                         // area the stroke encloses, counts as a hit.
                         if (boolIntersecting = this.AreaRegion.IsVisible(this.NetRectangle))
                         {
-                            bool blnValid = false;
-                            foreach (int item in deleteIndexAt)
+                            bool ownedBySelectedBox = false;
+                            foreach (int ownedIndex in deleteIndexAt)
                             {
-                                if (item == i)
-                                    blnValid = true;
+                                if (ownedIndex == i)
+                                    ownedBySelectedBox = true;
                             }
-                            if (blnValid)
+                            if (ownedBySelectedBox)
                             {
                                 this.DeleteSelection(i);
                             }
@@ -696,17 +696,16 @@ namespace Annotation
                     // Moves the whole stroke that SelectAt chose; -1 means the double-click hit no
                     // stroke.
                     ArrayList pointsArrayList = (ArrayList)graphicsList[MoveIndex];
-                    int X = pointsArrayList.Count;
-                    int index = new int();
+                    int pointCount = pointsArrayList.Count;
+                    int strokeColor = new int();
                     int i = 0;
 
-                    for (int tmpPoint = 0; tmpPoint < X; tmpPoint++)
+                    for (int tmpPoint = 0; tmpPoint < pointCount; tmpPoint++)
                     {
                         // Finds the stroke's colour: the first of its points that has a row
-                        // supplies column 4 (RGB). Once index is non-zero, later points are not
-                        // looked up. Despite its name, index holds that colour, not a list
-                        // position.
-                        if (index == 0)
+                        // supplies column 4 (RGB). Once strokeColor is non-zero, later points are
+                        // not looked up.
+                        if (strokeColor == 0)
                         {
                             if (this.dtGraphicsDetails != null)
                             {
@@ -715,13 +714,13 @@ namespace Annotation
                                 if (dr != null)
                                 {
                                     if (dr.Length > 0)
-                                        index = System.Convert.ToInt32(dr[0].ItemArray[4]);
+                                        strokeColor = System.Convert.ToInt32(dr[0].ItemArray[4]);
                                 }
                             }
                         }
                         i++;
                     }
-                    for (i = 0; i < X; i++)
+                    for (i = 0; i < pointCount; i++)
                     {
                         // The shift is the pointer travel since the last MouseMove, which left its
                         // position in lastPoint. With lastPoint (100,50) and the pointer at
@@ -733,7 +732,7 @@ namespace Annotation
                         // Each moved point gets a new row carrying the stroke's colour, so
                         // DrawGraphics' coordinate lookup still finds a colour at the new
                         // position. Rows for the old positions stay in the table.
-                        this.addGraphicsColor(pt.X, pt.Y, 1, "", index);
+                        this.addGraphicsColor(pt.X, pt.Y, 1, "", strokeColor);
 
                         pointsArrayList[i] = pt;
                     }
@@ -809,9 +808,9 @@ namespace Annotation
                 for (int i = 0; i < FinalList.Count; i++)
                 {
                     PictureBox item = (PictureBox)FinalList[i];
-                    string PictureBoxID = item.Name;
+                    string boxName = item.Name;
 
-                    if (pic.Name == PictureBoxID)
+                    if (pic.Name == boxName)
                     {
                         deleteIndexAt.Add(i);
                     }
@@ -832,13 +831,13 @@ namespace Annotation
 
                     if (boolIntersecting = this.AreaRegion.IsVisible(this.NetRectangle))
                     {
-                        bool blnValid = false;
-                        foreach (int item in deleteIndexAt)
+                        bool ownedByClickedBox = false;
+                        foreach (int ownedIndex in deleteIndexAt)
                         {
-                            if (item == i)
-                                blnValid = true;
+                            if (ownedIndex == i)
+                                ownedByClickedBox = true;
                         }
-                        if (blnValid)
+                        if (ownedByClickedBox)
                         {
                                 MoveIndex = i;
                         }
@@ -1029,8 +1028,8 @@ namespace Annotation
         {
             try
             {
-                PictureBox pictureBoxname = (System.Windows.Forms.PictureBox)sender;
-                string strPictureBoxID = pictureBoxname.Name;
+                PictureBox paintedBox = (System.Windows.Forms.PictureBox)sender;
+                string strPictureBoxID = paintedBox.Name;
                 // Only the box being painted is loaded, and its strokes are attached to sender.
                 if (strPictureBoxID == PictureboxName)
                 {
@@ -1052,12 +1051,12 @@ namespace Annotation
                     }
 
                     DataView viewObj = this.dtPoint.DefaultView;
-                    DataTable table2 = viewObj.ToTable(true, "Index");
-                    for (int rowIndex = 0; rowIndex < table2.Rows.Count; rowIndex++)
+                    DataTable strokeNumbers = viewObj.ToTable(true, "Index");
+                    for (int rowIndex = 0; rowIndex < strokeNumbers.Rows.Count; rowIndex++)
                     {
                         // Returns one stroke's points in table order, which is the order they were
                         // written.
-                        dr = this.dtGraphicPointsDetails.Select("PictureBoxID='" + strFilterName + "'" + " and Index= '" + table2.Rows[rowIndex].ItemArray[0].ToString().Replace("'", "''") + "'");
+                        dr = this.dtGraphicPointsDetails.Select("PictureBoxID='" + strFilterName + "'" + " and Index= '" + strokeNumbers.Rows[rowIndex].ItemArray[0].ToString().Replace("'", "''") + "'");
                         if (dr.Length > 0)
                         {
                             this.pointArray = new ArrayList();
@@ -1091,19 +1090,19 @@ namespace Annotation
         {
             try
             {
-                PictureBox pi = (System.Windows.Forms.PictureBox)sender;
+                PictureBox paintedBox = (System.Windows.Forms.PictureBox)sender;
                 // indexAt lists the graphicsList positions whose entries belong to the box being
                 // painted.
                 indexAt = new ArrayList();
                 for (int j = 0; j < FinalList.Count; j++)
                 {
                     PictureBox item = (PictureBox)FinalList[j];
-                    string pic = item.Name;
+                    string boxName = item.Name;
                     
-                    if (pi.Name == pic)
+                    if (paintedBox.Name == boxName)
                     {
                         indexAt.Add(j);
-                        if (strCurrentPictureBox == pic)
+                        if (strCurrentPictureBox == boxName)
                         {
                             // The selection frame is drawn only on the box of the last Pointer
                             // release.
@@ -1156,14 +1155,14 @@ namespace Annotation
                     int NextX = ((Point)e.Current).X;
                     int NextY = ((Point)e.Current).Y;
                     int cntr = ar.Count;
-                    int knt = 0;
+                    int strokeColor = 0;
 
                     for (int tmpPoint = 0; tmpPoint < cntr; tmpPoint++)
                     {
                         // Each segment rescans the stroke from its first point and keeps the first
                         // non-zero colour found. The whole stroke is therefore drawn in the colour
                         // recorded for its earliest matched point.
-                        if (knt == 0)
+                        if (strokeColor == 0)
                         {
                             if (this.dtGraphicsDetails != null)
                             {
@@ -1180,7 +1179,7 @@ namespace Annotation
                                     {
                                         Int32 intColor = 0;
                                         intColor = System.Convert.ToInt32(dr[0].ItemArray[4]);
-                                        knt = intColor;
+                                        strokeColor = intColor;
 
                                         Color DrawingColor = Color.FromArgb(intColor);
                                         p = new Pen(DrawingColor, this.iPenSize);
@@ -1263,27 +1262,27 @@ namespace Annotation
                 for (int i = 0; i < ImageSenderArray.Count; i++)
                 {
                     string imageID = (string)imageObjectID[i];
-                    string strTilte = string.Empty;
+                    string imagePath = string.Empty;
                     // Image 1 is drawn from CrossPath and Image 2 from TickPath, matching
                     // btnCross_Click and btnTick_Click.
                     if (imageID == "Image 1")
                     {
-                        strTilte = CrossPath;
+                        imagePath = CrossPath;
                     }
                     else if (imageID == "Image 2")
                     {
-                        strTilte = TickPath;
+                        imagePath = TickPath;
                     }
                     else if (imageID == "Masked")
                     {
-                        strTilte = strMaskedImagePath;
+                        imagePath = strMaskedImagePath;
                         // Scaling of Mask Image
                         DrawWidth = 200;
                         DrawHeight = 75;
                     }
                     // The file is read again for every stamp on every Paint. Stamps are scaled to
                     // 50x50 and the Masked image to 200x75.
-                    Image img = Image.FromFile(strTilte);
+                    Image img = Image.FromFile(imagePath);
                     _originalImage = (Bitmap)img;
                     Bitmap bm = new Bitmap(_originalImage, new Size(DrawWidth, DrawHeight));
                     if (_image != null)
@@ -1446,10 +1445,10 @@ namespace Annotation
                 for (int i = 0; i < ImageSenderArray.Count; i++)
                 {
                     PictureBox item = (PictureBox)ImageSenderArray[i];
-                    string pic = item.Name;
+                    string boxName = item.Name;
                     // Only stamps on the box of the last Pointer release are removed, and only
                     // those whose 100x100 box overlaps the selection.
-                    if (strCurrentPictureBox == pic)
+                    if (strCurrentPictureBox == boxName)
                     {
                         Point pt = (Point)arImage[i];
                         this.rec.X = pt.X;
