@@ -182,7 +182,6 @@ namespace Annotation
             {
                 int count = graphicsList.Count;
                 bool hitsSelection = false;
-                int iDel = 0;
                 deleteIndexAt = new ArrayList();
 
                 for (int index = 0; index < FinalList.Count; index++)
@@ -252,7 +251,6 @@ namespace Annotation
         public bool DeleteSelection(int index)
         {
             bool flag = false;
-            int count = graphicsList.Count;
             // RemoveAt followed by Insert at the same index keeps the count unchanged. This
             // preserves the one-to-one index match with FinalList.
             graphicsList.RemoveAt(index);
@@ -417,9 +415,7 @@ namespace Annotation
             }
 
             // get all the arrays from the graphicsList and draw
-            int count = graphicsList.Count;
-
-            for (int i = 0; i < (int)indexAt.Count; i++)
+            for (int i = 0; i < indexAt.Count; i++)
             {
                 int index = (int)indexAt[i];
                 ArrayList ar = (ArrayList)this.graphicsList[index];
@@ -427,7 +423,7 @@ namespace Annotation
                 // so such entries are skipped.
                 if (ar.Count > 1)
                 {
-                    DrawGraphics(g, (ArrayList)this.graphicsList[index]);
+                    DrawGraphics(g, ar);
                 }
             }
         }

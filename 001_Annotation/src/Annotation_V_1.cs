@@ -420,7 +420,7 @@ namespace Annotation
                 ArrayList ar1 = (ArrayList)graphicsList[index];
                 if (ar1.Count > 1)
                 {
-                    DrawGraphics(g, (ArrayList)graphicsList[index], Color.Red);
+                    DrawGraphics(g, ar1, Color.Red);
                 }
             }
         }

@@ -120,7 +120,6 @@ namespace Annotation
             {
                 int graphicsListCount = graphicsList.Count;
                 bool hitsSelection = false;
-                int selectedtextBoxIndex = 0;
                 // This list is rebuilt on each call to hold every graphicsList index whose owner
                 // box has the selected name.
                 deleteIndexAt = new ArrayList();
@@ -248,8 +247,6 @@ namespace Annotation
 
             try
             {
-                int graphicsListCount = graphicsList.Count;
-
                 // The entry is replaced rather than removed, so graphicsList keeps its length and
                 // stays index-aligned with FinalList. An empty list takes its place, and Draw
                 // skips such lists.
@@ -366,7 +363,6 @@ namespace Annotation
                 PictureBox pb = (PictureBox)sender;
                 int graphicsListCount = graphicsList.Count;
                 bool hitsSelection = false;
-                int intSelectedObj = 0;
                 
                 deleteIndexAt = new ArrayList();
 
@@ -659,7 +655,6 @@ namespace Annotation
                     }
 
                 }
-                int graphicsListCount = graphicsList.Count;
 
                 for (int i = 0; i < indexAt.Count; i++)
                 {
@@ -669,7 +664,7 @@ namespace Annotation
                     // single-click entries are skipped here.
                     if (ar.Count > 1)
                     {
-                        DrawGraphics(g, (ArrayList)graphicsList[index], Color.Red);
+                        DrawGraphics(g, ar, Color.Red);
                     }
                 }
 

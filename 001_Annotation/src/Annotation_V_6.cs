@@ -199,7 +199,6 @@ namespace Annotation
                 {
                     int count = graphicsList.Count;
                     bool hitsSelection = false;
-                    int indAt = 0;
                     deleteIndexAt = new ArrayList();
 
                     /* This loop will gather all annotations done on the same PB and store indexes in a arraylist*/
@@ -412,8 +411,6 @@ namespace Annotation
             bool bReturn = false;
             try
             {
-                int count = graphicsList.Count;
-
                 graphicsList.RemoveAt(index);
                 // The entry is replaced in place rather than removed, so graphicsList stays
                 // index-aligned with FinalList, whose entry at the same index names the picture
@@ -509,7 +506,6 @@ namespace Annotation
 
                 int count = graphicsList.Count;
                 bool hitsSelection = false;
-                int indAt = 0;
                 deleteIndexAt = new ArrayList();
 
                 /* This loop will gather all annotations done on the same PB and store indexes in a arraylist*/
@@ -637,8 +633,6 @@ namespace Annotation
                             string objID = (string)imageObjectID[i];
 
                             {
-                                PointX = 0;
-                                PointY = 0;
                                 PointX = point.X;
                                 PointY = point.Y;
 
@@ -826,7 +820,6 @@ namespace Annotation
                     }
                 }
 
-                int index = graphicsList.Count;
                 for (int i = 0; i < indexAt.Count; i++)
                 {
                     int strokeIndex = (int)indexAt[i];
@@ -834,7 +827,7 @@ namespace Annotation
                     // Strokes of one point or fewer produce no line and are skipped.
                     if (arValue.Count > 1)
                     {
-                        DrawGraphics(g, (ArrayList)graphicsList[strokeIndex], UserSelectedColor);
+                        DrawGraphics(g, arValue, UserSelectedColor);
                     }
                 }
             }
@@ -1048,9 +1041,7 @@ namespace Annotation
                             pbObject.Name = (string)dr[i].ItemArray[1];
                             // A bare PictureBox carrying only the saved name represents the box.
                             // Every later match compares by Name, so the name alone is enough.
-                            object sender = pbObject;
-
-                            ImageSenderArray.Insert(i, sender);
+                            ImageSenderArray.Insert(i, pbObject);
                             imageObjectID.Insert(i, (string)dr[i].ItemArray[2]);
                         }
                     }
@@ -1119,8 +1110,6 @@ namespace Annotation
             {
                 if (ImageMoveIndex != -1)
                 {
-                    ArrayList ar = new ArrayList();
-
                     for (int i = 0; i < 1; ++i)
                     {
                         // Same offset rule as MoveObjects: the stamp moves by the distance covered

@@ -269,7 +269,7 @@ namespace Annotation
         /// <summary>
         /// Used to Track Current Y-location
         /// </summary>
-        private int CurrentLocationY = new int();
+        private int CurrentLocationY;
 
         /// <summary>
         /// Data Table Instance for internal Use
@@ -655,7 +655,6 @@ namespace Annotation
             bool blnRemove = false;
             try
             {
-                int ctr = this.graphicsList.Count;
                 // Removing and reinserting at the same index keeps graphicsList as long as
                 // FinalList, so every later index still pairs with its picture box. An empty list
                 // takes its place.
@@ -697,7 +696,7 @@ namespace Annotation
                     // stroke.
                     ArrayList pointsArrayList = (ArrayList)graphicsList[MoveIndex];
                     int pointCount = pointsArrayList.Count;
-                    int strokeColor = new int();
+                    int strokeColor = 0;
                     int i = 0;
 
                     for (int tmpPoint = 0; tmpPoint < pointCount; tmpPoint++)
@@ -709,8 +708,7 @@ namespace Annotation
                         {
                             if (this.dtGraphicsDetails != null)
                             {
-                                DataRow[] dr = null;
-                                dr = dtGraphicsDetails.Select("pointX='" + ((Point)pointsArrayList[i]).X + "' and pointY= '" + ((Point)pointsArrayList[i]).Y + "'");
+                                DataRow[] dr = dtGraphicsDetails.Select("pointX='" + ((Point)pointsArrayList[i]).X + "' and pointY= '" + ((Point)pointsArrayList[i]).Y + "'");
                                 if (dr != null)
                                 {
                                     if (dr.Length > 0)
@@ -935,10 +933,8 @@ namespace Annotation
                             // stay aligned on reload.
                             Point pt = (Point)this.arImage[i];
                             string imageID = (string)this.imageObjectID[i];
-                            int pointx = 0;
-                            int pointy = 0;
-                            pointx = pt.X;
-                            pointy = pt.Y;
+                            int pointx = pt.X;
+                            int pointy = pt.Y;
                             this.drImageRow = this.dtImageDetails.NewRow();
                             this.drImageRow["Index"] = i + 1;
                             this.drImageRow["PictureBoxID"] = item.Name;
@@ -1110,7 +1106,6 @@ namespace Annotation
                         }
                     }
                 }
-                int ctr = this.graphicsList.Count;
                 for (int i = 0; i < indexAt.Count; i++)
                 {
                     int j = (int)indexAt[i];
@@ -1119,7 +1114,7 @@ namespace Annotation
                     // release stores it. Entries with a single point are therefore skipped here.
                     if (pointsArrayList.Count > 1)
                     {
-                        this.DrawGraphics(g, (ArrayList)graphicsList[j], this.UserSelectedColor);
+                        this.DrawGraphics(g, pointsArrayList, this.UserSelectedColor);
                     }
                 }
             }
@@ -1177,8 +1172,7 @@ namespace Annotation
                                 {
                                     if (dr.Length > 0)
                                     {
-                                        Int32 intColor = 0;
-                                        intColor = System.Convert.ToInt32(dr[0].ItemArray[4]);
+                                        Int32 intColor = System.Convert.ToInt32(dr[0].ItemArray[4]);
                                         strokeColor = intColor;
 
                                         Color DrawingColor = Color.FromArgb(intColor);
@@ -1324,8 +1318,7 @@ namespace Annotation
             {
                 if (this.dtImageDetails != null)
                 {
-                    DataRow[] dr = null;
-                    dr = dtImageDetails.Select();
+                    DataRow[] dr = dtImageDetails.Select();
                     if (dr != null)
                     {
                         if (dr.Length > 0)
@@ -1344,8 +1337,7 @@ namespace Annotation
                                 // of that name. Calls on it other than Name reach no visible
                                 // control.
                                 p.Name = (string)dr[i].ItemArray[1];
-                                object sender = (object)p;
-                                this.ImageSenderArray.Insert(i, sender);
+                                this.ImageSenderArray.Insert(i, p);
                                 this.imageObjectID.Insert(i, (string)dr[i].ItemArray[2]);
                             }
                         }
@@ -1419,7 +1411,6 @@ namespace Annotation
             {
                 if (ImageMoveIndex != -1)
                 {
-                    ArrayList pointsArrayList = new ArrayList();
                     for (int tmpPoint = 0; tmpPoint < 1; tmpPoint++)
                     {
                         // Same shift rule as MoveObjects. A stamp at (200,80), with lastPoint
@@ -1864,10 +1855,8 @@ namespace Annotation
                         if (ImageSenderArray.Count > 0)
                         {
                             Point pt = (Point)this.arImage[j];
-                            int pointx = 0;
-                            int pointy = 0;
-                            pointx = pt.X;
-                            pointy = pt.Y;
+                            int pointx = pt.X;
+                            int pointy = pt.Y;
                             if (pointx != 0 && pointy != 0)
                             {
                                 PictureBox item = (PictureBox)this.ImageSenderArray[j];
