@@ -417,10 +417,10 @@ namespace Annotation
             for (int i = 0; i < indexAt.Count; i++)
             {
                 int index = (int)indexAt[i];
-                ArrayList ar1 = (ArrayList)graphicsList[index];
-                if (ar1.Count > 1)
+                ArrayList strokePoints = (ArrayList)graphicsList[index];
+                if (strokePoints.Count > 1)
                 {
-                    DrawGraphics(g, ar1, Color.Red);
+                    DrawGraphics(g, strokePoints, Color.Red);
                 }
             }
         }
@@ -533,8 +533,8 @@ namespace Annotation
                     {
                         PictureBox ownerBox = (PictureBox)FinalList[i];
 
-                        ArrayList ar = (ArrayList)graphicsList[i];
-                        IEnumerator enumerator = ar.GetEnumerator();
+                        ArrayList strokePoints = (ArrayList)graphicsList[i];
+                        IEnumerator enumerator = strokePoints.GetEnumerator();
                         int x = 0;
                         int y = 0;
                         while (enumerator.MoveNext())

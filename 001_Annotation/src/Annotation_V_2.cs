@@ -453,9 +453,9 @@ namespace Annotation
                             // two lists are filled at the same positions, so the same i addresses
                             // both.
                             PictureBox pb = (PictureBox)FinalList[i];
-                            ArrayList ar = (ArrayList)graphicsList[i];
+                            ArrayList strokePoints = (ArrayList)graphicsList[i];
 
-                            IEnumerator enumerator = ar.GetEnumerator();
+                            IEnumerator enumerator = strokePoints.GetEnumerator();
                             int PointX = 0;
                             int PointY = 0;
                             while (enumerator.MoveNext() == true)
@@ -659,12 +659,12 @@ namespace Annotation
                 for (int i = 0; i < indexAt.Count; i++)
                 {
                     int index = (int)indexAt[i];
-                    ArrayList ar = (ArrayList)graphicsList[index];
+                    ArrayList strokePoints = (ArrayList)graphicsList[index];
                     // A list needs at least two points to draw a segment. Replaced, empty or
                     // single-click entries are skipped here.
-                    if (ar.Count > 1)
+                    if (strokePoints.Count > 1)
                     {
-                        DrawGraphics(g, ar, Color.Red);
+                        DrawGraphics(g, strokePoints, Color.Red);
                     }
                 }
 

@@ -1835,11 +1835,11 @@ namespace Annotation
                         if (FinalList.Count > 0)
                         {
                             PictureBox item = (PictureBox)this.FinalList[j];
-                            ArrayList ar = (ArrayList)this.graphicsList[j];
+                            ArrayList strokePoints = (ArrayList)this.graphicsList[j];
 
-                            System.Collections.IEnumerator e = ar.GetEnumerator();
+                            System.Collections.IEnumerator e = strokePoints.GetEnumerator();
 
-                            if (ar.Count > 1)
+                            if (strokePoints.Count > 1)
                             {
                                 dr = dtPictureBoxDetails.NewRow();
                                 dr["PictureBoxID"] = item.Name;
