@@ -444,7 +444,7 @@ namespace Annotation
             {
 
                 int x, y;
-                Pen p = new Pen(Color.Red, 2);
+                Pen p = new Pen(Color.Red, myPenWidth);
 
                 System.Collections.IEnumerator enumerator = ar.GetEnumerator();
                 {

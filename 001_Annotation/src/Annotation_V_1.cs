@@ -434,7 +434,7 @@ namespace Annotation
             int x = 0;
             int y = 0;
             g.SmoothingMode = SmoothingMode.AntiAlias;
-            Pen pen = new Pen(clr, 2.0f);
+            Pen pen = new Pen(clr, myPenWidth);
             IEnumerator enumerator = ar.GetEnumerator();
             if (enumerator.MoveNext())
             {
@@ -490,7 +490,7 @@ namespace Annotation
             // hit as well.
             if (AreaPath.PointCount > 0)
             {
-                using (Pen widenPen = new Pen(Color.Black, 2.0f))
+                using (Pen widenPen = new Pen(Color.Black, myPenWidth))
                 {
                     AreaPath.Widen(widenPen);
                 }
