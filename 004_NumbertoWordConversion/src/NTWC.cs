@@ -51,33 +51,33 @@ namespace Number_to_Word_Conversion
                     // Below it, only the whole part n is worded.
                     if (Number - n >= 0.009)
                     {
-                        string des = "";
-                        des = Number.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf(".") + 1);
-                        int lddes;
+                        string decimalDigits = "";
+                        decimalDigits = Number.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf(".") + 1);
+                        int decimalValue;
                         // One or two decimal digits are parsed whole, and longer tails are cut to
                         // their first two digits. The text comes from the invariant-culture
                         // Number.ToString() and is split at ".".
-                        if (des.Trim().Length < 3)
+                        if (decimalDigits.Trim().Length < 3)
                         {
-                            lddes = Convert.ToInt32(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf(".") + 1));
+                            decimalValue = Convert.ToInt32(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf(".") + 1));
                         }
                         else
                         {
-                            lddes = Convert.ToInt32(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf(".") + 1, 2));
+                            decimalValue = Convert.ToInt32(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf(".") + 1, 2));
                         }
 
-                        string InWords = GetBillions(n) + " " + GetMillions(n) + " " + GetThousands(n) + " " + GetHundreds(n) + " " + GetTens(n) + " " + GetUnits(n); string destr = GetTens(lddes) + " " + GetUnits(lddes);
+                        string InWords = GetBillions(n) + " " + GetMillions(n) + " " + GetThousands(n) + " " + GetHundreds(n) + " " + GetTens(n) + " " + GetUnits(n); string decimalWords = GetTens(decimalValue) + " " + GetUnits(decimalValue);
 
-                        // A leading zero in the decimals is dropped when they are parsed to lddes,
-                        // so it is spelt out here. For example, 5.05 gives lddes 5, which reads
-                        // "point zero five".
-                        if (des.Substring(0, 1) == "0")
+                        // A leading zero in the decimals is dropped when they are parsed to
+                        // decimalValue, so it is spelt out here. For example, 5.05 gives
+                        // decimalValue 5, which reads "point zero five".
+                        if (decimalDigits.Substring(0, 1) == "0")
                         {
-                            res = InWords + " point zero " + destr;
+                            res = InWords + " point zero " + decimalWords;
                         }
                         else
                         {
-                            res = InWords + " point " + destr;
+                            res = InWords + " point " + decimalWords;
                         }
                     }
                     else
