@@ -45,14 +45,11 @@ namespace Number_to_Word_Conversion
                 long n = (long)Number;
                 if (Number >= 0.01)
                 {
-                    string s = n.ToString();
-                    string d = Convert.ToString(Number - (int)Number);
                     // The 0.009 threshold decides whether there is a decimal part to spell out.
                     // Below it, only the whole part n is worded.
                     if (Number - n >= 0.009)
                     {
-                        string decimalDigits = "";
-                        decimalDigits = Number.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf(".") + 1);
+                        string decimalDigits = Number.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(Number.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf(".") + 1);
                         int decimalValue;
                         // One or two decimal digits are parsed whole, and longer tails are cut to
                         // their first two digits. The text comes from the invariant-culture
