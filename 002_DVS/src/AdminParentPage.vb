@@ -107,7 +107,7 @@ Public Class AdminParentPage
         frmAccessPointRegistration.ShowDialog()
     End Sub
 
-    Private Sub PBfrm_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
+    Private Sub Panel1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
 
     End Sub
 

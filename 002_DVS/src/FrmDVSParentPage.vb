@@ -53,7 +53,7 @@ Public Class FrmDVSParentPage
     Private objQuestionNo As New QuestionNumber
     Private ReadOnly appLogger As ILog = LogManager.GetLogger("FrmDVSParentPage")
 
-    Private Sub Form1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub FrmDVSParentPage_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
 
 
     End Sub

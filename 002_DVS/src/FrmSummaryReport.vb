@@ -423,7 +423,7 @@ Public Class FrmSummaryReport
     ''' <summary>
     ''' All four combos must be past index 0; the first one still at 0 produces its own message.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnView.Click
+    Private Sub btnView_Click(sender As Object, e As EventArgs) Handles btnView.Click
 
         If cbExams.SelectedIndex > 0 Then
 

@@ -290,7 +290,7 @@ Public Class frmEvaluationSummary
         End If
     End Sub
    
-    Private Sub cbViewRecord_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ddlDates.SelectedIndexChanged
+    Private Sub ddlDates_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ddlDates.SelectedIndexChanged
         ' A new date hides the grid until View is pressed again, so the old results are not
         ' mistaken for the new date.
         dgvEvaluationDetails.Visible = False

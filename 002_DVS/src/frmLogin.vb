@@ -446,7 +446,7 @@ Partial Public Class Frmlogin
     Private Sub deletecache()
         clsValuation.deletefiles("")
     End Sub
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Frmlogin_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Me.Dispose()
         Application.Exit()
     End Sub
@@ -487,7 +487,7 @@ Partial Public Class Frmlogin
         InitializeComponent()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Frmlogin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblversion.Text = VersionInfo.strDisplayVersionNo
         Application.AddMessageFilter(Me)
         Dim proc() As Process = Process.GetProcessesByName(EduConts.PassKey)
