@@ -30,7 +30,7 @@ Public Class FrmValuation
     Dim strEnableSessionTime As String
     Dim strsessiontime As String
     Dim xmlDEncrypter As New CryptoXML.XMLEncryptor(StringTable.ReadTextAt202Len6(), StringTable.ReadTextAt202Len6())
-    Dim ie As New IEEncryptDecryptLibrary.clsCmnIEEncryptDecrypt()
+    Dim fileDecryptor As New IEEncryptDecryptLibrary.clsCmnIEEncryptDecrypt()
 
     ''' <summary>
     ''' Any key press, button press, wheel turn or mouse move resets the network event counter.
@@ -91,7 +91,7 @@ Public Class FrmValuation
             End If
         End Try
     End Sub
-    Private Sub radiobuttonstring()
+    Private Sub SetColourOrBitonalOption()
         ' Valuation.intBitonal sets the default. When offline, the course type from the local file
         ' overrides it and disables the other option.
         If Valuation.intBitonal = 0 Then
@@ -473,7 +473,7 @@ Public Class FrmValuation
                 Try
                     ' The encrypted file is decrypted to a plain sibling file, read, and then
                     ' deleted.
-                    ie.DecryptFile(filepath & StringTable.ReadTextAt62092Len8(), filepath & StringTable.ReadTextAt26684Len8(), StringTable.ReadTextAt202Len6())
+                    fileDecryptor.DecryptFile(filepath & StringTable.ReadTextAt62092Len8(), filepath & StringTable.ReadTextAt26684Len8(), StringTable.ReadTextAt202Len6())
                     dsencryptedxml.ReadXml(filepath & StringTable.ReadTextAt26684Len8())
                     IO.File.Delete(filepath & StringTable.ReadTextAt26684Len8())
                     If dsencryptedxml.Tables.Count > 0 Then
@@ -601,7 +601,7 @@ Public Class FrmValuation
                 Me.LoadCoursesFromFile()
 
             End If
-            radiobuttonstring()
+            SetColourOrBitonalOption()
         Catch ex As Exception
             log.Error(Frmlogin.authorid & StringTable.DecodeStringAt89204Length38() & ex.Message)
 
@@ -734,8 +734,8 @@ Public Class FrmValuation
         Try
             ' The count includes the placeholder at index 0. A count of 2 means one real script is
             ' left, and the last-script flag is set from that.
-            Dim selectedindex As Integer = ddlAnswerScript.Items.Count
-            If selectedindex = CInt(2) Then
+            Dim answerScriptCount As Integer = ddlAnswerScript.Items.Count
+            If answerScriptCount = CInt(2) Then
                 Frmlogin.isLastAScript = StringTable.ReadTextAt1378Len2()
             Else
                 Frmlogin.isLastAScript = StringTable.ReadTextAt10Len2()
