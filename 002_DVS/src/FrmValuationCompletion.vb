@@ -6,10 +6,10 @@ Public Class FrmValuationCompletion
     Dim sqlcon As New SqlConnection
     Dim sqlcmd As New SqlCommand
     Dim sqladp As New SqlDataAdapter
-    Dim Rdt As New DataSet
+    Dim dsReasons As New DataSet
     Dim connectionstring As String
-    Dim w As New QuestionNumber
-    Dim m As New Valuation
+    Dim objQuestionNumber As New QuestionNumber
+    Dim objValuation As New Valuation
     Dim rowpos As Integer
     Dim remark As String
     Public flag As String = CStr(StringTable.ReadTextAt10Len2())
@@ -21,7 +21,7 @@ Public Class FrmValuationCompletion
 #End Region
 
     Private Sub Connection()
-        connectionstring = w.GetwriterConnectionString
+        connectionstring = objQuestionNumber.GetwriterConnectionString
         sqlcon = New SqlConnection(connectionstring)
         sqlcon.Open()
     End Sub
@@ -42,41 +42,41 @@ Public Class FrmValuationCompletion
 
     Protected Sub LoadReasons()
         Try
-            m.OpenConnection()
+            objValuation.OpenConnection()
             sqlcmd.Parameters.Clear()
             sqlcmd.CommandType = CommandType.StoredProcedure
             sqlcmd.CommandText = CStr(StringTable.DecodeStringAt7632Length76())
             sqladp.SelectCommand = sqlcmd
-            sqlcmd.Connection = m.sqlcon
+            sqlcmd.Connection = objValuation.sqlcon
             ' Clearing the cached table first keeps a repeated load from appending duplicate rows.
-            If Rdt.Tables.Contains(CStr(StringTable.DecodeStringAt6140Length14())) = True Then
-                Rdt.Tables(CStr(StringTable.DecodeStringAt6140Length14())).Clear()
+            If dsReasons.Tables.Contains(CStr(StringTable.DecodeStringAt6140Length14())) = True Then
+                dsReasons.Tables(CStr(StringTable.DecodeStringAt6140Length14())).Clear()
             End If
-            sqladp.Fill(Rdt, CStr(StringTable.DecodeStringAt6140Length14()))
+            sqladp.Fill(dsReasons, CStr(StringTable.DecodeStringAt6140Length14()))
 
             ' With no rows, no choices appear, and submit can only show the no-reason message.
-            If Rdt.Tables(CStr(StringTable.DecodeStringAt6140Length14())).Rows.Count <> 0 Then
+            If dsReasons.Tables(CStr(StringTable.DecodeStringAt6140Length14())).Rows.Count <> 0 Then
                 Dim Reasons As New TableLayoutPanel
                 Reasons.ColumnCount = 2
-                Reasons.RowCount = Rdt.Tables(CStr(StringTable.DecodeStringAt6140Length14())).Rows.Count
+                Reasons.RowCount = dsReasons.Tables(CStr(StringTable.DecodeStringAt6140Length14())).Rows.Count
 
                 Reasons.Width = PBReasons.Width - 20
-                For rowpos = 0 To Rdt.Tables(CStr(StringTable.DecodeStringAt6140Length14())).Rows.Count - 1
+                For rowpos = 0 To dsReasons.Tables(CStr(StringTable.DecodeStringAt6140Length14())).Rows.Count - 1
                     Dim lbl As New Label
                     lbl.Font = New Font(lbl.Font, lbl.Font.Style Or FontStyle.Bold)
                     lbl.ForeColor = Color.DarkBlue
                     lbl.Width = 550
-                    lbl.Text = Rdt.Tables(CStr(StringTable.DecodeStringAt6140Length14())).Rows(rowpos).Item(0).ToString
+                    lbl.Text = dsReasons.Tables(CStr(StringTable.DecodeStringAt6140Length14())).Rows(rowpos).Item(0).ToString
                     lbl.TextAlign = ContentAlignment.BottomLeft
-                    Dim rae As New RadioButton
-                    AddHandler rae.Click, AddressOf OnReasonClick
-                    rae.Anchor = AnchorStyles.Top
+                    Dim rbReason As New RadioButton
+                    AddHandler rbReason.Click, AddressOf OnReasonClick
+                    rbReason.Anchor = AnchorStyles.Top
                     ' The radio button's Name holds column 1 of the reason row. That value is
                     ' saved as the reason and compared with the app setting, while column 0 is
                     ' only display text.
-                    rae.Name = Rdt.Tables(CStr(StringTable.DecodeStringAt6140Length14())).Rows(rowpos).Item(1).ToString
+                    rbReason.Name = dsReasons.Tables(CStr(StringTable.DecodeStringAt6140Length14())).Rows(rowpos).Item(1).ToString
                     Reasons.Controls.Add(lbl, 0, rowpos)
-                    Reasons.Controls.Add(rae, 1, rowpos)
+                    Reasons.Controls.Add(rbReason, 1, rowpos)
                     ' Each row adds its label height, and the total decides at 193 whether the
                     ' panel scrolls.
                     Reasons.Height = Reasons.Height + lbl.Height
@@ -94,20 +94,20 @@ Public Class FrmValuationCompletion
             logger.Error(Frmlogin.authorid & CStr(StringTable.DecodeStringAt5922Length30()) & ex.Message)
             Exit Sub
         Finally
-            m.CloseConnection()
+            objValuation.CloseConnection()
         End Try
 
     End Sub
 
     Protected Sub OnReasonClick(ByVal sender As Object, ByVal E As EventArgs) Handles Me.Click
-        Dim RAE As New RadioButton
+        Dim rbReason As New RadioButton
         Try
-            RAE = sender
-            remark = RAE.Name
+            rbReason = sender
+            remark = rbReason.Name
 
             ' Only the reason whose value equals this app setting shows the remark box and makes
             ' the remark required.
-            If RAE.Name = ConfigurationSettings.AppSettings(CStr(StringTable.DecodeStringAt5186Length16())) Then
+            If rbReason.Name = ConfigurationSettings.AppSettings(CStr(StringTable.DecodeStringAt5186Length16())) Then
                 lblReason.Visible = True
                 txtOthers.Visible = True
                 optionname = CStr(StringTable.ReadTextAt1378Len2())
