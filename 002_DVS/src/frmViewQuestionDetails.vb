@@ -23,7 +23,7 @@ Public Class frmViewQuestionDetails
     Dim DataAdapter As New SqlClient.SqlDataAdapter
     Dim ds As DataSet = New DataSet
     Dim generateQno As New QuestionNumber
-    Dim vn As New Valuation
+    Dim objValuation As New Valuation
     Dim userid As String = Frmlogin.authorid
     Private i As Integer
     Private noderow As Integer
@@ -31,8 +31,8 @@ Public Class frmViewQuestionDetails
     Private ColIndex As Integer
     Private intnode As Integer
     Dim StrAry As String()
-    Dim [cstr] As Stack = New Stack
-    Dim sqr As New QuestionNumber
+    Dim visitedLinks As Stack = New Stack
+    Dim objQuestionNumber As New QuestionNumber
     Dim TableDisplay As TableLayoutPanel = New TableLayoutPanel
     ''' <summary>
     ''' Shared, so every instance of this form reads and writes the same exam id.
@@ -133,14 +133,14 @@ Public Class frmViewQuestionDetails
     End Sub
     Private Sub loadexam()
         Try
-            vn.OpenConnection()
+            objValuation.OpenConnection()
             ReadOnlyCommand.Parameters.Clear()
             ' Timeout is in seconds, so a query may run for five minutes before failing.
             ReadOnlyCommand.CommandTimeout = 300
             ReadOnlyCommand.CommandType = CommandType.StoredProcedure
             ReadOnlyCommand.CommandText = "Sp_usp_D_General_ExamNameidget"
             DataAdapter.SelectCommand = ReadOnlyCommand
-            ReadOnlyCommand.Connection = vn.sqlcon
+            ReadOnlyCommand.Connection = objValuation.sqlcon
             ' Fill appends to a table that already exists, so the old rows are cleared first.
             If ds.Tables.Contains("getexamsname") Then
                 ds.Tables("getexamsname").Clear()
@@ -158,22 +158,22 @@ Public Class frmViewQuestionDetails
         Catch ex As Exception
             Log4Net.Error(Frmlogin.authorid & " Exception in loading exams : " & ex.Message)
         Finally
-            If vn.sqlcon.State = ConnectionState.Open Then
-                vn.CloseConnection()
+            If objValuation.sqlcon.State = ConnectionState.Open Then
+                objValuation.CloseConnection()
             End If
         End Try
     End Sub
 
     Private Sub loadcourses()
         Try
-            vn.OpenWriterConnection()
+            objValuation.OpenWriterConnection()
             ReadOnlyCommand.Parameters.Clear()
             ReadOnlyCommand.CommandTimeout = 300
             ReadOnlyCommand.CommandType = CommandType.StoredProcedure
             ReadOnlyCommand.CommandText = "Sp_usp_D_General_Subjectlist"
             ReadOnlyCommand.Parameters.AddWithValue("@Examid", cbExams.SelectedValue.ToString.Trim)
             DataAdapter.SelectCommand = ReadOnlyCommand
-            ReadOnlyCommand.Connection = vn.sqlcon
+            ReadOnlyCommand.Connection = objValuation.sqlcon
             If ds.Tables.Contains("getcourselist") Then
                 ds.Tables("getcourselist").Clear()
             End If
@@ -190,32 +190,32 @@ Public Class frmViewQuestionDetails
         Catch ex As Exception
             Log4Net.Error(Frmlogin.authorid & " Exception in load courses: " & ex.Message)
         Finally
-            If vn.sqlcon.State = ConnectionState.Open Then
-                vn.CloseConnection()
+            If objValuation.sqlcon.State = ConnectionState.Open Then
+                objValuation.CloseConnection()
             End If
         End Try
     End Sub
     Private Function getexamid(ByVal strcourseid As String) As String
         Try
-            vn.OpenWriterConnection()
+            objValuation.OpenWriterConnection()
             ReadOnlyCommand.Parameters.Clear()
             ReadOnlyCommand.CommandTimeout = 300
             ReadOnlyCommand.CommandType = CommandType.StoredProcedure
             ReadOnlyCommand.CommandText = "Sp_usp_Tran_ValuationMarkDetailsid"
             ReadOnlyCommand.Parameters.AddWithValue("@Subjectid", strcourseid)
             DataAdapter.SelectCommand = ReadOnlyCommand
-            ReadOnlyCommand.Connection = vn.sqlcon
+            ReadOnlyCommand.Connection = objValuation.sqlcon
             ' ExecuteScalar returns the first column of the first row and is converted to a
             ' String.
             strexamid = ReadOnlyCommand.ExecuteScalar
-            vn.sqlcon.Close()
+            objValuation.sqlcon.Close()
             Return strexamid
 
         Catch ex As Exception
             Log4Net.Error(Frmlogin.authorid & " Exception in getexamid() function : " & ex.Message)
         Finally
-            If vn.sqlcon.State = ConnectionState.Open Then
-                vn.CloseConnection()
+            If objValuation.sqlcon.State = ConnectionState.Open Then
+                objValuation.CloseConnection()
             End If
         End Try
     End Function
@@ -229,14 +229,14 @@ Public Class frmViewQuestionDetails
 
             PBmarkdetails.Controls.Clear()
             TableDisplay.Controls.Clear()
-            vn.OpenConnection()
+            objValuation.OpenConnection()
             ReadOnlyCommand.Parameters.Clear()
             ReadOnlyCommand.CommandTimeout = 300
             ReadOnlyCommand.CommandType = CommandType.StoredProcedure
             ReadOnlyCommand.CommandText = "Sp_usp_Tran_ValuationMarkDetailsGet"
             ReadOnlyCommand.Parameters.AddWithValue("@intId", strrexamid)
             DataAdapter.SelectCommand = ReadOnlyCommand
-            ReadOnlyCommand.Connection = vn.sqlcon
+            ReadOnlyCommand.Connection = objValuation.sqlcon
             If ds.Tables.Contains("getmarks") Then
                 ds.Tables("getmarks").Clear()
             End If
@@ -310,26 +310,26 @@ Public Class frmViewQuestionDetails
             Dim indexcount As Integer = 0
             ' Starts at 1, so the first row of getmarks never gets a link.
             For i = 1 To dtgetmarks.Rows.Count - 1
-                Dim linkl As New System.Windows.Forms.LinkLabel
+                Dim lnkQuestion As New System.Windows.Forms.LinkLabel
                 Dim labelmax As New System.Windows.Forms.Label
                 Dim textp As New Panel
                 textp.Width = 1
                 textp.Height = 21
                 textp.BackColor = Color.White
                 textp.BorderStyle = BorderStyle.None
-                linkl.Tag = dtgetmarks.Rows(i).ItemArray(0).ToString.Trim
-                linkl.Text = dtgetmarks.Rows(i).ItemArray(7).ToString.Trim
-                linkl.TextAlign = ContentAlignment.MiddleCenter
-                linkl.Font = New System.Drawing.Font("Microsoft Sans Serif", 12, FontStyle.Bold, System.Drawing.GraphicsUnit.Pixel, CType(255, Byte))
+                lnkQuestion.Tag = dtgetmarks.Rows(i).ItemArray(0).ToString.Trim
+                lnkQuestion.Text = dtgetmarks.Rows(i).ItemArray(7).ToString.Trim
+                lnkQuestion.TextAlign = ContentAlignment.MiddleCenter
+                lnkQuestion.Font = New System.Drawing.Font("Microsoft Sans Serif", 12, FontStyle.Bold, System.Drawing.GraphicsUnit.Pixel, CType(255, Byte))
                 ' OnQuestionClicked splits this Name on "@" and needs at least three parts; the
                 ' third is the question type compared against "MCQ" and the other type names.
-                linkl.Name = dtgetmarks.Rows(i)("strQIDNum").ToString.Trim
-                TT.SetToolTip(linkl, "Click here to display the question")
-                AddHandler linkl.Click, AddressOf OnQuestionClicked
+                lnkQuestion.Name = dtgetmarks.Rows(i)("strQIDNum").ToString.Trim
+                TT.SetToolTip(lnkQuestion, "Click here to display the question")
+                AddHandler lnkQuestion.Click, AddressOf OnQuestionClicked
 
-                linkl.Width = 55
+                lnkQuestion.Width = 55
 
-                linkl.TabIndex = 0
+                lnkQuestion.TabIndex = 0
 
                 ' getmaximunmarks runs its own query on the shared command and closes the
                 ' connection; this is possible only because the Fill above has already finished
@@ -351,7 +351,7 @@ Public Class frmViewQuestionDetails
                     Me.nodecolumn = 1
                 End If
 
-                TableDisplay.Controls.Add(linkl, noderow, intnode)
+                TableDisplay.Controls.Add(lnkQuestion, noderow, intnode)
 
                 TableDisplay.Controls.Add(labelmax, nodecolumn, intnode)
                 noderow = noderow + 3
@@ -369,8 +369,8 @@ Public Class frmViewQuestionDetails
             Log4Net.Error(Frmlogin.authorid & " Exception in loading markdetails : " & ex.Message)
         Finally
 
-            If vn.sqlcon.State = ConnectionState.Open Then
-                vn.CloseConnection()
+            If objValuation.sqlcon.State = ConnectionState.Open Then
+                objValuation.CloseConnection()
             End If
         End Try
 
@@ -384,12 +384,12 @@ Public Class frmViewQuestionDetails
             pnlQuestionDetails.Visible = True
 
             'highlight Start
-            If [cstr].Count <> 0 Then
-                With [cstr].Pop
+            If visitedLinks.Count <> 0 Then
+                With visitedLinks.Pop
                     .LinkVisited = False
                 End With
             End If
-            [cstr].Push(sender)
+            visitedLinks.Push(sender)
             ' sender is used late-bound and must be a LinkLabel from the grid.
             With sender
                 .LinkVisited = True
@@ -399,7 +399,7 @@ Public Class frmViewQuestionDetails
             strCourseName = sender.Name
             questionpapername = sender.Tag
             StrAry = sender.Name.Split("@")
-            strquestionno = sqr.getquestionnumber(sender.Tag, StrAry(2).Trim)
+            strquestionno = objQuestionNumber.getquestionnumber(sender.Tag, StrAry(2).Trim)
             strqnumber = ":"
             Me.lblqno.Text = sender.Text + " Q.No : "
             Me.ShowQuestion(StrAry(1).Trim, StrAry(0).Trim, StrAry(2).Trim, strquestionno, strqnumber)
@@ -425,8 +425,8 @@ Public Class frmViewQuestionDetails
             Me.stranswernumber = StrAry(0).Trim
             Me.strquestionvalue = StrAry(2).Trim
             If Me.strquestionvalue = "MCQ" Or Me.strquestionvalue = "Objective Type" Then
-                Me.strQuestionpath = sqr.getquestionnumber(strqnum, StrAry(2).Trim)
-                vn.OpenConnection()
+                Me.strQuestionpath = objQuestionNumber.getquestionnumber(strqnum, StrAry(2).Trim)
+                objValuation.OpenConnection()
                 ReadOnlyCommand.Parameters.Clear()
                 ReadOnlyCommand.CommandTimeout = 300
                 ReadOnlyCommand.CommandType = CommandType.StoredProcedure
@@ -438,7 +438,7 @@ Public Class frmViewQuestionDetails
                 ReadOnlyCommand.Parameters.AddWithValue("@imagesid", StrAry(0).Trim)
                 ReadOnlyCommand.Parameters.AddWithValue("@questionNumber", Me.strQuestionpath)
                 DataAdapter.SelectCommand = ReadOnlyCommand
-                ReadOnlyCommand.Connection = vn.sqlcon
+                ReadOnlyCommand.Connection = objValuation.sqlcon
                 Log4Net.Info(Frmlogin.authorid & " Executing SP to get valmax marks.")
                 ' No row gives Nothing, which converts to 0; a DBNull value throws, and the
                 ' function then returns Nothing.
@@ -446,7 +446,7 @@ Public Class frmViewQuestionDetails
                 Log4Net.Info(Frmlogin.authorid & " SP to get valmax marks executed successfully.")
 
             Else
-                vn.OpenConnection()
+                objValuation.OpenConnection()
                 ReadOnlyCommand.Parameters.Clear()
                 ReadOnlyCommand.CommandTimeout = 300
                 ReadOnlyCommand.CommandType = CommandType.StoredProcedure
@@ -455,7 +455,7 @@ Public Class frmViewQuestionDetails
                 ReadOnlyCommand.Parameters.AddWithValue("@images", StrAry(1).Trim)
                 ReadOnlyCommand.Parameters.AddWithValue("@imagesid", StrAry(0).Trim)
                 DataAdapter.SelectCommand = ReadOnlyCommand
-                ReadOnlyCommand.Connection = vn.sqlcon
+                ReadOnlyCommand.Connection = objValuation.sqlcon
                 Log4Net.Info(Frmlogin.authorid & " Executing SP to get marks.")
                 intmaxmarks = ReadOnlyCommand.ExecuteScalar()
                 Log4Net.Info(Frmlogin.authorid & " SP to get marks executed successfully.")
@@ -465,8 +465,8 @@ Public Class frmViewQuestionDetails
         Catch ex As Exception
             Log4Net.Error(Frmlogin.authorid & " Exception while fetching marks : " & ex.Message)
         Finally
-            If vn.sqlcon.State = ConnectionState.Open Then
-                vn.CloseConnection()
+            If objValuation.sqlcon.State = ConnectionState.Open Then
+                objValuation.CloseConnection()
             End If
         End Try
 
@@ -474,7 +474,7 @@ Public Class frmViewQuestionDetails
     Protected Sub ShowQuestion(ByVal pid As String, ByVal imgid As String, ByVal strvalue As String, ByVal strqusetionid As String, ByVal strqnumber As String)
         Dim imagepath As String
         Try
-            vn.OpenConnection()
+            objValuation.OpenConnection()
             ReadOnlyCommand.Parameters.Clear()
             ReadOnlyCommand.CommandTimeout = 300
             ReadOnlyCommand.CommandType = CommandType.StoredProcedure
@@ -483,7 +483,7 @@ Public Class frmViewQuestionDetails
             ReadOnlyCommand.Parameters.AddWithValue("@images", pid)
             ReadOnlyCommand.Parameters.AddWithValue("@Valuationid", imgid)
             DataAdapter.SelectCommand = ReadOnlyCommand
-            ReadOnlyCommand.Connection = vn.sqlcon
+            ReadOnlyCommand.Connection = objValuation.sqlcon
             imagepath = ReadOnlyCommand.ExecuteScalar
             Me.PBDisplay.Controls.Clear()
             ' The other types leave the display empty, which lbZoomIn treats as no question
@@ -501,18 +501,18 @@ Public Class frmViewQuestionDetails
         Catch ex As Exception
             Log4Net.Error(Frmlogin.authorid & " Exception in display question details : " & ex.Message)
         Finally
-            If vn.sqlcon.State = ConnectionState.Open Then
-                vn.CloseConnection()
+            If objValuation.sqlcon.State = ConnectionState.Open Then
+                objValuation.CloseConnection()
             End If
         End Try
     End Sub
     Protected Sub BuildQuestionPanel(ByVal strimgid As String, ByVal strqusetionid As String, ByVal strqnumber As String, ByVal strvalue As String)
-        Dim pbt As System.Windows.Forms.PictureBox
-        Dim bt As System.Windows.Forms.RichTextBox
-        Dim pQ As System.Windows.Forms.TableLayoutPanel
+        Dim pbAnswer As System.Windows.Forms.PictureBox
+        Dim rtbQuestion As System.Windows.Forms.RichTextBox
+        Dim tlpQuestion As System.Windows.Forms.TableLayoutPanel
         Dim Img As Image
         Try
-            vn.OpenConnection()
+            objValuation.OpenConnection()
             ReadOnlyCommand.Parameters.Clear()
             ReadOnlyCommand.CommandTimeout = 300
             ReadOnlyCommand.CommandType = CommandType.StoredProcedure
@@ -530,10 +530,10 @@ Public Class frmViewQuestionDetails
                 ReadOnlyCommand.Parameters.AddWithValue("@Valuationid", strimgid)
             End If
             DataAdapter.SelectCommand = ReadOnlyCommand
-            ReadOnlyCommand.Connection = vn.sqlcon
+            ReadOnlyCommand.Connection = objValuation.sqlcon
             ' Fill opens a closed connection itself and closes it again afterwards, so closing
             ' here does not stop the query.
-            vn.CloseConnection()
+            objValuation.CloseConnection()
             Dim dsQuestion As DataSet = New DataSet
             If ds.Tables.Contains("Question") Then
                 dsQuestion.Tables("Question").Clear()
@@ -541,75 +541,75 @@ Public Class frmViewQuestionDetails
             DataAdapter.Fill(dsQuestion, "Question")
 
             If dsQuestion.Tables.Count = 1 Then
-                bt = New System.Windows.Forms.RichTextBox
-                bt.Text = strqnumber & ":" & dsQuestion.Tables("Question").Rows(0).ItemArray(2).ToString.Trim
-                bt.BorderStyle = BorderStyle.None
-                bt.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Pixel, CType(255, Byte))
+                rtbQuestion = New System.Windows.Forms.RichTextBox
+                rtbQuestion.Text = strqnumber & ":" & dsQuestion.Tables("Question").Rows(0).ItemArray(2).ToString.Trim
+                rtbQuestion.BorderStyle = BorderStyle.None
+                rtbQuestion.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Pixel, CType(255, Byte))
                 If dsQuestion.Tables("Question").Rows(0).ItemArray(2).ToString.Trim.Length <= 70 Then
-                    bt.Height = 40
+                    rtbQuestion.Height = 40
                 Else
                     ' Height grows with text length: 200 characters give 20 * 40 - 100 = 700
                     ' pixels.
-                    bt.Height = Math.Round(dsQuestion.Tables("Question").Rows(0).ItemArray(2).ToString.Trim.Length / 10, 2) * 40 - 100
+                    rtbQuestion.Height = Math.Round(dsQuestion.Tables("Question").Rows(0).ItemArray(2).ToString.Trim.Length / 10, 2) * 40 - 100
                 End If
 
-                bt.Width = 370
-                bt.ReadOnly = True
-                bt.IsAccessible = False
-                bt.BackColor = Color.White
+                rtbQuestion.Width = 370
+                rtbQuestion.ReadOnly = True
+                rtbQuestion.IsAccessible = False
+                rtbQuestion.BackColor = Color.White
 
-                pQ = New System.Windows.Forms.TableLayoutPanel
-                pQ.ColumnCount = 1
-                pQ.RowCount = 1
-                pQ.Height = bt.Height
-                pQ.Width = 370
-                pQ.Controls.Add(bt)
-                pnlques = pQ
+                tlpQuestion = New System.Windows.Forms.TableLayoutPanel
+                tlpQuestion.ColumnCount = 1
+                tlpQuestion.RowCount = 1
+                tlpQuestion.Height = rtbQuestion.Height
+                tlpQuestion.Width = 370
+                tlpQuestion.Controls.Add(rtbQuestion)
+                pnlques = tlpQuestion
             Else
-                bt = New System.Windows.Forms.RichTextBox
-                bt.Text = dsQuestion.Tables("Question").Rows(0).ItemArray(2).ToString.Trim
-                bt.BorderStyle = BorderStyle.None
-                bt.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Pixel, CType(255, Byte))
+                rtbQuestion = New System.Windows.Forms.RichTextBox
+                rtbQuestion.Text = dsQuestion.Tables("Question").Rows(0).ItemArray(2).ToString.Trim
+                rtbQuestion.BorderStyle = BorderStyle.None
+                rtbQuestion.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Pixel, CType(255, Byte))
                 If dsQuestion.Tables("Question").Rows(0).ItemArray(2).ToString.Trim.Length <= 70 Then
-                    bt.Height = 40
+                    rtbQuestion.Height = 40
                 Else
                     ' Here 140 characters give 2 * 40 = 80 pixels, and 105 characters give 1.5 *
                     ' 40 = 60.
-                    bt.Height = Math.Round(dsQuestion.Tables("Question").Rows(0).ItemArray(2).ToString.Trim.Length / 70, 2) * 40
+                    rtbQuestion.Height = Math.Round(dsQuestion.Tables("Question").Rows(0).ItemArray(2).ToString.Trim.Length / 70, 2) * 40
                 End If
-                bt.Width = 370
-                bt.ReadOnly = True
-                bt.IsAccessible = False
-                bt.BackColor = Color.White
-                pbt = New System.Windows.Forms.PictureBox
+                rtbQuestion.Width = 370
+                rtbQuestion.ReadOnly = True
+                rtbQuestion.IsAccessible = False
+                rtbQuestion.BackColor = Color.White
+                pbAnswer = New System.Windows.Forms.PictureBox
                 Img = Image.FromFile(getQuestionImage(dsQuestion.Tables("getanswerdet").Rows(0).ItemArray(0).ToString.Trim))
-                pbt.Width = Img.Width
-                pbt.Height = Img.Height
+                pbAnswer.Width = Img.Width
+                pbAnswer.Height = Img.Height
 
-                pbt.Image = Img
-                pbt.Name = "answer"
-                pQ = New System.Windows.Forms.TableLayoutPanel
-                pQ.ColumnCount = 1
-                pQ.RowCount = 2
-                pQ.Height = pbt.Height + 50
-                pQ.Width = pbt.Width + 50
-                pQ.AutoScroll = True
-                pQ.HorizontalScroll.Enabled = True
-                pQ.VerticalScroll.Enabled = False
+                pbAnswer.Image = Img
+                pbAnswer.Name = "answer"
+                tlpQuestion = New System.Windows.Forms.TableLayoutPanel
+                tlpQuestion.ColumnCount = 1
+                tlpQuestion.RowCount = 2
+                tlpQuestion.Height = pbAnswer.Height + 50
+                tlpQuestion.Width = pbAnswer.Width + 50
+                tlpQuestion.AutoScroll = True
+                tlpQuestion.HorizontalScroll.Enabled = True
+                tlpQuestion.VerticalScroll.Enabled = False
                 ' With no text, the image takes row 0 alone.
-                If Not bt.Text = "" Then
-                    pQ.Controls.Add(bt, 0, 0)
-                    pQ.Controls.Add(pbt, 0, 1)
-                ElseIf bt.Text = "" Then
-                    pQ.Controls.Add(pbt, 0, 0)
+                If Not rtbQuestion.Text = "" Then
+                    tlpQuestion.Controls.Add(rtbQuestion, 0, 0)
+                    tlpQuestion.Controls.Add(pbAnswer, 0, 1)
+                ElseIf rtbQuestion.Text = "" Then
+                    tlpQuestion.Controls.Add(pbAnswer, 0, 0)
                 End If
-                pnlques = pQ
+                pnlques = tlpQuestion
             End If
         Catch ex As Exception
             Log4Net.Error(Frmlogin.authorid & " Exception in display questionsGet : " & ex.Message)
         Finally
-            If vn.sqlcon.State = ConnectionState.Open Then
-                vn.CloseConnection()
+            If objValuation.sqlcon.State = ConnectionState.Open Then
+                objValuation.CloseConnection()
             End If
         End Try
     End Sub
@@ -621,14 +621,14 @@ Public Class frmViewQuestionDetails
             ' folder is not created here; if it is missing the FileStream constructor throws and
             ' the function returns Nothing.
             If Not System.IO.File.Exists(strImagepath) Then
-                vn.OpenConnection()
+                objValuation.OpenConnection()
                 ReadOnlyCommand.Parameters.Clear()
                 ReadOnlyCommand.CommandTimeout = 300
                 ReadOnlyCommand.CommandType = CommandType.StoredProcedure
                 ReadOnlyCommand.CommandText = "Sp_usp_W_General_ValuationQuestionImageGet"
                 ReadOnlyCommand.Parameters.AddWithValue("@qNo", strimageid)
                 DataAdapter.SelectCommand = ReadOnlyCommand
-                ReadOnlyCommand.Connection = vn.sqlcon
+                ReadOnlyCommand.Connection = objValuation.sqlcon
                 objdatareader = ReadOnlyCommand.ExecuteReader()
                 While objdatareader.Read()
                     ' Each row returned writes the same file again from offset 0.
@@ -660,8 +660,8 @@ Public Class frmViewQuestionDetails
         Catch ex As Exception
             Log4Net.Error(Frmlogin.authorid & " Exception in question image getting : " & ex.Message)
         Finally
-            If vn.sqlcon.State = ConnectionState.Open Then
-                vn.CloseConnection()
+            If objValuation.sqlcon.State = ConnectionState.Open Then
+                objValuation.CloseConnection()
             End If
         End Try
     End Function
@@ -692,14 +692,14 @@ Public Class frmViewQuestionDetails
             ' The answer key is stored as the exam id followed by "dvs" with no dot, e.g. exam 42
             ' gives Images\42dvs. It is opened as stored, without decryption.
             If Not System.IO.File.Exists(basepath & "\" & strexamid & "dvs") Then
-                vn.OpenConnection()
+                objValuation.OpenConnection()
                 ReadOnlyCommand.Parameters.Clear()
                 ReadOnlyCommand.CommandTimeout = 300
                 ReadOnlyCommand.CommandType = CommandType.StoredProcedure
                 ReadOnlyCommand.CommandText = "Sp_usp_D_General_ValuationPDFDownload"
                 ReadOnlyCommand.Parameters.AddWithValue("@imageid", strexamid)
                 DataAdapter.SelectCommand = ReadOnlyCommand
-                ReadOnlyCommand.Connection = vn.sqlcon
+                ReadOnlyCommand.Connection = objValuation.sqlcon
                 objdatareader = ReadOnlyCommand.ExecuteReader()
                 While objdatareader.Read()
                     strpath = basepath & "\" & strexamid & "dvs"
@@ -732,7 +732,7 @@ Public Class frmViewQuestionDetails
                     End Try
                 End While
                 objdatareader.Close()
-                vn.CloseConnection()
+                objValuation.CloseConnection()
             Else
                 strpath = basepath & "\" & strexamid & "dvs"
             End If
@@ -740,8 +740,8 @@ Public Class frmViewQuestionDetails
         Catch ex As Exception
             Log4Net.Error(Frmlogin.authorid & " Exception in answer PDF : " & ex.Message)
         Finally
-            If vn.sqlcon.State = ConnectionState.Open Then
-                vn.CloseConnection()
+            If objValuation.sqlcon.State = ConnectionState.Open Then
+                objValuation.CloseConnection()
             End If
         End Try
     End Function
@@ -752,14 +752,14 @@ Public Class frmViewQuestionDetails
             ' The question paper is cached as QPDF\<exam id>.pdf. This copy is still encrypted;
             ' getQuestionpaper decrypts it.
             If Not System.IO.File.Exists(basepath & "\" & strexamid & ".pdf") Then
-                vn.OpenConnection()
+                objValuation.OpenConnection()
                 ReadOnlyCommand.Parameters.Clear()
                 ReadOnlyCommand.CommandTimeout = 300
                 ReadOnlyCommand.CommandType = CommandType.StoredProcedure
                 ReadOnlyCommand.CommandText = "Sp_usp_W_General_ValuationQuestionImageNewGet"
                 ReadOnlyCommand.Parameters.AddWithValue("@imageid", strexamid)
                 DataAdapter.SelectCommand = ReadOnlyCommand
-                ReadOnlyCommand.Connection = vn.sqlcon
+                ReadOnlyCommand.Connection = objValuation.sqlcon
                 objdatareader = ReadOnlyCommand.ExecuteReader()
                 While objdatareader.Read()
                     strQuestionPdfPath = basepath & "\" & strexamid & ".pdf"
@@ -796,8 +796,8 @@ Public Class frmViewQuestionDetails
         Catch ex As Exception
             Log4Net.Error(Frmlogin.authorid & " Exception in question PDF : " & ex.Message)
         Finally
-            If vn.sqlcon.State = ConnectionState.Open Then
-                vn.CloseConnection()
+            If objValuation.sqlcon.State = ConnectionState.Open Then
+                objValuation.CloseConnection()
             End If
         End Try
     End Function
@@ -823,14 +823,14 @@ Public Class frmViewQuestionDetails
                 ' The path without ".pdf" is the base for the decrypted name: QPDF\42.pdf gives
                 ' QPDF\42VF_QPDF.pdf for mode "pdf" or QPDF\42dvs for mode "dvs".
                 outfile = strAfinalpath.Substring(0, intindex)
-                vn.OpenConnection()
+                objValuation.OpenConnection()
                 ReadOnlyCommand.Parameters.Clear()
                 ReadOnlyCommand.CommandTimeout = 300
                 ReadOnlyCommand.CommandType = CommandType.Text
                 ReadOnlyCommand.CommandText = "Select top 1 strTokenKey,strEncryption from mCfg_Qc_Encrypt where strQPID=@strQPID"
                 ReadOnlyCommand.Parameters.AddWithValue("@strQPID", strexamid)
                 DataAdapter.SelectCommand = ReadOnlyCommand
-                ReadOnlyCommand.Connection = vn.sqlcon
+                ReadOnlyCommand.Connection = objValuation.sqlcon
                 If ds.Tables.Contains("iEncrypt") Then
                     ds.Tables("iEncrypt").Clear()
                 End If
@@ -857,8 +857,8 @@ Public Class frmViewQuestionDetails
         Catch ex As Exception
             Log4Net.Error(Frmlogin.authorid & " Exception in question paper open : " & ex.Message)
         Finally
-            If vn.sqlcon.State = ConnectionState.Open Then
-                vn.CloseConnection()
+            If objValuation.sqlcon.State = ConnectionState.Open Then
+                objValuation.CloseConnection()
             End If
 
         End Try
