@@ -88,7 +88,7 @@ Public Class FrmStatusIndication
         End If
     End Sub
     Protected Sub RunServerSync()
-        Dim bl As Boolean
+        Dim isFinalMarkSaved As Boolean
         Try
             If Frmlogin.isOffline = False Then
                 If UCase(Valuation.strCreateEMDTable) = DVSConstants.Yes_Latest Then
@@ -170,12 +170,12 @@ Public Class FrmStatusIndication
                         cmd1.Parameters.AddWithValue("@MACID", Frmlogin.strMACID)
                         da.SelectCommand = cmd1
                         cmd1.Connection = objValuation.sqlcon
-                        bl = cmd1.ExecuteScalar
+                        isFinalMarkSaved = cmd1.ExecuteScalar
                         objValuation.CloseConnection()
                         ' The answer script is published only when auto-publish is enabled and the
                         ' final-mark call returned True. Publish errors are logged inside
                         ' AnswerScriptPublish and do not change the status.
-                        If UCase(Valuation.strAutoASPulish) = DVSConstants.Yes_Latest And bl = True Then
+                        If UCase(Valuation.strAutoASPulish) = DVSConstants.Yes_Latest And isFinalMarkSaved = True Then
                             AnswerScriptPublish()
                         End If
                     Else
@@ -189,12 +189,12 @@ Public Class FrmStatusIndication
                         cmd1.Parameters.AddWithValue("@AuthorId", Frmlogin.authorid)
                         da.SelectCommand = cmd1
                         cmd1.Connection = objValuation.sqlcon
-                        bl = cmd1.ExecuteScalar
+                        isFinalMarkSaved = cmd1.ExecuteScalar
                         objValuation.CloseConnection()
                     End If
                     ' The status becomes "yes" only when the final-mark call returned True and
                     ' Answerscriptssync also returned True.
-                    If bl Then
+                    If isFinalMarkSaved Then
                         If Answerscriptssync() = True Then
                             strserverupdation = "yes"
                         End If
@@ -294,7 +294,7 @@ Public Class FrmStatusIndication
     ''' </summary>
     Private Function Answerscriptssync() As Object
         
-        Dim bl As Boolean = False
+        Dim isSynced As Boolean = False
         Try
             If UCase(Valuation.strInsertionofMarksXMLFile) = DVSConstants.Yes_Latest Then
                 Dim AnsxmlFile As String = AppDomain.CurrentDomain.BaseDirectory & DVSConstants.XmlFiles.AS_Marks
@@ -319,7 +319,7 @@ Public Class FrmStatusIndication
                             cmd1.Connection = objValuation.sqlcon
                             cmd1.ExecuteNonQuery()
                             objValuation.CloseConnection()
-                            bl = True
+                            isSynced = True
                         End If
                         ' The temporary XML file is deleted after writing, whether or not it was
                         ' uploaded.
@@ -327,7 +327,7 @@ Public Class FrmStatusIndication
                     End If
                 End If
             Else
-                bl = True
+                isSynced = True
             End If
        
         Catch ex As Exception
@@ -337,7 +337,7 @@ Public Class FrmStatusIndication
                 objValuation.CloseConnection()
             End If
         End Try
-        Return bl
+        Return isSynced
     End Function
     ''' <summary>
     ''' Reads the whole file in one call. On any error, including a length too large for CInt, it
