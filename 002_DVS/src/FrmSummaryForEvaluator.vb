@@ -27,7 +27,7 @@ Public Class FrmSummaryForEvaluator
     ''' summary is fetched.
     ''' </summary>
     Dim varFetchUserID As String = My.Forms.Frmlogin.txtUsername.Text.Trim
-    Dim interviewrow As Integer
+    Dim rowIndex As Integer
     Private ReadOnly myLogger As ILog = LogManager.GetLogger(CStr((ChrW(2488) + ChrW(2474) + ChrW(2509) + ChrW(2455) + ChrW(2495) + ChrW(2472) + ChrW(2478) + ChrW(2494) + ChrW(2480) + ChrW(2509) + ChrW(2453) + ChrW(2495) + ChrW(2434) + ChrW(2482))))
 
     Protected Sub LoadSummary()
@@ -116,8 +116,8 @@ Public Class FrmSummaryForEvaluator
                 ' The label doubles as the running total, summing column 3 of each parent row. For
                 ' example, 12, 8 and 5 show 25. An empty or non-numeric value throws
                 ' InvalidCastException and leaves a partial sum.
-                For interviewrow = 0 To SQLdatasets.Tables("evaluator_marks_auditing").Rows.Count - 1
-                    lbltotalANS.Text = CInt(lbltotalANS.Text.Trim) + CInt(SQLdatasets.Tables("evaluator_marks_auditing").Rows(interviewrow).ItemArray(3).ToString.Trim)
+                For rowIndex = 0 To SQLdatasets.Tables("evaluator_marks_auditing").Rows.Count - 1
+                    lbltotalANS.Text = CInt(lbltotalANS.Text.Trim) + CInt(SQLdatasets.Tables("evaluator_marks_auditing").Rows(rowIndex).ItemArray(3).ToString.Trim)
                 Next
             Else
                 ' Resets both lists to their placeholders so an empty result cannot be reloaded by

@@ -319,11 +319,11 @@ Partial Public Class Frmlogin
         Try
             fileEntries = My.Computer.FileSystem.GetFiles(AppDomain.CurrentDomain.BaseDirectory & "Registration/")
             Dim strFilename As String
-            Dim PDF() As Byte
+            Dim userSign() As Byte
             Dim intNoOfusers As New Integer
             For intNoOfusers = 0 To fileEntries.Count - 1
                 strFilename = Path.GetFileNameWithoutExtension(fileEntries(intNoOfusers).ToString.Trim)
-                PDF = getfile(AppDomain.CurrentDomain.BaseDirectory & "Registration/" & strFilename & ".svs")
+                userSign = getfile(AppDomain.CurrentDomain.BaseDirectory & "Registration/" & strFilename & ".svs")
                 Try
                     If GetDVSUserCount(strFilename) = 0 Then
                         clsValuation.OpenWriterConnection()
@@ -332,7 +332,7 @@ Partial Public Class Frmlogin
                         sqlCmd.CommandType = CommandType.StoredProcedure
                         sqlCmd.CommandText = "sp_InsertDVSusers"
                         sqlCmd.Parameters.AddWithValue("@strEDUID", strFilename)
-                        sqlCmd.Parameters.AddWithValue("@usersign", PDF)
+                        sqlCmd.Parameters.AddWithValue("@usersign", userSign)
                         sqlCmd.Connection = clsValuation.sqlcon
                         sqlCmd.ExecuteNonQuery()
                         Try
@@ -351,14 +351,14 @@ Partial Public Class Frmlogin
     End Sub
     Private Function getfile(ByVal filePath As String) As Byte()
         Try
-            Dim str As Byte() = Nothing
+            Dim fileBytes As Byte() = Nothing
             Dim fi As New System.IO.FileInfo(filePath)
             Dim numBytes As Long = fi.Length
             Dim fstr As New FileStream(filePath, FileMode.Open, FileAccess.Read)
             Dim br As New BinaryReader(fstr)
-            str = br.ReadBytes(numBytes)
+            fileBytes = br.ReadBytes(numBytes)
             br.Close()
-            Return str
+            Return fileBytes
         Catch ex As Exception
         End Try
     End Function

@@ -284,7 +284,7 @@ If ds.Tables(Str_tblnamePageCntPdf).Rows.Count > 0 Then
     ''' <param name="outbyte"></param>
     ''' <remarks></remarks>
 
-    Public Sub writeimage(ByVal outbyte() As Byte, ByVal intTFetchingASPages As String)
+    Public Sub writeimage(ByVal outbyte() As Byte, ByVal imageId As String)
         ' Exceptions here are not caught and reach the Load handler.
         Dim ms As New MemoryStream(outbyte)
 
@@ -292,7 +292,7 @@ If ds.Tables(Str_tblnamePageCntPdf).Rows.Count > 0 Then
         ' The file name is the id appended to a fixed prefix. Id 12 becomes
         ' C:\ImagesDesktop\AttachmentFormat12.jpeg. The folder must already exist, because nothing
         ' here creates it.
-        img.Save("C:\ImagesDesktop\AttachmentFormat" + intTFetchingASPages.ToString + ".jpeg")
+        img.Save("C:\ImagesDesktop\AttachmentFormat" + imageId.ToString + ".jpeg")
         ' The stream is closed only after Save, because a GDI+ image needs its source stream open
         ' while it is in use.
         ms.Close()
