@@ -404,7 +404,6 @@ Public Class FrmValuation
         Try
 
             Dim isfoundpartialeval As Boolean = False
-            Dim ddlAnswerScript1 As ComboBox = ddlAnswerScript
             Dim fpath As String = System.AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt63192Len10()
             Dim files As String() = IO.Directory.GetFiles(fpath, StringTable.ReadTextAt62916Len10())
             For Each Files1 As String In files
@@ -414,18 +413,18 @@ Public Class FrmValuation
                     ' example, a 24-character name ABCDEFGHIJKLMNOPQRSTUVWX becomes
                     ' ABCDEFGHIJKLMNOPQRSTWX. A remainder shorter than 22 characters throws, which
                     ' ends the whole scan through the catch below.
-                    If ddlAnswerScript1.FindString(Files1.Substring(Files1.LastIndexOf(StringTable.ReadTextAt5074Len2()) + 1).Replace(StringTable.ReadTextAt35020Len34(), "").Replace(StringTable.ReadTextAt62092Len8(), "").ToString.Trim.Remove(20, 2)) >= 0 Then
+                    If ddlAnswerScript.FindString(Files1.Substring(Files1.LastIndexOf(StringTable.ReadTextAt5074Len2()) + 1).Replace(StringTable.ReadTextAt35020Len34(), "").Replace(StringTable.ReadTextAt62092Len8(), "").ToString.Trim.Remove(20, 2)) >= 0 Then
 
                         ' FindString is a case-insensitive prefix match. If several files match,
                         ' the last one wins. Setting SelectedIndex raises
                         ' ddlAnswerScript_SelectedIndexChanged, which shows the details panel.
-                        ddlAnswerScript1.SelectedIndex = ddlAnswerScript1.FindString(Files1.Substring(Files1.LastIndexOf(StringTable.ReadTextAt5074Len2()) + 1).Replace(StringTable.ReadTextAt35020Len34(), "").Replace(StringTable.ReadTextAt62092Len8(), "").ToString.Trim.Remove(20, 2))
+                        ddlAnswerScript.SelectedIndex = ddlAnswerScript.FindString(Files1.Substring(Files1.LastIndexOf(StringTable.ReadTextAt5074Len2()) + 1).Replace(StringTable.ReadTextAt35020Len34(), "").Replace(StringTable.ReadTextAt62092Len8(), "").ToString.Trim.Remove(20, 2))
                         isfoundpartialeval = True
                     End If
                 End If
             Next
             ' Only one message is shown, naming the script that was selected last.
-            If isfoundpartialeval Then MsgBox(StringTable.DecodeStringAt61892Length34() & ddlAnswerScript1.Text.ToString & StringTable.DecodeStringAt48518Length180(), MsgBoxStyle.Information, StringTable.ReadTextAt25814Len18())
+            If isfoundpartialeval Then MsgBox(StringTable.DecodeStringAt61892Length34() & ddlAnswerScript.Text.ToString & StringTable.DecodeStringAt48518Length180(), MsgBoxStyle.Information, StringTable.ReadTextAt25814Len18())
 
         Catch ex As Exception
             log.Error(Frmlogin.authorid & StringTable.ReadTextAt56870Len50() & ex.Message)
@@ -735,7 +734,7 @@ Public Class FrmValuation
             ' The count includes the placeholder at index 0. A count of 2 means one real script is
             ' left, and the last-script flag is set from that.
             Dim answerScriptCount As Integer = ddlAnswerScript.Items.Count
-            If answerScriptCount = CInt(2) Then
+            If answerScriptCount = 2 Then
                 Frmlogin.isLastAScript = StringTable.ReadTextAt1378Len2()
             Else
                 Frmlogin.isLastAScript = StringTable.ReadTextAt10Len2()

@@ -100,7 +100,7 @@ Public Class FrmValuationCompletion
     End Sub
 
     Protected Sub OnReasonClick(ByVal sender As Object, ByVal E As EventArgs) Handles Me.Click
-        Dim rbReason As New RadioButton
+        Dim rbReason As RadioButton
         Try
             rbReason = sender
             remark = rbReason.Name

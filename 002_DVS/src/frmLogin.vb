@@ -539,14 +539,12 @@ Partial Public Class Frmlogin
             Dim dsuploadReevlMarks As clsUploadMarks
 
             If System.IO.File.Exists(strDMasterOfflineXMLPath) Then
-                Dim dsDMasterOffline As New DataSet()
-                dsDMasterOffline = xmlEncryptor.ReadEncryptedXML(strDMasterOfflineXMLPath)
+                Dim dsDMasterOffline As DataSet = xmlEncryptor.ReadEncryptedXML(strDMasterOfflineXMLPath)
                 dsuploadStndMarks = New clsUploadMarks(objQuestionNumber.GetwriterConnectionString, strDMasterOfflineXMLPath, dsDMasterOffline, strRevaluationXMLPath)
             End If
             Dim strStandardMarks As String = AppDomain.CurrentDomain.BaseDirectory & EduConts.strStandardMarks
             If System.IO.File.Exists(strStandardMarks) Then
-                Dim dsRevaluation As New DataSet()
-                dsRevaluation = xmlEncryptor.ReadEncryptedXML(strStandardMarks)
+                Dim dsRevaluation As DataSet = xmlEncryptor.ReadEncryptedXML(strStandardMarks)
                 dsuploadReevlMarks = New clsUploadMarks(objQuestionNumber.GetwriterConnectionString, dsRevaluation, strStandardMarks, strRevaluationXMLPath)
             End If
 
