@@ -166,9 +166,8 @@ Public Class FrmDVSParentPage
         ' welcome page. The two branches differ only in the prompt text and buttons.
         If ContentPanel.Controls(0).Text = CStr(StringTable.DecodeStringAt19380Length44()) Then
             intResponse = MessageBox.Show(CStr(StringTable.ReadTextAt70538Len246()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-            ' MessageBox.Show returns a DialogResult; 1 is DialogResult.OK. Cancel leaves the
-            ' session open.
-            If intResponse = 1 Then
+            ' Cancel leaves the session open.
+            If intResponse = DialogResult.OK Then
                 Try
                     ' Locks and local files are released only when online. Offline sessions skip
                     ' the database call.
@@ -185,8 +184,8 @@ Public Class FrmDVSParentPage
             End If
         Else
             intResponse = MessageBox.Show(CStr(StringTable.DecodeText2682Len84()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-            ' 6 is DialogResult.Yes; No leaves the session open.
-            If intResponse = 6 Then
+            ' No leaves the session open.
+            If intResponse = DialogResult.Yes Then
                 Try
                     If Frmlogin.isOffline = False Then
                         objValuation.DeleteEntryFromLockingTable(Frmlogin.authorid)
@@ -236,7 +235,7 @@ Public Class FrmDVSParentPage
     ''' </summary>
     Private Sub FrmDVSParentPage_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         intResponse = MessageBox.Show(CStr(StringTable.DecodeText2682Len84()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-        If intResponse = 6 Then
+        If intResponse = DialogResult.Yes Then
             Try
                 If Frmlogin.isOffline = False Then
                     objValuation.DeleteEntryFromLockingTable(Frmlogin.authorid)

@@ -19,8 +19,8 @@ Public Class frmConnectionFailure
             If NetworkStatus.IsConnected() = True Then
                 tTimeLeft.Enabled = False
                 Dim rs As Integer = MessageBox.Show(StringTable.DecodeText12340Len104(), StringTable.ReadTextAt25814Len18(), MessageBoxButtons.OK, MessageBoxIcon.Question)
-                ' 1 is DialogResult.OK, the only button offered.
-                If rs = 1 Then
+                ' OK is the only button offered.
+                If rs = DialogResult.OK Then
                     tTimeLeft.Enabled = False
                     Me.Close()
                 End If

@@ -167,7 +167,7 @@ Partial Public Class Frmlogin
                         'check user is is current logon
                         If clsValuation.CheckDuplicateLogin(EncyptedID) = EduConts.Yese Then
                             Dim iResult As Integer = MessageBox.Show("User with ED id " & txtUsername.Text & " is already logged in. If the previous logged in session was closed abruptly, then current login will log out the previous logon session.", "DVS", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                            If iResult = 1 Then
+                            If iResult = DialogResult.OK Then
                                 clsValuation.DeleteEntryFromLockingTable(EncyptedID)
                             End If
                         End If
@@ -212,7 +212,7 @@ Partial Public Class Frmlogin
                                     LoginDetails()
                                     TEventTrack.Enabled = True
                                     FrmDVSParentPage.Show()
-                                    If authorpwd = "welcome#1" Then
+                                    If authorpwd = ResetPassword.strDefaultPassword Then
                                         FrmChangePassword.ActiveFlag = "Yes"
                                         FrmChangePassword.ShowDialog()
                                     End If
@@ -582,7 +582,7 @@ Partial Public Class Frmlogin
                     If CheckSessionValid() = EduConstants.strNotAuthorized And Not iSessionManagmentResult Then
                         iSessionManagmentResult = True
                         iResult = MessageBox.Show(EduConstants.strSessionNotExists, StringTable.StringAt18378Len30(), MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                        If iResult = 1 Then Application.Exit()
+                        If iResult = DialogResult.OK Then Application.Exit()
                     Else
                         clsValuation.OpenSessionConnection()
                         sqlCmd.Parameters.Clear()
@@ -607,7 +607,7 @@ Partial Public Class Frmlogin
                 If CheckSessionValid() = EduConstants.strNotAuthorized And Not iSessionManagmentResult = True Then
                     iSessionManagmentResult = True
                     Dim iResult As Integer = MessageBox.Show(EduConstants.strSessionNotExists, "DVS", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                    If iResult = 1 Then Application.Exit()
+                    If iResult = DialogResult.OK Then Application.Exit()
                 End If
                 If strServerSessionID = "No" Then
                     tmeSessionManagement.Enabled = False
