@@ -21,7 +21,7 @@ Public Class frmpdfconversion
     Private dc_Valbottom As DataColumn = New DataColumn
     Private ds As DataSet = New DataSet
     Dim str_CorrespondenceID As String
-    Dim Integer_Cntr As Integer
+    Dim rowIndex As Integer
     ''' <summary>
     ''' This is Shared, so every instance of the form sees the value from the most recent Load.
     ''' </summary>
@@ -50,36 +50,36 @@ LoadPdfPages(strSubject)
 
 If ds.Tables(Str_tblnamePageCntPdf).Rows.Count > 0 Then
             For integerCounterPages As Integer = 1 To ds.Tables(Str_tblnamePageCntPdf).Rows.Count
-                ' Rows are indexed by Integer_Cntr, not the loop variable, so Integer_Cntr must be
+                ' Rows are indexed by rowIndex, not the loop variable, so rowIndex must be
                 ' 0 entering this loop and is reset before each later loop.
-                str_CorrespondenceID = ds.Tables(Str_tblnamePageCntPdf).Rows(Integer_Cntr).Item(0)
+                str_CorrespondenceID = ds.Tables(Str_tblnamePageCntPdf).Rows(rowIndex).Item(0)
                 ReadImageRows(str_CorrespondenceID, strsubjectreportname)
-                Integer_Cntr = Integer_Cntr + 1
+                rowIndex = rowIndex + 1
             Next
             If ds.Tables(StrTbleNmeReportMapSubRp).Rows.Count > 0 Then
-                Integer_Cntr = 0
+                rowIndex = 0
                 For integerCounterReports As Integer = 1 To ds.Tables(StrTbleNmeReportMapSubRp).Rows.Count
                     ' Column 0 of the report mapping table is passed as the correspondence type.
-                    ReadPageRows(strSubject, ds.Tables(StrTbleNmeReportMapSubRp).Rows(Integer_Cntr).Item(0).ToString) ''correspond type table
-                    Integer_Cntr = Integer_Cntr + 1
+                    ReadPageRows(strSubject, ds.Tables(StrTbleNmeReportMapSubRp).Rows(rowIndex).Item(0).ToString) ''correspond type table
+                    rowIndex = rowIndex + 1
                 Next
                 If dt_Valbottom.Rows.Count > 0 Then
-                    Integer_Cntr = 0
+                    rowIndex = 0
                     For integerCounterValImages As Integer = 1 To dt_Valbottom.Rows.Count
                         ' Item(1) is the image bytes and Item(0) the file id, following the column
                         ' order set in CreatePageTable.
-                        writeimage(dt_Valbottom.Rows(Integer_Cntr).Item(1), dt_Valbottom.Rows(Integer_Cntr).Item(0))
-                        Integer_Cntr = Integer_Cntr + 1
+                        writeimage(dt_Valbottom.Rows(rowIndex).Item(1), dt_Valbottom.Rows(rowIndex).Item(0))
+                        rowIndex = rowIndex + 1
                     Next
                 End If
             End If
             ' Attachment files are written before these page images. Any id shared between the two
             ' tables maps to the same file path.
             If dt.Rows.Count > 0 Then
-                Integer_Cntr = 0
+                rowIndex = 0
                 For integerCounterImgAttached As Integer = 0 To dt.Rows.Count - 1
-                    writeimage(dt.Rows(Integer_Cntr).Item(1), dt.Rows(Integer_Cntr).Item(0))
-                    Integer_Cntr = Integer_Cntr + 1
+                    writeimage(dt.Rows(rowIndex).Item(1), dt.Rows(rowIndex).Item(0))
+                    rowIndex = rowIndex + 1
                 Next
 
 
