@@ -53,8 +53,8 @@ Partial Public Class FrmValuationNavigation
         End If
         ' Reset because the last loop adds to it rather than assigning it.
         grandfilteredmarks = 0
-        dtl()
-        j()
+        CreateReportTable()
+        CreateTempTable()
         GroupMarkRows()
         ' ScaleFactor is set to zero here and not set again in this method.
         ScaleFactor = 0
@@ -282,8 +282,8 @@ Partial Public Class FrmValuationNavigation
 
         ' Siblings is cleared so ids recorded in an earlier rebuild do not suppress rows now.
         Siblings.Clear()
-        dtm()
-        dtn()
+        CreateChoicesTable()
+        CreateScoresTable()
 
         ' Copies TempTable into ChoicesTable. It drops rows whose ReadTextAt1352Len22 value equals
         ' ReadTextAt18Len2, and rows whose id is already in Siblings.
@@ -322,7 +322,7 @@ Partial Public Class FrmValuationNavigation
             End If
 
         Next
-        dtr()
+        CreateGradesTable()
 
 
         ' Third pass: builds ScoresTable totals. Marker rows are totalled by sub-part from
@@ -638,7 +638,7 @@ Partial Public Class FrmValuationNavigation
                 End If
             Next
         End If
-        dto()
+        CreateCommentsTable()
 
 
 
@@ -717,33 +717,33 @@ Partial Public Class FrmValuationNavigation
     ''' the eleven mark columns of MarksTable plus the template prefix; TempTable adds the group
     ''' total and the parent section, and the tables built from it share its layout.
     ''' </summary>
-    Private Sub dtl()
+    Private Sub CreateReportTable()
         ReportTable = New DataTable()
         For Each columnName As String In New String() {StringTable.ReadTextAt27176Len8(), StringTable.ReadTextAt8464Len6(), StringTable.ReadTextAt47274Len14(), StringTable.ReadTextAt47152Len24(), StringTable.ReadTextAt19266Len20(), StringTable.ReadTextAt1352Len22(), StringTable.ReadTextAt30532Len16(), StringTable.ReadTextAt18750Len30(), StringTable.ReadTextAt18184Len20(), StringTable.ReadTextAt7150Len12(), StringTable.ReadTextAt43668Len22(), StringTable.ReadTextAt8076Len22()}
             ReportTable.Columns.Add(columnName)
         Next
     End Sub
 
-    Private Sub j()
+    Private Sub CreateTempTable()
         TempTable = ReportTable.Clone()
         ' Totals are summed and sorted, so they are numbers.
         TempTable.Columns.Add(StringTable.ReadTextAt32724Len36(), GetType(Double))
         TempTable.Columns.Add(StringTable.ReadTextAt998Len22())
     End Sub
 
-    Private Sub dtm()
+    Private Sub CreateChoicesTable()
         ChoicesTable = TempTable.Clone()
     End Sub
 
-    Private Sub dtn()
+    Private Sub CreateScoresTable()
         ScoresTable = TempTable.Clone()
     End Sub
 
-    Private Sub dtr()
+    Private Sub CreateGradesTable()
         GradesTable = TempTable.Clone()
     End Sub
 
-    Private Sub dto()
+    Private Sub CreateCommentsTable()
         CommentsTable = TempTable.Clone()
     End Sub
 
