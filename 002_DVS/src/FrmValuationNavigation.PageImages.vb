@@ -258,15 +258,15 @@ Partial Public Class FrmValuationNavigation
             ' Failures while writing or encrypting the XML are swallowed here, so they never reach
             ' the error log below.
             Try
-                Dim azason As String
-                azason = getfolderpathforvaluation() + StringTable.ReadTextAt5074Len2() + strasid + StringTable.ReadTextAt5074Len2() + pageName + StringTable.DecodeStringAt4982Length8()
-                Dim xmlpath As String
-                xmlpath = getfolderpathforvaluation() + StringTable.ReadTextAt5074Len2() + strasid + StringTable.ReadTextAt5074Len2() + pageName + StringTable.ReadTextAt5680Len8()
+                Dim xmlFilePath As String
+                xmlFilePath = getfolderpathforvaluation() + StringTable.ReadTextAt5074Len2() + strasid + StringTable.ReadTextAt5074Len2() + pageName + StringTable.DecodeStringAt4982Length8()
+                Dim imageFilePath As String
+                imageFilePath = getfolderpathforvaluation() + StringTable.ReadTextAt5074Len2() + strasid + StringTable.ReadTextAt5074Len2() + pageName + StringTable.ReadTextAt5680Len8()
                 Dim xw As XMLBinaryWriter.CLookXmlWriter
-                xw = New XMLBinaryWriter.CLookXmlWriter(azason)
-                xw.AddImageNode(StringTable.DecodeStringAt32Length2() + pageName, xmlpath)
+                xw = New XMLBinaryWriter.CLookXmlWriter(xmlFilePath)
+                xw.AddImageNode(StringTable.DecodeStringAt32Length2() + pageName, imageFilePath)
                 xw.DumpXmlFile()
-                CryptoHelp.EncryptFile(azason, getfolderpathforvaluation() + StringTable.ReadTextAt5074Len2() + strasid + StringTable.ReadTextAt5074Len2() + pageName + StringTable.ReadTextAt62092Len8(), StringTable.ReadTextAt202Len6())
+                CryptoHelp.EncryptFile(xmlFilePath, getfolderpathforvaluation() + StringTable.ReadTextAt5074Len2() + strasid + StringTable.ReadTextAt5074Len2() + pageName + StringTable.ReadTextAt62092Len8(), StringTable.ReadTextAt202Len6())
                 ' The generated files are deleted only after encryption has written its output.
                 DeleteGeneratedFiles(getfolderpathforvaluation() + StringTable.ReadTextAt5074Len2() + strasid)
             Catch ex As Exception
