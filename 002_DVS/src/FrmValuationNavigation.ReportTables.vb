@@ -59,14 +59,14 @@ Partial Public Class FrmValuationNavigation
         ' ScaleFactor is set to zero here and not set again in this method.
         ScaleFactor = 0
 
-        Dim dddtl As DataTable
-        ' dddtl refers to the same DataTable object as MarksTable. No copy is made, so a change
+        Dim allMarks As DataTable
+        ' allMarks refers to the same DataTable object as MarksTable. No copy is made, so a change
         ' through either name is seen by both.
-        dddtl = MarksTable
+        allMarks = MarksTable
 
 
-        Dim pp, sectionids As String
-        Dim ickj As DataRow()
+        Dim rowFilter, sectionids As String
+        Dim foundRows As DataRow()
 
 
         ' The connection is closed again before Fill runs. DbDataAdapter.Fill opens a closed
@@ -97,32 +97,32 @@ Partial Public Class FrmValuationNavigation
             For AnswerCount = 0 To _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows.Count - 1
                 ' Column 1 of the template row becomes part of a Select filter on MarksTable. A
                 ' template row that matches no mark row adds nothing to ReportTable.
-                pp = StringTable.ReadTextAt19266Len24() & _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(1).ToString & StringTable.ReadTextAt784Len2()
-                ickj = dddtl.Select(pp)
-                If Not ickj.Length = 0 Then
-                    Dim cckjj As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(11).ToString
+                rowFilter = StringTable.ReadTextAt19266Len24() & _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(1).ToString & StringTable.ReadTextAt784Len2()
+                foundRows = allMarks.Select(rowFilter)
+                If Not foundRows.Length = 0 Then
+                    Dim prefixText As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(11).ToString
                     ' Only the text before the first "@" of column 11 is used as the prefix. A
                     ' value without "@" is used whole.
-                    Dim ckkj As String() = cckjj.Split("@")
+                    Dim prefixParts As String() = prefixText.Split("@")
                     Dim kmk As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(3)
                     Dim gkm As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(4)
-                    For ii = 0 To ickj.Length - 1
+                    For ii = 0 To foundRows.Length - 1
                         SectionRow = ReportTable.NewRow
-                        SectionRow(StringTable.ReadTextAt27176Len8()) = ickj(ii)(0).ToString.Trim
-                        SectionRow(StringTable.ReadTextAt8464Len6()) = ickj(ii)(1).ToString.Trim
-                        SectionRow(StringTable.ReadTextAt47274Len14()) = ickj(ii)(2).ToString.Trim
-                        SectionRow(StringTable.ReadTextAt47152Len24()) = ickj(ii)(3).ToString.Trim
-                        SectionRow(StringTable.ReadTextAt19266Len20()) = ickj(ii)(4).ToString.Trim
-                        SectionRow(StringTable.ReadTextAt1352Len22()) = Trim(ickj(ii)(5).ToString.Trim)
-                        SectionRow(StringTable.ReadTextAt30532Len16()) = ickj(ii)(6).ToString.Trim
-                        SectionRow(StringTable.ReadTextAt18750Len30()) = ickj(ii)(7).ToString.Trim
-                        SectionRow(StringTable.ReadTextAt18184Len20()) = ickj(ii)(8).ToString.Trim
-                        SectionRow(StringTable.ReadTextAt7150Len12()) = ickj(ii)(9).ToString.Trim
-                        SectionRow(StringTable.ReadTextAt43668Len22()) = ickj(ii)(10).ToString.Trim
+                        SectionRow(StringTable.ReadTextAt27176Len8()) = foundRows(ii)(0).ToString.Trim
+                        SectionRow(StringTable.ReadTextAt8464Len6()) = foundRows(ii)(1).ToString.Trim
+                        SectionRow(StringTable.ReadTextAt47274Len14()) = foundRows(ii)(2).ToString.Trim
+                        SectionRow(StringTable.ReadTextAt47152Len24()) = foundRows(ii)(3).ToString.Trim
+                        SectionRow(StringTable.ReadTextAt19266Len20()) = foundRows(ii)(4).ToString.Trim
+                        SectionRow(StringTable.ReadTextAt1352Len22()) = Trim(foundRows(ii)(5).ToString.Trim)
+                        SectionRow(StringTable.ReadTextAt30532Len16()) = foundRows(ii)(6).ToString.Trim
+                        SectionRow(StringTable.ReadTextAt18750Len30()) = foundRows(ii)(7).ToString.Trim
+                        SectionRow(StringTable.ReadTextAt18184Len20()) = foundRows(ii)(8).ToString.Trim
+                        SectionRow(StringTable.ReadTextAt7150Len12()) = foundRows(ii)(9).ToString.Trim
+                        SectionRow(StringTable.ReadTextAt43668Len22()) = foundRows(ii)(10).ToString.Trim
 
                         ' Column 11 of ReportTable holds the template prefix, not the mark row's
                         ' own column 11. Later passes copy it from here.
-                        SectionRow(StringTable.ReadTextAt8076Len22()) = ckkj(0).Trim
+                        SectionRow(StringTable.ReadTextAt8076Len22()) = prefixParts(0).Trim
                         ReportTable.Rows.Add(SectionRow)
                     Next
                 End If
@@ -135,15 +135,15 @@ Partial Public Class FrmValuationNavigation
         ' four characters and a second part of at most four are expanded into TempTable.
         If _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows.Count <> 0 Then
             For AnswerCount = 0 To _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows.Count - 1
-                Dim cckjj As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(11).ToString
-                Dim ckkj As String() = cckjj.Split("@")
-                If ckkj(0).Contains(StringTable.DecodeStringAt13724Length4()) = True Then
+                Dim prefixText As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(11).ToString
+                Dim prefixParts As String() = prefixText.Split("@")
+                If prefixParts(0).Contains(StringTable.DecodeStringAt13724Length4()) = True Then
 
                 Else
-                    ' VB's And evaluates both sides, so ckkj(1) is read even when the first test
+                    ' VB's And evaluates both sides, so prefixParts(1) is read even when the first test
                     ' fails. A column 11 value with no "@" splits into a single element and throws
                     ' IndexOutOfRangeException here.
-                    If ckkj(0).Length > 4 And ckkj(1).Length <= 4 Then
+                    If prefixParts(0).Length > 4 And prefixParts(1).Length <= 4 Then
                         Dim kmk As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(3)
                         Dim gkm As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(4)
                         Dim yyg As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(1)
@@ -329,10 +329,10 @@ Partial Public Class FrmValuationNavigation
         ' ReportTable, and prefix rows from ChoicesTable or GradesTable.
         If _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows.Count <> 0 Then
             For AnswerCount = 0 To _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows.Count - 1
-                Dim cckjj As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(11).ToString
-                Dim ckkj As String() = cckjj.Split("@")
+                Dim prefixText As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(11).ToString
+                Dim prefixParts As String() = prefixText.Split("@")
                 parentsection = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.DecodeStringAt5264Length36()).ToString
-                If ckkj(0).Contains(StringTable.DecodeStringAt13724Length4()) = True Then
+                If prefixParts(0).Contains(StringTable.DecodeStringAt13724Length4()) = True Then
                     _valuation.OpenConnection()
                     _command.Parameters.Clear()
                     _command.CommandType = CommandType.StoredProcedure
@@ -441,7 +441,7 @@ Partial Public Class FrmValuationNavigation
                         End If
 
                     End If
-                ElseIf ckkj(0).Length > 4 And ckkj(1).Length <= 4 Then
+                ElseIf prefixParts(0).Length > 4 And prefixParts(1).Length <= 4 Then
 
                     Dim kkhh As Integer
                     Dim mmj As Double
@@ -455,8 +455,8 @@ Partial Public Class FrmValuationNavigation
                     totalquestions = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.ReadTextAt40634Len28()).ToString
                     parentsection = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.DecodeStringAt5264Length36()).ToString
                     Dim jhg As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.DecodeStringAt6024Length26()).ToString
-                    pp = StringTable.DecodeStringAt998Length26() & parentsection & StringTable.ReadTextAt784Len2()
-                    zxpol = ChoicesTable.Select(pp, StringTable.DecodeStringAt32724Length46())
+                    rowFilter = StringTable.DecodeStringAt998Length26() & parentsection & StringTable.ReadTextAt784Len2()
+                    zxpol = ChoicesTable.Select(rowFilter, StringTable.DecodeStringAt32724Length46())
 
                     ' When ChoicesTable holds exactly ReportCode rows for the parent section,
                     ' their totals are summed directly. Otherwise the section is rebuilt from its
@@ -556,10 +556,10 @@ Partial Public Class FrmValuationNavigation
                                 End If
                             Next
                             sectionids = StringTable.DecodeStringAt998Length26() & parentsection & StringTable.ReadTextAt784Len2()
-                            ' Reads back the sub-part totals just written. ickj must hold at least
+                            ' Reads back the sub-part totals just written. foundRows must hold at least
                             ' ReportCode rows, or the sum below throws IndexOutOfRangeException.
-                            ickj = GradesTable.Select(sectionids, StringTable.DecodeStringAt32724Length46())
-                            If Not ickj.Length = 0 Then
+                            foundRows = GradesTable.Select(sectionids, StringTable.DecodeStringAt32724Length46())
+                            If Not foundRows.Length = 0 Then
                                 Dim bbsbc As Integer
                                 Dim kslk As Double
                                 bbsbc = 0
@@ -569,26 +569,26 @@ Partial Public Class FrmValuationNavigation
                                 For ii = 0 To CInt(CDbl(ReportCode) - 1)
                                     For jj = 0 To CInt(CDbl(ReportCode) - 1)
                                         If bbsbc = 0 Then
-                                            kslk = kslk + ickj(jj)(StringTable.ReadTextAt32724Len36()).ToString.Trim
+                                            kslk = kslk + foundRows(jj)(StringTable.ReadTextAt32724Len36()).ToString.Trim
                                         End If
                                     Next
                                     bbsbc = bbsbc + 1
                                 Next
                                 PageRow = ScoresTable.NewRow
-                                PageRow(StringTable.ReadTextAt27176Len8()) = ickj(0)(0).ToString.Trim
-                                PageRow(StringTable.ReadTextAt8464Len6()) = ickj(0)(1).ToString.Trim
-                                PageRow(StringTable.ReadTextAt47274Len14()) = ickj(0)(2).ToString.Trim
-                                PageRow(StringTable.ReadTextAt47152Len24()) = ickj(0)(3).ToString.Trim
+                                PageRow(StringTable.ReadTextAt27176Len8()) = foundRows(0)(0).ToString.Trim
+                                PageRow(StringTable.ReadTextAt8464Len6()) = foundRows(0)(1).ToString.Trim
+                                PageRow(StringTable.ReadTextAt47274Len14()) = foundRows(0)(2).ToString.Trim
+                                PageRow(StringTable.ReadTextAt47152Len24()) = foundRows(0)(3).ToString.Trim
                                 PageRow(StringTable.ReadTextAt19266Len20()) = parentsection
-                                PageRow(StringTable.ReadTextAt1352Len22()) = ickj(0)(5).ToString.Trim
-                                PageRow(StringTable.ReadTextAt30532Len16()) = ickj(0)(6).ToString.Trim
-                                PageRow(StringTable.ReadTextAt18750Len30()) = ickj(0)(7).ToString.Trim
-                                PageRow(StringTable.ReadTextAt18184Len20()) = ickj(0)(8).ToString.Trim
+                                PageRow(StringTable.ReadTextAt1352Len22()) = foundRows(0)(5).ToString.Trim
+                                PageRow(StringTable.ReadTextAt30532Len16()) = foundRows(0)(6).ToString.Trim
+                                PageRow(StringTable.ReadTextAt18750Len30()) = foundRows(0)(7).ToString.Trim
+                                PageRow(StringTable.ReadTextAt18184Len20()) = foundRows(0)(8).ToString.Trim
                                 PageRow(StringTable.ReadTextAt7150Len12()) = StringTable.ReadTextAt62Len2()
-                                PageRow(StringTable.ReadTextAt43668Len22()) = ickj(0)(10).ToString.Trim
+                                PageRow(StringTable.ReadTextAt43668Len22()) = foundRows(0)(10).ToString.Trim
                                 PageRow(StringTable.ReadTextAt8076Len22()) = jhg
                                 PageRow(StringTable.ReadTextAt32724Len36()) = kslk
-                                PageRow(StringTable.ReadTextAt998Len22()) = ickj(0)(11).ToString.Trim
+                                PageRow(StringTable.ReadTextAt998Len22()) = foundRows(0)(11).ToString.Trim
                                 ScoresTable.Rows.Add(PageRow)
                             End If
                         ElseIf _dataSet.Tables(StringTable.DecodeStringAt89392Length36()).Rows.Count = 1 Then
@@ -603,8 +603,8 @@ Partial Public Class FrmValuationNavigation
 
                             ' Single sub-part: all ReportTable rows of the parent section are
                             ' summed into one ScoresTable row.
-                            pp = StringTable.ReadTextAt19266Len24() & parentsection & StringTable.ReadTextAt784Len2()
-                            zxol1 = ReportTable.Select(pp, StringTable.ReadTextAt18750Len40())
+                            rowFilter = StringTable.ReadTextAt19266Len24() & parentsection & StringTable.ReadTextAt784Len2()
+                            zxol1 = ReportTable.Select(rowFilter, StringTable.ReadTextAt18750Len40())
                             If Not zxol1.Length = 0 Then
                                 For zxou = 0 To zxol1.Length - 1
                                     For gck = 0 To zxol1.Length - 1
@@ -651,10 +651,10 @@ Partial Public Class FrmValuationNavigation
                 grandtotal = 0
                 Dim Kkjj As Integer
                 Kkjj = 0
-                Dim cckjj As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(11).ToString
-                Dim ckkj As String() = cckjj.Split("@")
+                Dim prefixText As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(11).ToString
+                Dim prefixParts As String() = prefixText.Split("@")
                 parentsection = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.DecodeStringAt5264Length36()).ToString
-                If ckkj(0).Contains(StringTable.DecodeStringAt13724Length4()) = True Then
+                If prefixParts(0).Contains(StringTable.DecodeStringAt13724Length4()) = True Then
                     ReportCode = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.ReadTextAt6050Len6()).ToString
                     totalquestions = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.ReadTextAt40634Len28()).ToString
                     parentsection = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.DecodeStringAt5264Length36()).ToString
@@ -664,11 +664,11 @@ Partial Public Class FrmValuationNavigation
                     ' CDbl of an empty or non-numeric value throws InvalidCastException, so this
                     ' column must hold a number for every marker row.
                     If CDbl(currenttotalquestion) = 0 Then
-                        pp = StringTable.DecodeStringAt8076Length26() & parentsection & StringTable.ReadTextAt784Len2()
+                        rowFilter = StringTable.DecodeStringAt8076Length26() & parentsection & StringTable.ReadTextAt784Len2()
                         Dim zxpol As DataRow()
                         ' Sorted, so the first ReportCode rows summed below are the same rows on
                         ' every rebuild.
-                        zxpol = ScoresTable.Select(pp, StringTable.DecodeStringAt32724Length46())
+                        zxpol = ScoresTable.Select(rowFilter, StringTable.DecodeStringAt32724Length46())
                         If Not zxpol.Length = 0 Then
                             For ii = 0 To CInt(CDbl(ReportCode) - 1)
                                 For jj = 0 To CInt(CDbl(ReportCode) - 1)
