@@ -104,8 +104,8 @@ Partial Public Class FrmValuationNavigation
                     ' Only the text before the first "@" of column 11 is used as the prefix. A
                     ' value without "@" is used whole.
                     Dim prefixParts As String() = prefixText.Split("@")
-                    Dim kmk As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(3)
-                    Dim gkm As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(4)
+                    Dim questionCount As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(3)
+                    Dim attemptCount As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(4)
                     For ii = 0 To foundRows.Length - 1
                         SectionRow = ReportTable.NewRow
                         SectionRow(StringTable.ReadTextAt27176Len8()) = foundRows(ii)(0).ToString.Trim
@@ -144,52 +144,52 @@ Partial Public Class FrmValuationNavigation
                     ' fails. A column 11 value with no "@" splits into a single element and throws
                     ' IndexOutOfRangeException here.
                     If prefixParts(0).Length > 4 And prefixParts(1).Length <= 4 Then
-                        Dim kmk As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(3)
-                        Dim gkm As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(4)
-                        Dim yyg As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(1)
-                        sectionids = StringTable.ReadTextAt19266Len24() & yyg.ToString & StringTable.ReadTextAt784Len2()
-                        Dim acccc As DataRow()
-                        acccc = ReportTable.Select(sectionids)
+                        Dim questionCount As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(3)
+                        Dim attemptCount As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(4)
+                        Dim templateSectionId As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(1)
+                        sectionids = StringTable.ReadTextAt19266Len24() & templateSectionId.ToString & StringTable.ReadTextAt784Len2()
+                        Dim directRows As DataRow()
+                        directRows = ReportTable.Select(sectionids)
 
 
-                        If Not acccc.Length = 0 Then
-                            For itil = 0 To acccc.Length - 1
+                        If Not directRows.Length = 0 Then
+                            For itil = 0 To directRows.Length - 1
                                 QuestionRow = TempTable.NewRow
-                                QuestionRow(StringTable.ReadTextAt27176Len8()) = acccc(itil)(0).ToString.Trim
-                                QuestionRow(StringTable.ReadTextAt8464Len6()) = acccc(itil)(1).ToString.Trim
-                                QuestionRow(StringTable.ReadTextAt47274Len14()) = acccc(itil)(2).ToString.Trim
-                                QuestionRow(StringTable.ReadTextAt47152Len24()) = acccc(itil)(3).ToString.Trim
-                                QuestionRow(StringTable.ReadTextAt19266Len20()) = acccc(itil)(4).ToString.Trim
-                                QuestionRow(StringTable.ReadTextAt1352Len22()) = acccc(itil)(5).ToString.Trim
-                                QuestionRow(StringTable.ReadTextAt30532Len16()) = acccc(itil)(6).ToString.Trim
-                                QuestionRow(StringTable.ReadTextAt18750Len30()) = acccc(itil)(7).ToString.Trim
-                                QuestionRow(StringTable.ReadTextAt18184Len20()) = acccc(itil)(8).ToString.Trim
+                                QuestionRow(StringTable.ReadTextAt27176Len8()) = directRows(itil)(0).ToString.Trim
+                                QuestionRow(StringTable.ReadTextAt8464Len6()) = directRows(itil)(1).ToString.Trim
+                                QuestionRow(StringTable.ReadTextAt47274Len14()) = directRows(itil)(2).ToString.Trim
+                                QuestionRow(StringTable.ReadTextAt47152Len24()) = directRows(itil)(3).ToString.Trim
+                                QuestionRow(StringTable.ReadTextAt19266Len20()) = directRows(itil)(4).ToString.Trim
+                                QuestionRow(StringTable.ReadTextAt1352Len22()) = directRows(itil)(5).ToString.Trim
+                                QuestionRow(StringTable.ReadTextAt30532Len16()) = directRows(itil)(6).ToString.Trim
+                                QuestionRow(StringTable.ReadTextAt18750Len30()) = directRows(itil)(7).ToString.Trim
+                                QuestionRow(StringTable.ReadTextAt18184Len20()) = directRows(itil)(8).ToString.Trim
                                 ' Direct rows get ReadTextAt62Len2 in this column. The trailing
                                 ' rows after a group get ReadTextAt18Len2 instead.
                                 QuestionRow(StringTable.ReadTextAt7150Len12()) = StringTable.ReadTextAt62Len2()
-                                QuestionRow(StringTable.ReadTextAt43668Len22()) = acccc(itil)(10).ToString.Trim
-                                QuestionRow(StringTable.ReadTextAt8076Len22()) = acccc(itil)(11).ToString.Trim
+                                QuestionRow(StringTable.ReadTextAt43668Len22()) = directRows(itil)(10).ToString.Trim
+                                QuestionRow(StringTable.ReadTextAt8076Len22()) = directRows(itil)(11).ToString.Trim
                                 ' For direct rows, the total column is just the row's own mark
                                 ' from column 7.
-                                QuestionRow(StringTable.ReadTextAt32724Len36()) = acccc(itil)(7).ToString.Trim
-                                ' yyg goes into the column that the ChoicesTable copy compares
+                                QuestionRow(StringTable.ReadTextAt32724Len36()) = directRows(itil)(7).ToString.Trim
+                                ' templateSectionId goes into the column that the ChoicesTable copy compares
                                 ' with the row id when deciding what to record in Siblings.
-                                QuestionRow(StringTable.ReadTextAt998Len22()) = yyg
+                                QuestionRow(StringTable.ReadTextAt998Len22()) = templateSectionId
                                 TempTable.Rows.Add(QuestionRow)
                             Next
                         End If
 
-                        Dim aaaa As DataRow()
+                        Dim childQuestionRows As DataRow()
                         ' A second filter prefix on the same section id. The child-question
                         ' procedure is called only when ReportTable has rows matching it.
-                        sectionids = StringTable.DecodeStringAt8076Length26() & yyg.ToString & StringTable.ReadTextAt784Len2()
-                        aaaa = ReportTable.Select(sectionids)
-                        If Not aaaa.Length = 0 Then
+                        sectionids = StringTable.DecodeStringAt8076Length26() & templateSectionId.ToString & StringTable.ReadTextAt784Len2()
+                        childQuestionRows = ReportTable.Select(sectionids)
+                        If Not childQuestionRows.Length = 0 Then
                             _valuation.OpenConnection()
                             _command.Parameters.Clear()
                             _command.CommandType = CommandType.StoredProcedure
                             _command.CommandText = StringTable.DecodeStringAt7458Length40()
-                            _command.Parameters.AddWithValue(StringTable.DecodeStringAt6770Length38(), yyg)
+                            _command.Parameters.AddWithValue(StringTable.DecodeStringAt6770Length38(), templateSectionId)
                             _adapter.SelectCommand = _command
                             _command.Connection = _valuation.sqlcon
                             _valuation.CloseConnection()
@@ -201,73 +201,73 @@ Partial Public Class FrmValuationNavigation
                                 For canddatequesions = 0 To _dataSet.Tables(StringTable.DecodeStringAt6024Length32()).Rows.Count - 1
                                     Dim childlevelcandidatequestionsids As Integer = 0
                                     Dim calculatefinaltotal As Double = 0
-                                    ' gkm and kmk are overwritten from the child-question row,
+                                    ' attemptCount and questionCount are overwritten from the child-question row,
                                     ' replacing the values read at the top of this branch. The
                                     ' text is converted to Integer implicitly, and non-numeric
                                     ' text throws InvalidCastException.
-                                    gkm = _dataSet.Tables(StringTable.DecodeStringAt6024Length32()).Rows(canddatequesions)(StringTable.ReadTextAt6050Len6()).ToString
-                                    kmk = _dataSet.Tables(StringTable.DecodeStringAt6024Length32()).Rows(canddatequesions)(StringTable.ReadTextAt40634Len28()).ToString
+                                    attemptCount = _dataSet.Tables(StringTable.DecodeStringAt6024Length32()).Rows(canddatequesions)(StringTable.ReadTextAt6050Len6()).ToString
+                                    questionCount = _dataSet.Tables(StringTable.DecodeStringAt6024Length32()).Rows(canddatequesions)(StringTable.ReadTextAt40634Len28()).ToString
                                     parentsection = _dataSet.Tables(StringTable.DecodeStringAt6024Length32()).Rows(canddatequesions)(StringTable.DecodeStringAt5264Length36()).ToString
                                     sectionids = StringTable.ReadTextAt19266Len24() & parentsection & StringTable.ReadTextAt784Len2()
-                                    Dim xxx As DataRow()
+                                    Dim groupRows As DataRow()
                                     ' Sorted so the same rows always come first. The sort order
                                     ' decides which rows carry the group total and which get zero.
-                                    xxx = ReportTable.Select(sectionids, StringTable.ReadTextAt18750Len40())
+                                    groupRows = ReportTable.Select(sectionids, StringTable.ReadTextAt18750Len40())
 
                                     Dim storedvalue As Double = 0
-                                    If Not xxx.Length = 0 Then
-                                        ' The first gkm sorted rows form the group and carry the
-                                        ' group total. Rows gkm to kmk - 1 follow with a zero
-                                        ' total. xxx must hold at least kmk rows, or indexing it
+                                    If Not groupRows.Length = 0 Then
+                                        ' The first attemptCount sorted rows form the group and carry the
+                                        ' group total. Rows attemptCount to questionCount - 1 follow with a zero
+                                        ' total. groupRows must hold at least questionCount rows, or indexing it
                                         ' throws IndexOutOfRangeException.
-                                        For cnt = 0 To gkm - 1
-                                            For child = 0 To gkm - 1
+                                        For cnt = 0 To attemptCount - 1
+                                            For child = 0 To attemptCount - 1
                                                 If childlevelcandidatequestionsids = 0 Then
                                                     ' Because the counter is still zero only while cnt
-                                                    ' is 0, the inner loop sums the first gkm marks once
-                                                    ' and every later pass adds nothing. With gkm 2 and
+                                                    ' is 0, the inner loop sums the first attemptCount marks once
+                                                    ' and every later pass adds nothing. With attemptCount 2 and
                                                     ' marks 4 and 6, calculatefinaltotal is 10, and that
                                                     ' same 10 goes on both group rows.
-                                                    calculatefinaltotal = calculatefinaltotal + xxx(child)(7).ToString.Trim
+                                                    calculatefinaltotal = calculatefinaltotal + groupRows(child)(7).ToString.Trim
                                                 End If
                                             Next
 
                                             QuestionRow = TempTable.NewRow
-                                            QuestionRow(StringTable.ReadTextAt27176Len8()) = xxx(cnt)(0).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt8464Len6()) = xxx(cnt)(1).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt47274Len14()) = xxx(cnt)(2).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt47152Len24()) = xxx(cnt)(3).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt19266Len20()) = xxx(cnt)(4).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt1352Len22()) = xxx(cnt)(5).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt30532Len16()) = xxx(cnt)(6).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt18750Len30()) = xxx(cnt)(7).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt18184Len20()) = xxx(cnt)(8).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt27176Len8()) = groupRows(cnt)(0).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt8464Len6()) = groupRows(cnt)(1).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt47274Len14()) = groupRows(cnt)(2).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt47152Len24()) = groupRows(cnt)(3).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt19266Len20()) = groupRows(cnt)(4).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt1352Len22()) = groupRows(cnt)(5).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt30532Len16()) = groupRows(cnt)(6).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt18750Len30()) = groupRows(cnt)(7).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt18184Len20()) = groupRows(cnt)(8).ToString.Trim
                                             QuestionRow(StringTable.ReadTextAt7150Len12()) = StringTable.ReadTextAt62Len2()
-                                            QuestionRow(StringTable.ReadTextAt43668Len22()) = xxx(cnt)(10).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt8076Len22()) = xxx(cnt)(11).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt43668Len22()) = groupRows(cnt)(10).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt8076Len22()) = groupRows(cnt)(11).ToString.Trim
                                             QuestionRow(StringTable.ReadTextAt32724Len36()) = calculatefinaltotal
-                                            QuestionRow(StringTable.ReadTextAt998Len22()) = xxx(cnt)(11).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt998Len22()) = groupRows(cnt)(11).ToString.Trim
                                             TempTable.Rows.Add(QuestionRow)
                                             childlevelcandidatequestionsids = childlevelcandidatequestionsids + 1
                                         Next
                                         ' Rows after the group keep zero in the total column, so
                                         ' they add nothing when totals are summed later.
-                                        For itil = gkm To kmk - 1
+                                        For itil = attemptCount To questionCount - 1
                                             QuestionRow = TempTable.NewRow
-                                            QuestionRow(StringTable.ReadTextAt27176Len8()) = xxx(itil)(0).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt8464Len6()) = xxx(itil)(1).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt47274Len14()) = xxx(itil)(2).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt47152Len24()) = xxx(itil)(3).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt19266Len20()) = xxx(itil)(4).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt1352Len22()) = xxx(itil)(5).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt30532Len16()) = xxx(itil)(6).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt18750Len30()) = xxx(itil)(7).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt18184Len20()) = xxx(itil)(8).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt27176Len8()) = groupRows(itil)(0).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt8464Len6()) = groupRows(itil)(1).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt47274Len14()) = groupRows(itil)(2).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt47152Len24()) = groupRows(itil)(3).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt19266Len20()) = groupRows(itil)(4).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt1352Len22()) = groupRows(itil)(5).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt30532Len16()) = groupRows(itil)(6).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt18750Len30()) = groupRows(itil)(7).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt18184Len20()) = groupRows(itil)(8).ToString.Trim
                                             QuestionRow(StringTable.ReadTextAt7150Len12()) = StringTable.ReadTextAt18Len2()
-                                            QuestionRow(StringTable.ReadTextAt43668Len22()) = xxx(itil)(10).ToString.Trim
-                                            QuestionRow(StringTable.ReadTextAt8076Len22()) = xxx(itil)(11).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt43668Len22()) = groupRows(itil)(10).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt8076Len22()) = groupRows(itil)(11).ToString.Trim
                                             QuestionRow(StringTable.ReadTextAt32724Len36()) = 0
-                                            QuestionRow(StringTable.ReadTextAt998Len22()) = xxx(itil)(11).ToString.Trim
+                                            QuestionRow(StringTable.ReadTextAt998Len22()) = groupRows(itil)(11).ToString.Trim
                                             TempTable.Rows.Add(QuestionRow)
                                         Next
                                     End If
@@ -288,8 +288,8 @@ Partial Public Class FrmValuationNavigation
         ' Copies TempTable into ChoicesTable. It drops rows whose ReadTextAt1352Len22 value equals
         ' ReadTextAt18Len2, and rows whose id is already in Siblings.
         For itil = 0 To TempTable.Rows.Count - 1
-            Dim dsss As String = TempTable.Rows(itil)(StringTable.ReadTextAt19266Len20()).ToString
-            If Siblings.Contains(dsss) Then
+            Dim rowId As String = TempTable.Rows(itil)(StringTable.ReadTextAt19266Len20()).ToString
+            If Siblings.Contains(rowId) Then
             Else
                 If Not TempTable.Rows(itil)(StringTable.ReadTextAt1352Len22()).ToString = StringTable.ReadTextAt18Len2() Then
                     ' An id is recorded only when it differs from the ReadTextAt998Len22 value.
