@@ -350,10 +350,10 @@ Partial Public Class FrmValuationNavigation
                     ' gives a single row for the whole parent section, and none adds nothing.
                     If _dataSet.Tables(StringTable.DecodeStringAt2344Length34()).Rows.Count > 1 Then
                         For alkm = 0 To _dataSet.Tables(StringTable.DecodeStringAt2344Length34()).Rows.Count - 1
-                            Dim bcsp As Double
-                            Dim hii As Integer
-                            bcsp = 0
-                            hii = 0
+                            Dim partTotal As Double
+                            Dim partPass As Integer
+                            partTotal = 0
+                            partPass = 0
                             ' temp(4) declares five elements, 0 to 4, which String.Concat joins
                             ' into one filter.
                             Dim temp(4) As String
@@ -364,78 +364,78 @@ Partial Public Class FrmValuationNavigation
                             temp(4) = StringTable.ReadTextAt784Len2()
 
                             Dim sectionids4 As String = String.Concat(temp)
-                            Dim cbp As DataRow()
+                            Dim reportRows As DataRow()
                             ' The filter narrows the parent section to one sub-part id, taken from
                             ' column 0 of the sub-part result.
-                            cbp = ReportTable.Select(sectionids4, StringTable.ReadTextAt18750Len40())
+                            reportRows = ReportTable.Select(sectionids4, StringTable.ReadTextAt18750Len40())
 
-                            If Not cbp.Length = 0 Then
-                                For aclck = 0 To cbp.Length - 1
-                                    For gck = 0 To cbp.Length - 1
-                                        If hii = 0 Then
+                            If Not reportRows.Length = 0 Then
+                                For aclck = 0 To reportRows.Length - 1
+                                    For gck = 0 To reportRows.Length - 1
+                                        If partPass = 0 Then
                                             ' This is the same once-only sum as the group total:
-                                            ' with marks of 2, 3 and 5, bcsp ends at 10, not 30.
+                                            ' with marks of 2, 3 and 5, partTotal ends at 10, not 30.
                                             ' The mark text converts implicitly, so an empty value
                                             ' throws InvalidCastException.
-                                            bcsp = bcsp + cbp(gck)(StringTable.ReadTextAt18750Len30()).ToString.Trim
+                                            partTotal = partTotal + reportRows(gck)(StringTable.ReadTextAt18750Len30()).ToString.Trim
                                         End If
                                     Next
-                                    hii = hii + 1
+                                    partPass = partPass + 1
                                 Next
                                 PageRow = ScoresTable.NewRow
                                 ' Descriptive columns come from the first sorted row. The id
                                 ' columns are overwritten with parentsection, so the total is
                                 ' grouped under the parent.
-                                PageRow(StringTable.ReadTextAt27176Len8()) = cbp(0)(0).ToString.Trim
-                                PageRow(StringTable.ReadTextAt8464Len6()) = cbp(0)(1).ToString.Trim
-                                PageRow(StringTable.ReadTextAt47274Len14()) = cbp(0)(2).ToString.Trim
-                                PageRow(StringTable.ReadTextAt47152Len24()) = cbp(0)(3).ToString.Trim
+                                PageRow(StringTable.ReadTextAt27176Len8()) = reportRows(0)(0).ToString.Trim
+                                PageRow(StringTable.ReadTextAt8464Len6()) = reportRows(0)(1).ToString.Trim
+                                PageRow(StringTable.ReadTextAt47274Len14()) = reportRows(0)(2).ToString.Trim
+                                PageRow(StringTable.ReadTextAt47152Len24()) = reportRows(0)(3).ToString.Trim
                                 PageRow(StringTable.ReadTextAt19266Len20()) = parentsection
-                                PageRow(StringTable.ReadTextAt1352Len22()) = cbp(0)(5).ToString.Trim
-                                PageRow(StringTable.ReadTextAt30532Len16()) = cbp(0)(6).ToString.Trim
-                                PageRow(StringTable.ReadTextAt18750Len30()) = cbp(0)(7).ToString.Trim
-                                PageRow(StringTable.ReadTextAt18184Len20()) = cbp(0)(8).ToString.Trim
+                                PageRow(StringTable.ReadTextAt1352Len22()) = reportRows(0)(5).ToString.Trim
+                                PageRow(StringTable.ReadTextAt30532Len16()) = reportRows(0)(6).ToString.Trim
+                                PageRow(StringTable.ReadTextAt18750Len30()) = reportRows(0)(7).ToString.Trim
+                                PageRow(StringTable.ReadTextAt18184Len20()) = reportRows(0)(8).ToString.Trim
                                 PageRow(StringTable.ReadTextAt7150Len12()) = StringTable.ReadTextAt62Len2()
-                                PageRow(StringTable.ReadTextAt43668Len22()) = cbp(0)(10).ToString.Trim
+                                PageRow(StringTable.ReadTextAt43668Len22()) = reportRows(0)(10).ToString.Trim
                                 PageRow(StringTable.ReadTextAt8076Len22()) = parentsection
-                                PageRow(StringTable.ReadTextAt32724Len36()) = bcsp
+                                PageRow(StringTable.ReadTextAt32724Len36()) = partTotal
                                 PageRow(StringTable.ReadTextAt998Len22()) = parentsection
                                 ScoresTable.Rows.Add(PageRow)
                             End If
                         Next
                     ElseIf _dataSet.Tables(StringTable.DecodeStringAt2344Length34()).Rows.Count = 1 Then
-                        Dim calculatelastclickedmark As Integer = 0
-                        Dim fatt As Integer = 0
-                        Dim bcsp As Double = 0
+                        Dim outerIndex As Integer = 0
+                        Dim sectionPass As Integer = 0
+                        Dim partTotal As Double = 0
                         ' With a single sub-part, the filter covers the whole parent section
                         ' rather than one sub-part.
                         sectionids = StringTable.ReadTextAt19266Len24() & parentsection & StringTable.ReadTextAt784Len2()
-                        Dim cbp As DataRow()
-                        cbp = ReportTable.Select(sectionids, StringTable.ReadTextAt18750Len40())
+                        Dim reportRows As DataRow()
+                        reportRows = ReportTable.Select(sectionids, StringTable.ReadTextAt18750Len40())
 
-                        If Not cbp.Length = 0 Then
-                            For calculatelastclickedmark = 0 To cbp.Length - 1
-                                For qwt = 0 To cbp.Length - 1
-                                    If fatt = 0 Then
-                                        bcsp = bcsp + cbp(qwt)(StringTable.ReadTextAt18750Len30()).ToString.Trim
+                        If Not reportRows.Length = 0 Then
+                            For outerIndex = 0 To reportRows.Length - 1
+                                For qwt = 0 To reportRows.Length - 1
+                                    If sectionPass = 0 Then
+                                        partTotal = partTotal + reportRows(qwt)(StringTable.ReadTextAt18750Len30()).ToString.Trim
                                     End If
                                 Next
-                                fatt = fatt + 1
+                                sectionPass = sectionPass + 1
                             Next
                             PageRow = ScoresTable.NewRow
-                            PageRow(StringTable.ReadTextAt27176Len8()) = cbp(0)(0).ToString.Trim
-                            PageRow(StringTable.ReadTextAt8464Len6()) = cbp(0)(1).ToString.Trim
-                            PageRow(StringTable.ReadTextAt47274Len14()) = cbp(0)(2).ToString.Trim
-                            PageRow(StringTable.ReadTextAt47152Len24()) = cbp(0)(3).ToString.Trim
+                            PageRow(StringTable.ReadTextAt27176Len8()) = reportRows(0)(0).ToString.Trim
+                            PageRow(StringTable.ReadTextAt8464Len6()) = reportRows(0)(1).ToString.Trim
+                            PageRow(StringTable.ReadTextAt47274Len14()) = reportRows(0)(2).ToString.Trim
+                            PageRow(StringTable.ReadTextAt47152Len24()) = reportRows(0)(3).ToString.Trim
                             PageRow(StringTable.ReadTextAt19266Len20()) = parentsection
-                            PageRow(StringTable.ReadTextAt1352Len22()) = cbp(0)(5).ToString.Trim
-                            PageRow(StringTable.ReadTextAt30532Len16()) = cbp(0)(6).ToString.Trim
-                            PageRow(StringTable.ReadTextAt18750Len30()) = cbp(0)(7).ToString.Trim
-                            PageRow(StringTable.ReadTextAt18184Len20()) = cbp(0)(8).ToString.Trim
+                            PageRow(StringTable.ReadTextAt1352Len22()) = reportRows(0)(5).ToString.Trim
+                            PageRow(StringTable.ReadTextAt30532Len16()) = reportRows(0)(6).ToString.Trim
+                            PageRow(StringTable.ReadTextAt18750Len30()) = reportRows(0)(7).ToString.Trim
+                            PageRow(StringTable.ReadTextAt18184Len20()) = reportRows(0)(8).ToString.Trim
                             PageRow(StringTable.ReadTextAt7150Len12()) = StringTable.ReadTextAt62Len2()
-                            PageRow(StringTable.ReadTextAt43668Len22()) = cbp(0)(10).ToString.Trim
+                            PageRow(StringTable.ReadTextAt43668Len22()) = reportRows(0)(10).ToString.Trim
                             PageRow(StringTable.ReadTextAt8076Len22()) = parentsection
-                            PageRow(StringTable.ReadTextAt32724Len36()) = bcsp
+                            PageRow(StringTable.ReadTextAt32724Len36()) = partTotal
                             PageRow(StringTable.ReadTextAt998Len22()) = parentsection
                             ScoresTable.Rows.Add(PageRow)
                         End If
@@ -443,57 +443,57 @@ Partial Public Class FrmValuationNavigation
                     End If
                 ElseIf prefixParts(0).Length > 4 And prefixParts(1).Length <= 4 Then
 
-                    Dim kkhh As Integer
-                    Dim mmj As Double
-                    Dim zxpol As DataRow()
-                    kkhh = 0
-                    mmj = 0
+                    Dim choicePass As Integer
+                    Dim choiceTotal As Double
+                    Dim totalRows As DataRow()
+                    choicePass = 0
+                    choiceTotal = 0
 
                     ' ReportCode is the expected row count for the section. It and totalquestions
                     ' arrive as text and are converted where used.
                     ReportCode = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.ReadTextAt6050Len6()).ToString
                     totalquestions = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.ReadTextAt40634Len28()).ToString
                     parentsection = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.DecodeStringAt5264Length36()).ToString
-                    Dim jhg As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.DecodeStringAt6024Length26()).ToString
+                    Dim parentKey As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.DecodeStringAt6024Length26()).ToString
                     rowFilter = StringTable.DecodeStringAt998Length26() & parentsection & StringTable.ReadTextAt784Len2()
-                    zxpol = ChoicesTable.Select(rowFilter, StringTable.DecodeStringAt32724Length46())
+                    totalRows = ChoicesTable.Select(rowFilter, StringTable.DecodeStringAt32724Length46())
 
                     ' When ChoicesTable holds exactly ReportCode rows for the parent section,
                     ' their totals are summed directly. Otherwise the section is rebuilt from its
                     ' sub-parts through GradesTable.
-                    If Not zxpol.Length = 0 And ReportCode = zxpol.Length Then
+                    If Not totalRows.Length = 0 And ReportCode = totalRows.Length Then
                         ' CInt(CDbl(ReportCode) - 1) turns a ReportCode of "3" into the bound 2,
                         ' so indexes 0 to 2 are read, and a ReportCode of 0 runs no pass. Only the
-                        ' first outer pass adds, so totals of 4, 5 and 6 give mmj = 15.
+                        ' first outer pass adds, so totals of 4, 5 and 6 give choiceTotal = 15.
                         For ii = 0 To CInt(CDbl(ReportCode) - 1)
                             For jj = 0 To CInt(CDbl(ReportCode) - 1)
-                                If kkhh = 0 Then
-                                    mmj = mmj + zxpol(jj)(StringTable.ReadTextAt32724Len36()).ToString.Trim
+                                If choicePass = 0 Then
+                                    choiceTotal = choiceTotal + totalRows(jj)(StringTable.ReadTextAt32724Len36()).ToString.Trim
                                 End If
 
                             Next
-                            kkhh = kkhh + 1
+                            choicePass = choicePass + 1
                         Next
                         PageRow = ScoresTable.NewRow
-                        PageRow(StringTable.ReadTextAt27176Len8()) = zxpol(0)(0).ToString.Trim
-                        PageRow(StringTable.ReadTextAt8464Len6()) = zxpol(0)(1).ToString.Trim
-                        PageRow(StringTable.ReadTextAt47274Len14()) = zxpol(0)(2).ToString.Trim
-                        PageRow(StringTable.ReadTextAt47152Len24()) = zxpol(0)(3).ToString.Trim
+                        PageRow(StringTable.ReadTextAt27176Len8()) = totalRows(0)(0).ToString.Trim
+                        PageRow(StringTable.ReadTextAt8464Len6()) = totalRows(0)(1).ToString.Trim
+                        PageRow(StringTable.ReadTextAt47274Len14()) = totalRows(0)(2).ToString.Trim
+                        PageRow(StringTable.ReadTextAt47152Len24()) = totalRows(0)(3).ToString.Trim
                         PageRow(StringTable.ReadTextAt19266Len20()) = parentsection
-                        PageRow(StringTable.ReadTextAt1352Len22()) = zxpol(0)(5).ToString.Trim
-                        PageRow(StringTable.ReadTextAt30532Len16()) = zxpol(0)(6).ToString.Trim
-                        PageRow(StringTable.ReadTextAt18750Len30()) = zxpol(0)(7).ToString.Trim
-                        PageRow(StringTable.ReadTextAt18184Len20()) = zxpol(0)(8).ToString.Trim
+                        PageRow(StringTable.ReadTextAt1352Len22()) = totalRows(0)(5).ToString.Trim
+                        PageRow(StringTable.ReadTextAt30532Len16()) = totalRows(0)(6).ToString.Trim
+                        PageRow(StringTable.ReadTextAt18750Len30()) = totalRows(0)(7).ToString.Trim
+                        PageRow(StringTable.ReadTextAt18184Len20()) = totalRows(0)(8).ToString.Trim
                         PageRow(StringTable.ReadTextAt7150Len12()) = StringTable.ReadTextAt62Len2()
-                        PageRow(StringTable.ReadTextAt43668Len22()) = zxpol(0)(10).ToString.Trim
-                        ' This column gets the template row's jhg value, whereas the marker branch
+                        PageRow(StringTable.ReadTextAt43668Len22()) = totalRows(0)(10).ToString.Trim
+                        ' This column gets the template row's parentKey value, whereas the marker branch
                         ' writes parentsection here.
-                        PageRow(StringTable.ReadTextAt8076Len22()) = jhg
-                        PageRow(StringTable.ReadTextAt32724Len36()) = mmj
-                        PageRow(StringTable.ReadTextAt998Len22()) = zxpol(0)(11).ToString.Trim
+                        PageRow(StringTable.ReadTextAt8076Len22()) = parentKey
+                        PageRow(StringTable.ReadTextAt32724Len36()) = choiceTotal
+                        PageRow(StringTable.ReadTextAt998Len22()) = totalRows(0)(11).ToString.Trim
 
                         ScoresTable.Rows.Add(PageRow)
-                    ElseIf Not zxpol.Length = 0 And Not ReportCode = zxpol.Length Then
+                    ElseIf Not totalRows.Length = 0 And Not ReportCode = totalRows.Length Then
                         ' GradesTable is cleared for each template row, so it holds only the
                         ' sub-part totals of the current parent section.
                         If Not GradesTable.Rows.Count = 0 Then
@@ -514,10 +514,10 @@ Partial Public Class FrmValuationNavigation
 
                         If _dataSet.Tables(StringTable.DecodeStringAt89392Length36()).Rows.Count > 1 Then
                             For alkm = 0 To _dataSet.Tables(StringTable.DecodeStringAt89392Length36()).Rows.Count - 1
-                                Dim bcsp As Double
-                                Dim nssk As Integer
-                                bcsp = 0
-                                nssk = 0
+                                Dim partTotal As Double
+                                Dim partPass As Integer
+                                partTotal = 0
+                                partPass = 0
                                 Dim temp(4) As String
                                 temp(0) = StringTable.ReadTextAt19266Len24()
                                 temp(1) = parentsection
@@ -526,31 +526,31 @@ Partial Public Class FrmValuationNavigation
                                 temp(4) = StringTable.ReadTextAt784Len2()
 
                                 Dim sectionids4 As String = String.Concat(temp)
-                                Dim zxpol1 As DataRow()
-                                zxpol1 = ReportTable.Select(sectionids4, StringTable.ReadTextAt18750Len40())
-                                If Not zxpol1.Length = 0 Then
-                                    For aclck = 0 To zxpol1.Length - 1
-                                        For gck = 0 To zxpol1.Length - 1
-                                            If nssk = 0 Then
-                                                bcsp = bcsp + zxpol1(gck)(StringTable.ReadTextAt18750Len30()).ToString.Trim
+                                Dim reportRows As DataRow()
+                                reportRows = ReportTable.Select(sectionids4, StringTable.ReadTextAt18750Len40())
+                                If Not reportRows.Length = 0 Then
+                                    For aclck = 0 To reportRows.Length - 1
+                                        For gck = 0 To reportRows.Length - 1
+                                            If partPass = 0 Then
+                                                partTotal = partTotal + reportRows(gck)(StringTable.ReadTextAt18750Len30()).ToString.Trim
                                             End If
                                         Next
-                                        nssk = nssk + 1
+                                        partPass = partPass + 1
                                     Next
                                     TotalRow = GradesTable.NewRow
-                                    TotalRow(StringTable.ReadTextAt27176Len8()) = zxpol1(0)(0).ToString.Trim
-                                    TotalRow(StringTable.ReadTextAt8464Len6()) = zxpol1(0)(1).ToString.Trim
-                                    TotalRow(StringTable.ReadTextAt47274Len14()) = zxpol1(0)(2).ToString.Trim
-                                    TotalRow(StringTable.ReadTextAt47152Len24()) = zxpol1(0)(3).ToString.Trim
+                                    TotalRow(StringTable.ReadTextAt27176Len8()) = reportRows(0)(0).ToString.Trim
+                                    TotalRow(StringTable.ReadTextAt8464Len6()) = reportRows(0)(1).ToString.Trim
+                                    TotalRow(StringTable.ReadTextAt47274Len14()) = reportRows(0)(2).ToString.Trim
+                                    TotalRow(StringTable.ReadTextAt47152Len24()) = reportRows(0)(3).ToString.Trim
                                     TotalRow(StringTable.ReadTextAt19266Len20()) = parentsection
-                                    TotalRow(StringTable.ReadTextAt1352Len22()) = zxpol1(0)(5).ToString.Trim
-                                    TotalRow(StringTable.ReadTextAt30532Len16()) = zxpol1(0)(6).ToString.Trim
-                                    TotalRow(StringTable.ReadTextAt18750Len30()) = zxpol1(0)(7).ToString.Trim
-                                    TotalRow(StringTable.ReadTextAt18184Len20()) = zxpol1(0)(8).ToString.Trim
+                                    TotalRow(StringTable.ReadTextAt1352Len22()) = reportRows(0)(5).ToString.Trim
+                                    TotalRow(StringTable.ReadTextAt30532Len16()) = reportRows(0)(6).ToString.Trim
+                                    TotalRow(StringTable.ReadTextAt18750Len30()) = reportRows(0)(7).ToString.Trim
+                                    TotalRow(StringTable.ReadTextAt18184Len20()) = reportRows(0)(8).ToString.Trim
                                     TotalRow(StringTable.ReadTextAt7150Len12()) = StringTable.ReadTextAt62Len2()
-                                    TotalRow(StringTable.ReadTextAt43668Len22()) = zxpol1(0)(10).ToString.Trim
-                                    TotalRow(StringTable.ReadTextAt8076Len22()) = zxpol1(0)(11).ToString.Trim
-                                    TotalRow(StringTable.ReadTextAt32724Len36()) = bcsp
+                                    TotalRow(StringTable.ReadTextAt43668Len22()) = reportRows(0)(10).ToString.Trim
+                                    TotalRow(StringTable.ReadTextAt8076Len22()) = reportRows(0)(11).ToString.Trim
+                                    TotalRow(StringTable.ReadTextAt32724Len36()) = partTotal
                                     TotalRow(StringTable.ReadTextAt998Len22()) = parentsection
                                     GradesTable.Rows.Add(TotalRow)
                                 End If
@@ -560,19 +560,19 @@ Partial Public Class FrmValuationNavigation
                             ' ReportCode rows, or the sum below throws IndexOutOfRangeException.
                             foundRows = GradesTable.Select(sectionids, StringTable.DecodeStringAt32724Length46())
                             If Not foundRows.Length = 0 Then
-                                Dim bbsbc As Integer
-                                Dim kslk As Double
-                                bbsbc = 0
-                                kslk = 0
+                                Dim gradePass As Integer
+                                Dim gradeTotal As Double
+                                gradePass = 0
+                                gradeTotal = 0
                                 ' Sums the first ReportCode sub-part totals once. With ReportCode
-                                ' 2 and totals of 8 and 7, kslk is 15.
+                                ' 2 and totals of 8 and 7, gradeTotal is 15.
                                 For ii = 0 To CInt(CDbl(ReportCode) - 1)
                                     For jj = 0 To CInt(CDbl(ReportCode) - 1)
-                                        If bbsbc = 0 Then
-                                            kslk = kslk + foundRows(jj)(StringTable.ReadTextAt32724Len36()).ToString.Trim
+                                        If gradePass = 0 Then
+                                            gradeTotal = gradeTotal + foundRows(jj)(StringTable.ReadTextAt32724Len36()).ToString.Trim
                                         End If
                                     Next
-                                    bbsbc = bbsbc + 1
+                                    gradePass = gradePass + 1
                                 Next
                                 PageRow = ScoresTable.NewRow
                                 PageRow(StringTable.ReadTextAt27176Len8()) = foundRows(0)(0).ToString.Trim
@@ -586,48 +586,48 @@ Partial Public Class FrmValuationNavigation
                                 PageRow(StringTable.ReadTextAt18184Len20()) = foundRows(0)(8).ToString.Trim
                                 PageRow(StringTable.ReadTextAt7150Len12()) = StringTable.ReadTextAt62Len2()
                                 PageRow(StringTable.ReadTextAt43668Len22()) = foundRows(0)(10).ToString.Trim
-                                PageRow(StringTable.ReadTextAt8076Len22()) = jhg
-                                PageRow(StringTable.ReadTextAt32724Len36()) = kslk
+                                PageRow(StringTable.ReadTextAt8076Len22()) = parentKey
+                                PageRow(StringTable.ReadTextAt32724Len36()) = gradeTotal
                                 PageRow(StringTable.ReadTextAt998Len22()) = foundRows(0)(11).ToString.Trim
                                 ScoresTable.Rows.Add(PageRow)
                             End If
                         ElseIf _dataSet.Tables(StringTable.DecodeStringAt89392Length36()).Rows.Count = 1 Then
 
-                            Dim zxol1 As DataRow()
-                            Dim zxou As Integer
-                            Dim purafj As Double
-                            Dim nfsk As Integer
-                            zxou = 0
-                            nfsk = 0
-                            purafj = 0
+                            Dim reportRows As DataRow()
+                            Dim outerIndex As Integer
+                            Dim sectionTotal As Double
+                            Dim sectionPass As Integer
+                            outerIndex = 0
+                            sectionPass = 0
+                            sectionTotal = 0
 
                             ' Single sub-part: all ReportTable rows of the parent section are
                             ' summed into one ScoresTable row.
                             rowFilter = StringTable.ReadTextAt19266Len24() & parentsection & StringTable.ReadTextAt784Len2()
-                            zxol1 = ReportTable.Select(rowFilter, StringTable.ReadTextAt18750Len40())
-                            If Not zxol1.Length = 0 Then
-                                For zxou = 0 To zxol1.Length - 1
-                                    For gck = 0 To zxol1.Length - 1
-                                        If nfsk = 0 Then
-                                            purafj = purafj + zxol1(gck)(StringTable.ReadTextAt18750Len30()).ToString.Trim
+                            reportRows = ReportTable.Select(rowFilter, StringTable.ReadTextAt18750Len40())
+                            If Not reportRows.Length = 0 Then
+                                For outerIndex = 0 To reportRows.Length - 1
+                                    For gck = 0 To reportRows.Length - 1
+                                        If sectionPass = 0 Then
+                                            sectionTotal = sectionTotal + reportRows(gck)(StringTable.ReadTextAt18750Len30()).ToString.Trim
                                         End If
                                     Next
-                                    nfsk = nfsk + 1
+                                    sectionPass = sectionPass + 1
                                 Next
                                 PageRow = ScoresTable.NewRow
-                                PageRow(StringTable.ReadTextAt27176Len8()) = zxol1(0)(0).ToString.Trim
-                                PageRow(StringTable.ReadTextAt8464Len6()) = zxol1(0)(1).ToString.Trim
-                                PageRow(StringTable.ReadTextAt47274Len14()) = zxol1(0)(2).ToString.Trim
-                                PageRow(StringTable.ReadTextAt47152Len24()) = zxol1(0)(3).ToString.Trim
+                                PageRow(StringTable.ReadTextAt27176Len8()) = reportRows(0)(0).ToString.Trim
+                                PageRow(StringTable.ReadTextAt8464Len6()) = reportRows(0)(1).ToString.Trim
+                                PageRow(StringTable.ReadTextAt47274Len14()) = reportRows(0)(2).ToString.Trim
+                                PageRow(StringTable.ReadTextAt47152Len24()) = reportRows(0)(3).ToString.Trim
                                 PageRow(StringTable.ReadTextAt19266Len20()) = parentsection
-                                PageRow(StringTable.ReadTextAt1352Len22()) = zxol1(0)(5).ToString.Trim
-                                PageRow(StringTable.ReadTextAt30532Len16()) = zxol1(0)(6).ToString.Trim
-                                PageRow(StringTable.ReadTextAt18750Len30()) = zxol1(0)(7).ToString.Trim
-                                PageRow(StringTable.ReadTextAt18184Len20()) = zxpol(0)(8).ToString.Trim
+                                PageRow(StringTable.ReadTextAt1352Len22()) = reportRows(0)(5).ToString.Trim
+                                PageRow(StringTable.ReadTextAt30532Len16()) = reportRows(0)(6).ToString.Trim
+                                PageRow(StringTable.ReadTextAt18750Len30()) = reportRows(0)(7).ToString.Trim
+                                PageRow(StringTable.ReadTextAt18184Len20()) = totalRows(0)(8).ToString.Trim
                                 PageRow(StringTable.ReadTextAt7150Len12()) = StringTable.ReadTextAt62Len2()
-                                PageRow(StringTable.ReadTextAt43668Len22()) = zxol1(0)(10).ToString.Trim
-                                PageRow(StringTable.ReadTextAt8076Len22()) = zxol1(0)(11).ToString.Trim
-                                PageRow(StringTable.ReadTextAt32724Len36()) = purafj
+                                PageRow(StringTable.ReadTextAt43668Len22()) = reportRows(0)(10).ToString.Trim
+                                PageRow(StringTable.ReadTextAt8076Len22()) = reportRows(0)(11).ToString.Trim
+                                PageRow(StringTable.ReadTextAt32724Len36()) = sectionTotal
                                 PageRow(StringTable.ReadTextAt998Len22()) = parentsection
                                 ScoresTable.Rows.Add(PageRow)
                             End If
@@ -649,8 +649,8 @@ Partial Public Class FrmValuationNavigation
             For AnswerCount = 0 To _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows.Count - 1
                 Dim grandtotal As Double
                 grandtotal = 0
-                Dim Kkjj As Integer
-                Kkjj = 0
+                Dim scorePass As Integer
+                scorePass = 0
                 Dim prefixText As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(11).ToString
                 Dim prefixParts As String() = prefixText.Split("@")
                 parentsection = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(StringTable.DecodeStringAt5264Length36()).ToString
@@ -665,36 +665,36 @@ Partial Public Class FrmValuationNavigation
                     ' column must hold a number for every marker row.
                     If CDbl(currenttotalquestion) = 0 Then
                         rowFilter = StringTable.DecodeStringAt8076Length26() & parentsection & StringTable.ReadTextAt784Len2()
-                        Dim zxpol As DataRow()
+                        Dim totalRows As DataRow()
                         ' Sorted, so the first ReportCode rows summed below are the same rows on
                         ' every rebuild.
-                        zxpol = ScoresTable.Select(rowFilter, StringTable.DecodeStringAt32724Length46())
-                        If Not zxpol.Length = 0 Then
+                        totalRows = ScoresTable.Select(rowFilter, StringTable.DecodeStringAt32724Length46())
+                        If Not totalRows.Length = 0 Then
                             For ii = 0 To CInt(CDbl(ReportCode) - 1)
                                 For jj = 0 To CInt(CDbl(ReportCode) - 1)
-                                    If Kkjj = 0 Then
-                                        grandtotal = grandtotal + zxpol(jj)(StringTable.ReadTextAt32724Len36()).ToString.Trim
+                                    If scorePass = 0 Then
+                                        grandtotal = grandtotal + totalRows(jj)(StringTable.ReadTextAt32724Len36()).ToString.Trim
                                     End If
                                 Next
-                                Kkjj = Kkjj + 1
+                                scorePass = scorePass + 1
                             Next
                             MarkRow = CommentsTable.NewRow
-                            MarkRow(StringTable.ReadTextAt27176Len8()) = zxpol(0)(0).ToString.Trim
-                            MarkRow(StringTable.ReadTextAt8464Len6()) = zxpol(0)(1).ToString.Trim
-                            MarkRow(StringTable.ReadTextAt47274Len14()) = zxpol(0)(2).ToString.Trim
-                            MarkRow(StringTable.ReadTextAt47152Len24()) = zxpol(0)(3).ToString.Trim
+                            MarkRow(StringTable.ReadTextAt27176Len8()) = totalRows(0)(0).ToString.Trim
+                            MarkRow(StringTable.ReadTextAt8464Len6()) = totalRows(0)(1).ToString.Trim
+                            MarkRow(StringTable.ReadTextAt47274Len14()) = totalRows(0)(2).ToString.Trim
+                            MarkRow(StringTable.ReadTextAt47152Len24()) = totalRows(0)(3).ToString.Trim
                             MarkRow(StringTable.ReadTextAt19266Len20()) = parentsection
-                            MarkRow(StringTable.ReadTextAt1352Len22()) = zxpol(0)(5).ToString.Trim
-                            MarkRow(StringTable.ReadTextAt30532Len16()) = zxpol(0)(6).ToString.Trim
-                            MarkRow(StringTable.ReadTextAt18750Len30()) = zxpol(0)(7).ToString.Trim
-                            MarkRow(StringTable.ReadTextAt18184Len20()) = zxpol(0)(8).ToString.Trim
+                            MarkRow(StringTable.ReadTextAt1352Len22()) = totalRows(0)(5).ToString.Trim
+                            MarkRow(StringTable.ReadTextAt30532Len16()) = totalRows(0)(6).ToString.Trim
+                            MarkRow(StringTable.ReadTextAt18750Len30()) = totalRows(0)(7).ToString.Trim
+                            MarkRow(StringTable.ReadTextAt18184Len20()) = totalRows(0)(8).ToString.Trim
                             MarkRow(StringTable.ReadTextAt7150Len12()) = StringTable.ReadTextAt62Len2()
-                            MarkRow(StringTable.ReadTextAt43668Len22()) = zxpol(0)(10).ToString.Trim
+                            MarkRow(StringTable.ReadTextAt43668Len22()) = totalRows(0)(10).ToString.Trim
                             ' superparent is not assigned in this method; whatever value it holds
                             ' at this point is written.
                             MarkRow(StringTable.ReadTextAt8076Len22()) = superparent
                             MarkRow(StringTable.ReadTextAt32724Len36()) = grandtotal
-                            MarkRow(StringTable.ReadTextAt998Len22()) = zxpol(0)(11).ToString.Trim
+                            MarkRow(StringTable.ReadTextAt998Len22()) = totalRows(0)(11).ToString.Trim
                             CommentsTable.Rows.Add(MarkRow)
                         End If
                     End If
