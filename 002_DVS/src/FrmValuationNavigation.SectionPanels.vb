@@ -251,15 +251,15 @@ Partial Public Class FrmValuationNavigation
                 note.BackColor = Color.White
 
 
-                Dim pbp As New PictureBox
-                Dim imgp As Image
+                Dim sectionPicture As New PictureBox
+                Dim sectionImage As Image
                 ' In this layout the section image path comes from column 0 of the first row. A
                 ' missing or unreadable file throws, and the method ends in the catch, so no
                 ' sub-questions are shown either.
-                imgp = Image.FromFile(getQuestionImage((SectionListDataSet.Tables("tblQuestionlist").Rows(0).ItemArray(0).ToString.Trim)))
-                pbp.Width = imgp.Width
-                pbp.Height = imgp.Height
-                pbp.Image = imgp
+                sectionImage = Image.FromFile(getQuestionImage((SectionListDataSet.Tables("tblQuestionlist").Rows(0).ItemArray(0).ToString.Trim)))
+                sectionPicture.Width = sectionImage.Width
+                sectionPicture.Height = sectionImage.Height
+                sectionPicture.Image = sectionImage
 
                 _valuation.OpenConnection()
                 _command.Parameters.Clear()
@@ -283,8 +283,8 @@ Partial Public Class FrmValuationNavigation
 
                 'viewing jntsectionlist 
 
-                Dim roomanList As New Panel
-                roomanList.Width = 350
+                Dim subQuestionPanel As New Panel
+                subQuestionPanel.Width = 350
                 If SectionListDataSet.Tables("tblQuestionsubquestion").Rows.Count > 0 Then
 
                     TableSectionList = New TableLayoutPanel
@@ -366,10 +366,10 @@ Partial Public Class FrmValuationNavigation
 
 
                     TableSectionList.Height += 50
-                    roomanList.Height = TableSectionList.Height
+                    subQuestionPanel.Height = TableSectionList.Height
 
 
-                    roomanList.Controls.Add(TableSectionList)
+                    subQuestionPanel.Controls.Add(TableSectionList)
 
 
                 End If
@@ -390,11 +390,11 @@ Partial Public Class FrmValuationNavigation
                 ' not left blank.
                 If note.Text <> "" Then
                     TableSectionList11.Controls.Add(note, 0, 0)
-                    TableSectionList11.Controls.Add(pbp, 0, 1)
-                    TableSectionList11.Controls.Add(roomanList, 0, 2)
+                    TableSectionList11.Controls.Add(sectionPicture, 0, 1)
+                    TableSectionList11.Controls.Add(subQuestionPanel, 0, 2)
                 Else
-                    TableSectionList11.Controls.Add(pbp, 0, 0)
-                    TableSectionList11.Controls.Add(roomanList, 0, 1)
+                    TableSectionList11.Controls.Add(sectionPicture, 0, 0)
+                    TableSectionList11.Controls.Add(subQuestionPanel, 0, 1)
                 End If
 
                 ButtonLayout = TableSectionList11
@@ -486,8 +486,8 @@ Partial Public Class FrmValuationNavigation
             _adapter.Fill(SectionListDataSet, "tblQuestionsubquestion")
 
             'viewing jntsectionlist 
-            Dim roomanList As New Panel
-            roomanList.Width = 360
+            Dim subQuestionPanel As New Panel
+            subQuestionPanel.Width = 360
             If SectionListDataSet.Tables("tblQuestionsubquestion").Rows.Count > 0 Then
                 Dim TableSectionList As New TableLayoutPanel
                 TableSectionList.Width = 360
@@ -595,10 +595,10 @@ Partial Public Class FrmValuationNavigation
                 Next
 
                 TableSectionList.Height += 50
-                roomanList.Height = TableSectionList.Height
+                subQuestionPanel.Height = TableSectionList.Height
 
 
-                roomanList.Controls.Add(TableSectionList)
+                subQuestionPanel.Controls.Add(TableSectionList)
 
 
             End If
@@ -610,7 +610,7 @@ Partial Public Class FrmValuationNavigation
             TableSectionList1.Height = 450
             TableSectionList1.Width = 360
             TableSectionList1.Controls.Add(note, 0, 0)
-            TableSectionList1.Controls.Add(roomanList, 0, 1)
+            TableSectionList1.Controls.Add(subQuestionPanel, 0, 1)
 
 
             ButtonLayout = TableSectionList1
