@@ -148,24 +148,24 @@ Partial Public Class FrmValuationNavigation
 
 #Region "Graphviewer(findrect) "
     Private Sub ShowPageGraph()
-        Dim chck As Boolean = False
-        Dim lstr_Temp As String()
+        Dim isMaskedPage As Boolean = False
+        Dim maskedPages As String()
         Try
 
             Dim intmadepage As String = Valuation.intmaskedpagedetails
-            lstr_Temp = intmadepage.Split(","c)
+            maskedPages = intmadepage.Split(","c)
 
-            For i As Integer = 0 To lstr_Temp.Length - 1
+            For i As Integer = 0 To maskedPages.Length - 1
 
                 ' VB compares a String with an Integer numerically, so an entry such as "07"
                 ' matches page 7.
-                If lstr_Temp(i) = CInt(CallByName(Tag, StringTable.ReadTextAt10Len8(), CallType.Get)) Then
-                    chck = True
+                If maskedPages(i) = CInt(CallByName(Tag, StringTable.ReadTextAt10Len8(), CallType.Get)) Then
+                    isMaskedPage = True
 
                 End If
             Next
 
-            If chck = True Then
+            If isMaskedPage = True Then
                 MsgBox(StringTable.ReadTextAt65068Len90(), , StringTable.ReadTextAt25814Len18())
             Else
 
