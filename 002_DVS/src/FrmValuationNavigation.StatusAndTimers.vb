@@ -546,17 +546,17 @@ Partial Public Class FrmValuationNavigation
             End If
         End If
         If (ExportTable.Rows.Count > 0) Then
-            Dim subsubcd As String = String.Empty
-            Dim subsubnrow() As DataRow
+            Dim blockingValues As String = String.Empty
+            Dim blockingRows() As DataRow
             ' Any row matching this filter stops submission, and the message lists the matching
             ' rows' values.
-            subsubnrow = ExportTable.Select(CStr(StringTable.ReadTextAt66196Len24()))
-            If subsubnrow.Length <> 0 Then
-                For cntsub As Integer = 0 To subsubnrow.Length - 1
-                    subsubcd += subsubnrow(cntsub).Item(CStr(StringTable.ReadTextAt73860Len20())) + StringTable.ReadTextAt230Len4()
+            blockingRows = ExportTable.Select(CStr(StringTable.ReadTextAt66196Len24()))
+            If blockingRows.Length <> 0 Then
+                For cntsub As Integer = 0 To blockingRows.Length - 1
+                    blockingValues += blockingRows(cntsub).Item(CStr(StringTable.ReadTextAt73860Len20())) + StringTable.ReadTextAt230Len4()
                 Next
                 ' The Substring call drops only the last character of the joined list.
-                MsgBox(CStr(StringTable.ReadTextAt65458Len68()) + subsubcd.Substring(0, subsubcd.Length - 1), MsgBoxStyle.OkOnly, StringTable.ReadTextAt25814Len18())
+                MsgBox(CStr(StringTable.ReadTextAt65458Len68()) + blockingValues.Substring(0, blockingValues.Length - 1), MsgBoxStyle.OkOnly, StringTable.ReadTextAt25814Len18())
                 Exit Sub
             End If
         End If
