@@ -58,7 +58,7 @@ Partial Public Class FrmValuationNavigation
         ' itself and closes it again afterwards.
         _valuation.CloseConnection()
 
-        Dim AmountBconlmw As Integer
+        Dim pendingIndex As Integer
         Dim remainingCount As Integer
 
         Dim Columnvalue As Integer
@@ -268,7 +268,7 @@ Partial Public Class FrmValuationNavigation
         If remainingCount > 0 Then
             ' PendingFilters must hold at least remainingCount entries, or the index runs past its
             ' end.
-            For AmountBconlmw = 0 To remainingCount - 1
+            For pendingIndex = 0 To remainingCount - 1
                 'select detail which are not at total level but for big 5 but with highest amount values
 
                 PendingFilters.Sort()
@@ -276,7 +276,7 @@ Partial Public Class FrmValuationNavigation
                 ' always the highest value.
                 PendingFilters.Reverse()
 
-                Total += CDbl(PendingFilters(AmountBconlmw).ToString)
+                Total += CDbl(PendingFilters(pendingIndex).ToString)
             Next
         End If
 

@@ -244,7 +244,7 @@ Partial Public Class FrmValuationNavigation
         Try
             ' The dialog object is built before the check, so it is created even when an
             ' already open window is reused instead.
-            Dim frtqui As New FrmTotalQuestionUI(strQPID, strcoursename, (outfile & StringTable.ReadTextAt79560Len8()))
+            Dim totalQuestionForm As New FrmTotalQuestionUI(strQPID, strcoursename, (outfile & StringTable.ReadTextAt79560Len8()))
             Dim alreadyOpen As Boolean = False
             For Each frm As Form In My.Application.OpenForms
                 ' An open window is recognised only by its caption text. If one matches, it is
@@ -262,7 +262,7 @@ Partial Public Class FrmValuationNavigation
                 End If
             Next
             If alreadyOpen = False Then
-                frtqui.ShowDialog()
+                totalQuestionForm.ShowDialog()
             End If
         Catch ex As Exception
             _logger.[Error](Frmlogin.authorid & StringTable.ReadTextAt60450Len42() & ex.Message)
