@@ -705,19 +705,19 @@ label:
     Protected Sub CreateResultSchema()
         Try
 
-            Dim Suppfnames As DataColumn = New DataColumn
+            Dim resultColumn As DataColumn = New DataColumn
             ResultTable = New DataTable(CStr(StringTable.ReadTextAt26990Len22()))
 
-            Suppfnames = New DataColumn
-            Suppfnames.ColumnName = CStr(StringTable.ReadTextAt8464Len6())
+            resultColumn = New DataColumn
+            resultColumn.ColumnName = CStr(StringTable.ReadTextAt8464Len6())
 
-            ResultTable.Columns.Add(Suppfnames)
+            ResultTable.Columns.Add(resultColumn)
 
-            Suppfnames = New DataColumn
-            Suppfnames.ColumnName = CStr(StringTable.ReadTextAt9972Len30())
-            Suppfnames.DataType = System.Type.GetType(CStr(StringTable.ReadTextAt6170Len28()))
+            resultColumn = New DataColumn
+            resultColumn.ColumnName = CStr(StringTable.ReadTextAt9972Len30())
+            resultColumn.DataType = System.Type.GetType(CStr(StringTable.ReadTextAt6170Len28()))
 
-            ResultTable.Columns.Add(Suppfnames)
+            ResultTable.Columns.Add(resultColumn)
         Catch ex As Exception
             _logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt25612Len42()) & ex.Message)
         End Try
