@@ -113,7 +113,6 @@ Partial Public Class FrmValuationNavigation
             ' Every item in ItemList must be a PictureBox. A cast failure is logged and the
             ' remaining boxes are not painted.
             For index = 0 To ItemList.Count - 1
-                picture = New PictureBox()
                 picture = CType(ItemList(index), PictureBox)
                 AnnotationEngine.pictureBox_Paint(picture, New PaintEventArgs(picture.CreateGraphics(), New Rectangle()))
             Next
@@ -159,7 +158,6 @@ Partial Public Class FrmValuationNavigation
                 ' stops the total being shown.
                 For index = 0 To marksTable.Controls.Count - 1
                     If marksTable.Controls(index).GetType().Name = StringTable.ReadTextAt4244Len14() Then
-                        markBox = New TextBox()
                         markBox = CType(marksTable.Controls(index), TextBox)
                         markBox.Text = marksData.Tables(0).Rows(rowIndex)(3).ToString()
                         ToolTip1.SetToolTip(markBox, StringTable.DecodeStringAt19290Length22() & marksData.Tables(0).Rows(rowIndex)(3).ToString())

@@ -33,7 +33,6 @@ Partial Public Class FrmValuationNavigation
             tlp = CType(PBmarkdetails.Controls(1), TableLayoutPanel)
             For i As Integer = 0 To tlp.Controls.Count - 1
                 If tlp.Controls(i).GetType().Name = StringTable.ReadTextAt4244Len14() Then
-                    txtdispmark = New TextBox
                     txtdispmark = CType(tlp.Controls(i), TextBox)
                     If txtdispmark.Text <> "" Then
                         NavigationHelper.ValidateMarks(Me, txtdispmark)
@@ -63,7 +62,6 @@ Partial Public Class FrmValuationNavigation
             tlp = CType(PBmarkdetails.Controls(1), TableLayoutPanel)
             For i As Integer = 0 To tlp.Controls.Count - 1
                 If tlp.Controls(i).GetType().Name = StringTable.ReadTextAt4244Len14() Then
-                    txtdispmark = New TextBox
                     txtdispmark = CType(tlp.Controls(i), TextBox)
                     If txtdispmark.Text <> "" Then
                         ' AccessibleName is expected as "<key>*<a>@<b>@<c>". For example, "Q1

@@ -700,12 +700,12 @@ label:
 
     ''' <summary>
     ''' Each call replaces ResultTable. The first column has no DataType set and so defaults to
-    ''' String, and the first DataColumn created is replaced before use.
+    ''' String.
     ''' </summary>
     Protected Sub CreateResultSchema()
         Try
 
-            Dim resultColumn As DataColumn = New DataColumn
+            Dim resultColumn As DataColumn
             ResultTable = New DataTable(CStr(StringTable.ReadTextAt26990Len22()))
 
             resultColumn = New DataColumn
