@@ -100,7 +100,7 @@ Partial Public Class FrmValuationNavigation
         ' Any listed message resets the idle counter. Returning False always passes the message
         ' on, so this filter only watches and never consumes input.
         Select Case m.Msg
-            Case 512, 256, 513, 516, 519, 523, 522
+            Case MouseMoveMessage, KeyDownMessage, LeftButtonDownMessage, RightButtonDownMessage, MiddleButtonDownMessage, XButtonDownMessage, MouseWheelMessage
                 NetworkStatus.intEventcount = 0
         End Select
         Return False
