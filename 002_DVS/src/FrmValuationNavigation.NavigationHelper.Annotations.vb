@@ -106,7 +106,7 @@ Partial Public Class FrmValuationNavigation
                     Dim Message = DirectCast(owner, FrmValuationNavigation).JoinUnmatchedRows(dt1, dt2).ToString()
                     ' Any non-empty join result blocks submission: the message is shown and False
                     ' is returned.
-                    If Message <> "" Then  '@Verify Message
+                    If Message <> "" Then
                         System.Windows.Forms.MessageBox.Show(CStr(StringTable.ReadTextAt25470Len92() & Message), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OK, MessageBoxIcon.Information)
                         b = False
                     End If
