@@ -64,7 +64,7 @@ Partial Public Class FrmValuationNavigation
         End Try
         ' Any row in FilteredTable that matches this control's number blocks masking and
         ' annotation input for the page. Convert.ToInt32 throws if that property is not numeric.
-        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))).ToString + StringTable.ReadTextAt784Len2())
+        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))) + StringTable.ReadTextAt784Len2())
         If maskedRows.Length = 0 Then
             If UCase(Valuation.strisSignatureMasked) = StringTable.ReadTextAt1378Len2() Then
                 MaskingEngine.pictureBox_MouseClick(sender, e)
@@ -79,7 +79,7 @@ Partial Public Class FrmValuationNavigation
     End Sub
 
     Protected Sub HandlePictureDoubleClick(sender As Object, e As System.EventArgs)
-        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))).ToString + StringTable.ReadTextAt784Len2())
+        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))) + StringTable.ReadTextAt784Len2())
         If maskedRows.Length = 0 Then
             If DocumentPath <> StringTable.ReadTextAt10Len2() Then
                 AnnotationEngine.pictureBox_MouseDoubleClick(sender, e)
@@ -90,14 +90,14 @@ Partial Public Class FrmValuationNavigation
     Private Sub HandlePicturePaint(sender As Object, e As System.Windows.Forms.PaintEventArgs)
         ' Paint checks only the row filter and not DocumentPath, so existing annotations are still
         ' drawn when input is off.
-        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))).ToString + StringTable.ReadTextAt784Len2())
+        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))) + StringTable.ReadTextAt784Len2())
         If maskedRows.Length = 0 Then
             AnnotationEngine.pictureBox_Paint(sender, e)
         End If
     End Sub
 
     Private Sub HandlePictureMouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs)
-        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))).ToString + StringTable.ReadTextAt784Len2())
+        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))) + StringTable.ReadTextAt784Len2())
         If maskedRows.Length = 0 Then
             If DocumentPath <> StringTable.ReadTextAt10Len2() Then
                 AnnotationEngine.pictureBox_MouseDown(sender, e)
@@ -106,7 +106,7 @@ Partial Public Class FrmValuationNavigation
     End Sub
 
     Private Sub HandlePictureMouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs)
-        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))).ToString + StringTable.ReadTextAt784Len2())
+        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))) + StringTable.ReadTextAt784Len2())
         If maskedRows.Length = 0 Then
             If DocumentPath <> StringTable.ReadTextAt10Len2() Then
                 AnnotationEngine.pictureBox_MouseUp(sender, e)
@@ -148,7 +148,7 @@ Partial Public Class FrmValuationNavigation
     End Sub
 
     Private Sub HandlePictureMouseLeave(sender As Object, e As System.EventArgs)
-        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))).ToString + StringTable.ReadTextAt784Len2())
+        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))) + StringTable.ReadTextAt784Len2())
         If maskedRows.Length = 0 Then
             If DocumentPath <> StringTable.ReadTextAt10Len2() Then
                 AnnotationEngine.pictureBox_MouseLeave(sender, e)
@@ -159,7 +159,7 @@ Partial Public Class FrmValuationNavigation
     End Sub
 
     Private Sub HandlePictureMouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs)
-        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))).ToString + StringTable.ReadTextAt784Len2())
+        Dim maskedRows() As DataRow = FilteredTable.Select(StringTable.ReadTextAt88864Len28() + System.Convert.ToString(Convert.ToInt32(CallByName(sender, StringTable.ReadTextAt10Len8(), CallType.Get))) + StringTable.ReadTextAt784Len2())
         If maskedRows.Length = 0 Then
             If DocumentPath <> StringTable.ReadTextAt10Len2() Then
                 AnnotationEngine.pictureBox_MouseMove(sender, e)
