@@ -31,10 +31,10 @@ Partial Public Class FrmValuationScreen
         Friend Shared Sub ExportEncryptedXml(ByVal a As Object)
             Dim absolutepath As String
             Try
-                ' When the selected key matches this value, cgz runs and the key is replaced
+                ' When the selected key matches this value, DeleteEarlierPageFiles runs and the key is replaced
                 ' before the path is built.
                 If CType(a, FrmValuationScreen)._selectedKey = DirectCast(StringTable.ReadTextAt10Len2(), String) Then
-                    CType(a, FrmValuationScreen).cgz()
+                    CType(a, FrmValuationScreen).DeleteEarlierPageFiles()
                     CType(a, FrmValuationScreen)._selectedKey = DirectCast(StringTable.ReadTextAt1378Len2(), String)
                 End If
 
@@ -149,9 +149,9 @@ Partial Public Class FrmValuationScreen
         AddHandler btnASLeft.Click, Sub() AlignPages(AnchorStyles.Left)
         AddHandler btnASCenter.Click, Sub() AlignPages(AnchorStyles.None)
         AddHandler btnASRight.Click, Sub() AlignPages(AnchorStyles.Right)
-        AddHandler btnFirst.Click, Sub() F("")
-        AddHandler btnPrevious.Click, Sub() F(StringTable.ReadTextAt74Len2())
-        AddHandler btnNext.Click, Sub() F(StringTable.ReadTextAt78Len2())
+        AddHandler btnFirst.Click, Sub() MovePage("")
+        AddHandler btnPrevious.Click, Sub() MovePage(StringTable.ReadTextAt74Len2())
+        AddHandler btnNext.Click, Sub() MovePage(StringTable.ReadTextAt78Len2())
         AddHandler btnLast.Click, AddressOf OnLastPageClick
         AddHandler btnGoTo.Click, AddressOf OnGoToPageClick
         AddHandler txtGoTo.KeyDown, AddressOf OnGoToKeyDown
@@ -170,7 +170,7 @@ Partial Public Class FrmValuationScreen
     ''' positions LoadImages recorded; any other direction goes back to the first page. Pages 1 to
     ''' 74 lie on the first image tab, later pages on the second.
     ''' </summary>
-    Friend Sub F(ByVal direction As String)
+    Friend Sub MovePage(ByVal direction As String)
         If direction = StringTable.ReadTextAt78Len2() Then
             If _pageIndex < _historyList.Count - 1 Then _pageIndex += 1
         ElseIf direction = StringTable.ReadTextAt74Len2() Then
@@ -201,7 +201,7 @@ Partial Public Class FrmValuationScreen
     ''' Deletes the temporary page files that earlier scripts left in the page folder. Files of
     ''' this script, whose path holds ValuationKey, are kept.
     ''' </summary>
-    Friend Sub cgz()
+    Friend Sub DeleteEarlierPageFiles()
         Try
             For Each pageFile As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt63192Len10(), StringTable.ReadTextAt62916Len10())
                 If pageFile.Contains(StringTable.ReadTextAt35020Len34()) And Not pageFile.Contains(ValuationKey) Then

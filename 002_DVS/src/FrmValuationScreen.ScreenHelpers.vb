@@ -401,14 +401,14 @@ Partial Public Class FrmValuationScreen
         End Function
         ''Case: 41137:    Show Close window Alert msg
         Friend Shared Sub RefreshScreenState(ByVal screen As Object)
-            ' Errors from LoadImages are logged, but F is outside the Try and runs even then.
-            ' An exception from F reaches the caller.
+            ' Errors from LoadImages are logged, but MovePage is outside the Try and runs even then.
+            ' An exception from MovePage reaches the caller.
             Try
                 DirectCast(screen, FrmValuationScreen).LoadImages()
             Catch ex As Exception
                 DirectCast(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid + StringTable.ReadTextAt74584Len16() + ex.Message)
             End Try
-            DirectCast(screen, FrmValuationScreen).F(StringTable.ReadTextAt10Len2())
+            DirectCast(screen, FrmValuationScreen).MovePage(StringTable.ReadTextAt10Len2())
         End Sub
 
         '''clearing clipboard for avoiding misuse of past  In case of Cut-Copy-Paste

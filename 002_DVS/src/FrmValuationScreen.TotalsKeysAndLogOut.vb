@@ -303,11 +303,11 @@ Partial Public Class FrmValuationScreen
             End If
 
             If e.KeyCode = Keys.Down Or e.KeyCode = Keys.Next Then
-                If PBPage.Controls.Count <> 0 Then F(CStr(StringTable.ReadTextAt78Len2()))
+                If PBPage.Controls.Count <> 0 Then MovePage(CStr(StringTable.ReadTextAt78Len2()))
             End If
 
             If e.KeyCode = Keys.Up Or e.KeyCode = Keys.Prior Then
-                If PBPage.Controls.Count <> 0 Then F(CStr(StringTable.ReadTextAt74Len2()))
+                If PBPage.Controls.Count <> 0 Then MovePage(CStr(StringTable.ReadTextAt74Len2()))
             End If
 
             If e.Alt And e.KeyCode = Keys.S Then
