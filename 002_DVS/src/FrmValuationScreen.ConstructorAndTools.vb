@@ -380,7 +380,7 @@ Partial Public Class FrmValuationScreen
     ''' script key, under the name its saved file uses; and RuleTable, the rows the marks filter
     ''' reads.
     ''' </summary>
-    Protected Sub due()
+    Protected Sub CreateAnswerAndRuleTables()
         CreateDetailTable()
         AnswerTable = _detailTable
         AnswerTable.Columns.Add(StringTable.ReadTextAt36396Len12())
@@ -466,14 +466,15 @@ Partial Public Class FrmValuationScreen
     ''' <summary>
     ''' Restarts the valuation clock while the marks are collected.
     ''' </summary>
-    Private Sub cev()
+    Private Sub RestartValuationClock()
         TValuationtime.Enabled = True
     End Sub
 
     ''' <summary>
-    ''' A collection that starts from an empty AnswerTable shows no obtained mark until cew totals it.
+    ''' A collection that starts from an empty AnswerTable shows no obtained mark until ShowMarksTotal
+    ''' totals it.
     ''' </summary>
-    Private Sub duz()
+    Private Sub ResetObtainedMark()
         lblObtainedmark.Text = "0"
     End Sub
 
@@ -481,7 +482,7 @@ Partial Public Class FrmValuationScreen
     ''' Shows the total of the collected marks (the special text counts as 0) and the number of
     ''' questions marked.
     ''' </summary>
-    Private Sub cew()
+    Private Sub ShowMarksTotal()
         Dim totalMark As Double = 0
         For Each markRow As DataRow In AnswerTable.Rows
             totalMark += CDbl(markRow(StringTable.ReadTextAt18750Len30()))

@@ -412,8 +412,8 @@ Partial Public Class FrmValuationScreen
     ''' </summary>
     Private Sub CollectMarks()
         Try
-            Me.cev()
-            Me.due()
+            Me.RestartValuationClock()
+            Me.CreateAnswerAndRuleTables()
             Me.CreateDetailTable()
             ' The tables are cleared so that a repeated Accept rebuilds the rows instead of
             ' appending to them.
@@ -436,7 +436,7 @@ Partial Public Class FrmValuationScreen
                         Dim strsubLevel() As String = tblMark.AccessibleName.Split("*"c)
                         Dim strScoredImageLocation() As String = strsubLevel(1).Split("@"c)
                         If (Me.AnswerTable.Rows.Count = 0) Then
-                            Me.duz()
+                            Me.ResetObtainedMark()
                         End If
                         Me._currentImageRow = Me.AnswerTable.NewRow
 
@@ -526,7 +526,7 @@ Partial Public Class FrmValuationScreen
                     Dim strScoredImageLocation1tagAllPages() As String = strsubLeveltagAllPages(1).Split("@"c)
 
                     If (Me.AnswerTable.Rows.Count = 0) Then
-                        Me.duz()
+                        Me.ResetObtainedMark()
                     End If
 
                     Me._currentAnnotationRow = Me._detailTable.NewRow
@@ -553,7 +553,7 @@ Partial Public Class FrmValuationScreen
                 End If
                 intI = intI + 1
             Loop
-            Me.cew()
+            Me.ShowMarksTotal()
         Catch ex As Exception
             _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt65686Len30() & ex.Message)
         End Try

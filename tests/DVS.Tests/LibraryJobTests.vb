@@ -385,9 +385,10 @@ Public Class MarksFilterJobTests
 
     ''' <summary>
     ''' A non-SME script submitted offline on FrmValuationScreen: the template it keeps, its rule table
-    ''' and ComputeFilteredMarks giving the total and the FRESH MARK rows. The screen's due() can't make
-    ''' the rule table here (CreateDetailTable types a column by a hidden type name), so the table is
-    ''' made with the columns the filter reads, named and typed as due() makes them.
+    ''' and ComputeFilteredMarks giving the total and the FRESH MARK rows. The screen's
+    ''' CreateAnswerAndRuleTables() can't make the rule table here (CreateDetailTable types a column by
+    ''' a hidden type name), so the table is made with the columns the filter reads, named and typed as
+    ''' CreateAnswerAndRuleTables() makes them.
     ''' Question 01 is "answer 2 of 3", 02 has no choice, 03 is a question alone.
     ''' </summary>
     <Fact>
