@@ -239,7 +239,7 @@ Partial Public Class FrmValuationScreen
     ''' Creates the table of page images that the page timer fills (page number and image bytes)
     ''' and LoadImages lays out.
     ''' </summary>
-    Protected Sub fillmarksgrid()
+    Protected Sub CreatePageImageTable()
         Try
             _fileTable = New DataTable(StringTable.ReadTextAt30342Len16())
             _fileTable.Columns.Add(StringTable.ReadTextAt10366Len12(), System.Type.GetType(StringTable.ReadTextAt20064Len26()))
@@ -257,7 +257,7 @@ Partial Public Class FrmValuationScreen
     ''' and collects the marks. Online the first row of the question map is not a question and
     ''' is skipped. Marks saved earlier for this script are filled back in.
     ''' </summary>
-    Protected Sub displaytime()
+    Protected Sub BuildMarksGrid()
         Dim marksMap As DataTable
         Dim firstRow As Integer
         Dim savedMarks As New DataSet
@@ -344,7 +344,7 @@ Partial Public Class FrmValuationScreen
                 If Not Frmlogin.isOffline Then
                     maxMarkLabel.Text = StringTable.ReadTextAt47328Len4() & ValuationHelper.LoadQuestionMark(Me, mapRow(StringTable.ReadTextAt49252Len22()).ToString().Trim(), mapRow(StringTable.ReadTextAt22224Len28()).ToString().Trim())
                 Else
-                    maxMarkLabel.Text = StringTable.ReadTextAt47328Len4() & ValuationHelper.LoadQuestionDuration(Me, mapRow(StringTable.ReadTextAt49252Len22()).ToString().Trim(), mapRow(StringTable.ReadTextAt22224Len28()).ToString().Trim())
+                    maxMarkLabel.Text = StringTable.ReadTextAt47328Len4() & ValuationHelper.LoadOfflineQuestionMark(Me, mapRow(StringTable.ReadTextAt49252Len22()).ToString().Trim(), mapRow(StringTable.ReadTextAt22224Len28()).ToString().Trim())
                 End If
                 maxMarkLabel.TextAlign = ContentAlignment.MiddleLeft
                 maxMarkLabel.Font = New Font(StringTable.ReadTextAt59916Len14(), 12, FontStyle.Bold, GraphicsUnit.Pixel, CType(255, Byte))
@@ -402,7 +402,7 @@ Partial Public Class FrmValuationScreen
     ''' <summary>
     ''' Shows the drawing sheets (graph strips) tab.
     ''' </summary>
-    Private Sub ShowHideDrawingTabPage()
+    Private Sub ShowDrawingSheetsTab()
         TBQuesAns.SelectedTab = tpGraphs
     End Sub
 
@@ -417,7 +417,7 @@ Partial Public Class FrmValuationScreen
     ''' Takes the layout of an earlier load off PBPage and PBPage2 and empties the page lists, so
     ''' LoadImages lays the pages out afresh.
     ''' </summary>
-    Private Sub ShowHideLayout()
+    Private Sub ClearPageLayout()
         For Each oldPanel As TableLayoutPanel In New TableLayoutPanel() {_answerLayoutPanel, _markLayoutPanel, _mainLayoutPanel, _bottomLayoutPanel}
             If oldPanel IsNot Nothing Then oldPanel.Parent = Nothing
         Next
@@ -589,7 +589,7 @@ Partial Public Class FrmValuationScreen
     End Sub
 
     ''' <summary>
-    ''' The mark box in the marks grid (displaytime) of the question chosen in the question panel;
+    ''' The mark box in the marks grid (BuildMarksGrid) of the question chosen in the question panel;
     ''' Nothing while the list's placeholder is chosen.
     ''' </summary>
     Private Function SelectedMarkBox() As TextBox

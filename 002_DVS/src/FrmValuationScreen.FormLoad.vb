@@ -21,7 +21,7 @@ Partial Public Class FrmValuationScreen
 		LoadAllocationStatus()
 		gettotalpagecount()
 		LoadNonSmeFlag(strcourseid)
-		fillmarksgrid()
+		CreatePageImageTable()
 		FillPageTable(ValuationKey)
 		Try
 			lblcname.Text = strcoursename
@@ -54,7 +54,7 @@ Partial Public Class FrmValuationScreen
 
 				If strflag = CStr(StringTable.ReadTextAt78Len2()) Then
 					LoadStartTime()
-					displaytime()
+					BuildMarksGrid()
 					' Online, the start time and the valuation date each come from a separate
 					' server query, with the connection reopened for each. Offline, both come from
 					' the local clock.
@@ -179,7 +179,7 @@ Partial Public Class FrmValuationScreen
 				Else
 					' Without a saved encrypted file, marks are loaded by key instead.
 					' CollectMarks runs in both cases.
-					chek_lov(ValuationKey)
+					LoadMarkDetails(ValuationKey)
 				End If
 
 
@@ -196,7 +196,7 @@ Partial Public Class FrmValuationScreen
 					AnswerTable = dsA.Tables(CStr(StringTable.ReadTextAt2650Len10())).Copy()
 					System.IO.File.Delete(strpath & CStr(StringTable.ReadTextAt26684Len8()))
 				Else
-					chek_lov(ValuationKey)
+					LoadMarkDetails(ValuationKey)
 				End If
 
 				CollectMarks()
@@ -205,7 +205,7 @@ Partial Public Class FrmValuationScreen
 			_logger.[Error](Frmlogin.authorid & CStr(StringTable.DecodeStringAt12230Length50()) & ex.Message)
 		End Try
 		If (UCase(Valuation.strDrawingsheetsAllowed) = CStr(StringTable.ReadTextAt1378Len2())) Then
-			ShowHideDrawingTabPage()
+			ShowDrawingSheetsTab()
 			LoadGraphLinks()
 		ElseIf (UCase(Valuation.strDrawingsheetsAllowed) = CStr(StringTable.ReadTextAt10Len2())) Then
 			TBQuesAns.SelectedIndex = 0

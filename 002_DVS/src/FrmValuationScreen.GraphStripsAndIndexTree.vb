@@ -189,7 +189,7 @@ Partial Public Class FrmValuationScreen
         End Try
     End Sub
 
-    Public Function chek_lov(ByVal aslid As String) As Boolean
+    Public Function LoadMarkDetails(ByVal aslid As String) As Boolean
         Return ValuationHelper.LoadMarkDetails(Me, aslid)
     End Function
 

@@ -33,7 +33,7 @@ Partial Public Class FrmValuationScreen
     ''' </summary>
     Protected Sub LoadImages()
         Try
-            ShowHideLayout()
+            ClearPageLayout()
             InitializeUI()
 
             _answerLayoutPanel.ColumnCount = 1

@@ -45,7 +45,7 @@ Partial Public Class FrmValuationScreen
         getfolderpathforvaluation = ScreenHelpers.GetBaseDirectoryByMode(Me)
     End Function
     Sub gettotalpagecount()
-        ScreenHelpers.LoadAssessmentIdentity(Me)
+        ScreenHelpers.LoadTotalPageCount(Me)
     End Sub
     Function getAnswerFile()
         getAnswerFile = ScreenHelpers.DownloadQuestionFile(Me)

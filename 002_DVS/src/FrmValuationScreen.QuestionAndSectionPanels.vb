@@ -455,17 +455,17 @@ Partial Public Class FrmValuationScreen
     End Function
 
     ''' <summary>
-    ''' The lookup by question number is done by ScreenHelpers.FindRowValue for this form. The result
+    ''' The lookup by question number is done by ScreenHelpers.FindEvaluatedMark for this form. The result
     ''' is Object and needs converting by the caller.
     ''' </summary>
     Public Function getevaluatedmark(ByVal StrQuestionNum As String) As Object
-        Return ScreenHelpers.FindRowValue(Me, StrQuestionNum)
+        Return ScreenHelpers.FindEvaluatedMark(Me, StrQuestionNum)
     End Function
 
     ''' <summary>
-    ''' The reload of this form's state is done entirely by ScreenHelpers.RefreshScreenState.
+    ''' The reload of this form's state is done entirely by ScreenHelpers.ShowLoadedPages.
     ''' </summary>
-    Public Sub loadAll()
-        ScreenHelpers.RefreshScreenState(Me)
+    Public Sub ShowLoadedPages()
+        ScreenHelpers.ShowLoadedPages(Me)
     End Sub
 End Class

@@ -161,7 +161,7 @@ Partial Public Class FrmValuationScreen
         ''' gives 0. A DBNull result makes CInt throw. The error is logged and CompletionPercent
         ''' keeps its old value.
         ''' </summary>
-        Friend Shared Sub LoadAssessmentIdentity(ByVal screen As Object)
+        Friend Shared Sub LoadTotalPageCount(ByVal screen As Object)
             Try
                 DirectCast(screen, FrmValuationScreen)._valuation2.OpenWriterConnection()
                 DirectCast(screen, FrmValuationScreen)._command.Parameters.Clear()
@@ -375,7 +375,7 @@ Partial Public Class FrmValuationScreen
 
         'Gets rubric color for respective annotation object
 
-        Friend Shared Function FindRowValue(ByVal screen As Object, ByVal strObjectColor As String) As Object
+        Friend Shared Function FindEvaluatedMark(ByVal screen As Object, ByVal strObjectColor As String) As Object
             ' Looks up the first AnswerTable row matching strObjectColor and returns its fourth
             ' column, trimmed. The default text is returned when the table is Nothing, empty or
             ' has no match. _isFiltering is set only when the table has rows: True on a match,
@@ -400,7 +400,7 @@ Partial Public Class FrmValuationScreen
             End Try
         End Function
         ''Case: 41137:    Show Close window Alert msg
-        Friend Shared Sub RefreshScreenState(ByVal screen As Object)
+        Friend Shared Sub ShowLoadedPages(ByVal screen As Object)
             ' Errors from LoadImages are logged, but MovePage is outside the Try and runs even then.
             ' An exception from MovePage reaches the caller.
             Try

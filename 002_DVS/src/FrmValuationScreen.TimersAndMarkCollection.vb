@@ -184,12 +184,12 @@ Partial Public Class FrmValuationScreen
             End If
 
         Catch ex As Exception
-            ' On failure, loading stops and loadAll shows the pages fetched so far.
+            ' On failure, loading stops and ShowLoadedPages shows the pages fetched so far.
             TFetchingASPages.Enabled = False
             _progressForm.Close()
             _progressForm.Dispose()
             ProgressBar1.Visible = False
-            loadAll()
+            ShowLoadedPages()
             _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt76718Len48() & ex.Message)
         End Try
         ' Completion is checked outside the Try, so it also runs after Exit Try or a caught error.
@@ -215,7 +215,7 @@ Partial Public Class FrmValuationScreen
             lblseperator1.Visible = True
             lblTotPages.Visible = True
             lblTotalPgs.Visible = True
-            loadAll()
+            ShowLoadedPages()
             ' Without _canAccept the finish, reject and mark panel controls stay disabled or
             ' hidden.
             If _canAccept Then

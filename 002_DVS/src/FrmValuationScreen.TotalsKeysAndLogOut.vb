@@ -326,7 +326,7 @@ Partial Public Class FrmValuationScreen
 
 #Region "ValuationFormLOadEvents"
 
-    Public Sub ClearBoard()
+    Public Sub ClearClipboard()
         ScreenHelpers.ClearClipboard(Me)
     End Sub
 

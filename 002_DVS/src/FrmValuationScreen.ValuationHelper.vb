@@ -308,7 +308,7 @@ Partial Public Class FrmValuationScreen
             CType(a, FrmValuationScreen).AnswerTable = lTable
         End Sub
 
-        Friend Shared Function LoadQuestionDuration(ByVal a As Object, ByVal fieldname As String, ByVal markString As String)
+        Friend Shared Function LoadOfflineQuestionMark(ByVal a As Object, ByVal fieldname As String, ByVal markString As String)
             Try
 
                 ' fieldname must have at least three "@"-separated parts, or indexing throws and
@@ -360,7 +360,7 @@ Partial Public Class FrmValuationScreen
 
 
         ''' <summary>
-        ''' Uses the same fieldname layout as LoadQuestionDuration. Only the two flag values pass
+        ''' Uses the same fieldname layout as LoadOfflineQuestionMark. Only the two flag values pass
         ''' the question number as a fourth parameter; other flags call a different procedure with
         ''' three parameters.
         ''' </summary>
