@@ -45,7 +45,7 @@ Partial Public Class FrmValuationScreen
 				End If
 			End If
 
-			lblTotalPgs.Text = CompletionPercent.ToString()
+			lblTotalPgs.Text = TotalPageCount.ToString()
 
 			If _questionIds.Length <> 0 Then
 				strQPID = _questionIds(0).Trim
@@ -84,7 +84,7 @@ Partial Public Class FrmValuationScreen
 				Initialize()
 				ProgressBar1.Minimum = 0
 
-				ProgressBar1.Maximum = CompletionPercent
+				ProgressBar1.Maximum = TotalPageCount
 				ProgressBar1.Value = 1
 				If (Valuation.strAWSDownload.ToUpper = CStr(StringTable.ReadTextAt10Len2()) And Frmlogin.isOffline = False) Then
 					ProgressBar1.Visible = True
@@ -110,10 +110,10 @@ Partial Public Class FrmValuationScreen
 
 							If Valuation.strDisableAutoRejection = CStr(StringTable.ReadTextAt10Len2()) Then
 								' The sequence check only runs when the number of fetched page
-								' rows equals CompletionPercent, the total page count shown in
+								' rows equals TotalPageCount, the total page count shown in
 								' lblTotalPgs. With any other count, no scan is made and no page
 								' fetch starts here.
-								If _dataSet.Tables(CStr(StringTable.ReadTextAt33076Len36())).Rows.Count = CompletionPercent Then
+								If _dataSet.Tables(CStr(StringTable.ReadTextAt33076Len36())).Rows.Count = TotalPageCount Then
 									For i As Integer = 1 To _dataSet.Tables(CStr(StringTable.ReadTextAt33076Len36())).Rows.Count
 										' Page ids of 22 characters end in a two-digit page
 										' sequence starting at index 20, and ids of 23 characters

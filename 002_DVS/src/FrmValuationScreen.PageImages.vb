@@ -255,15 +255,15 @@ Partial Public Class FrmValuationScreen
         End Try
 
         ''Code to modify tab name
-        If (CompletionPercent < 75) Then
+        If (TotalPageCount < 75) Then
             ' This block is outside the Try, so an error here reaches the caller. Below 75 the
             ' second tab is removed.
-            TabPage5.Text = StringTable.ReadTextAt702Len18() & CompletionPercent.ToString()
+            TabPage5.Text = StringTable.ReadTextAt702Len18() & TotalPageCount.ToString()
             tbcImages.TabPages.RemoveAt(1)
 
         Else
             TabPage5.Text = StringTable.ReadTextAt702Len24()
-            TabPage6.Text = StringTable.ReadTextAt256Len22() & CompletionPercent.ToString()
+            TabPage6.Text = StringTable.ReadTextAt256Len22() & TotalPageCount.ToString()
         End If
     End Sub
     Protected Sub OnImageClick(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -157,8 +157,8 @@ Partial Public Class FrmValuationScreen
         End Function
 
         ''' <summary>
-        ''' Stores the scalar from the stored procedure for strasid in CompletionPercent, and no row
-        ''' gives 0. A DBNull result makes CInt throw. The error is logged and CompletionPercent
+        ''' Stores the scalar from the stored procedure for strasid in TotalPageCount, and no row
+        ''' gives 0. A DBNull result makes CInt throw. The error is logged and TotalPageCount
         ''' keeps its old value.
         ''' </summary>
         Friend Shared Sub LoadTotalPageCount(ByVal screen As Object)
@@ -170,7 +170,7 @@ Partial Public Class FrmValuationScreen
                 DirectCast(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt47892Len10(), DirectCast(screen, FrmValuationScreen).strasid)
                 DirectCast(screen, FrmValuationScreen)._dataAdapter.SelectCommand = DirectCast(screen, FrmValuationScreen)._command
                 DirectCast(screen, FrmValuationScreen)._command.Connection = DirectCast(screen, FrmValuationScreen)._valuation2.sqlcon
-                DirectCast(screen, FrmValuationScreen).CompletionPercent = CInt(DirectCast(screen, FrmValuationScreen)._command.ExecuteScalar())
+                DirectCast(screen, FrmValuationScreen).TotalPageCount = CInt(DirectCast(screen, FrmValuationScreen)._command.ExecuteScalar())
             Catch ex As Exception
                 DirectCast(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid + StringTable.ReadTextAt71240Len44() + ex.Message)
             Finally

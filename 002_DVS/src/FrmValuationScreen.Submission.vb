@@ -20,11 +20,11 @@ Partial Public Class FrmValuationScreen
     Private Sub ValidateSubmission(sender As Object, e As EventArgs)
         Try
             TValuationtime.Enabled = False
-            ' By VB operator order this reads (CompletionPercent >= 75) = True. Submission is
+            ' By VB operator order this reads (TotalPageCount >= 75) = True. Submission is
             ' blocked here only when IsIncomplete is False.
-            If CompletionPercent >= 75 = True Then
+            If TotalPageCount >= 75 = True Then
                 If IsIncomplete = False Then
-                    MsgBox("Total time taken by you is  " + CompletionPercent.ToString + " minutes , Please End the Valuation.", (MsgBoxStyle.OkOnly), "IEValuation")
+                    MsgBox("Total time taken by you is  " + TotalPageCount.ToString + " minutes , Please End the Valuation.", (MsgBoxStyle.OkOnly), "IEValuation")
                     TValuationtime.Enabled = True
                     Exit Sub
                 End If

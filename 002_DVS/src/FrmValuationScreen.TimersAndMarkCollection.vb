@@ -114,7 +114,7 @@ Partial Public Class FrmValuationScreen
             Me._command.Parameters.AddWithValue(StringTable.ReadTextAt36394Len14(), ValuationKey)
             Me._command.Parameters.AddWithValue(StringTable.ReadTextAt7948Len14(), Frmlogin.authorid)
             Me._command.Parameters.AddWithValue(StringTable.ReadTextAt14180Len30(), _elapsedSeconds)
-            Me._command.Parameters.AddWithValue(StringTable.ReadTextAt73046Len42(), CompletionPercent)
+            Me._command.Parameters.AddWithValue(StringTable.ReadTextAt73046Len42(), TotalPageCount)
             Me._command.Parameters.AddWithValue(StringTable.ReadTextAt72052Len18(), strImageDbDataSoure)
             Me._command.Parameters.AddWithValue(StringTable.ReadTextAt71822Len28(), NetworkStatus.strIPAdress)
             Me._command.Parameters.AddWithValue(StringTable.ReadTextAt71164Len20(), VersionInfo.VersionNo)
@@ -179,7 +179,7 @@ Partial Public Class FrmValuationScreen
             ' Exit Try after the last row still falls through to the completion check below.
             If _currentPage = _dataSet.Tables(StringTable.ReadTextAt33076Len36()).Rows.Count Then
                 Exit Try
-            ElseIf _currentPage < CompletionPercent Then
+            ElseIf _currentPage < TotalPageCount Then
                 ProgressBar1.Value = ProgressBar1.Value + 1
             End If
 
@@ -193,7 +193,7 @@ Partial Public Class FrmValuationScreen
             _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt76718Len48() & ex.Message)
         End Try
         ' Completion is checked outside the Try, so it also runs after Exit Try or a caught error.
-        If _currentPage = CompletionPercent Then
+        If _currentPage = TotalPageCount Then
             _progressForm.Close()
             _progressForm.Dispose()
             _endTime = Now
@@ -274,11 +274,11 @@ Partial Public Class FrmValuationScreen
     End Sub
 
     Private Sub OnAcceptClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' When CompletionPercent is at least 75 and IsIncomplete is not set, acceptance is refused
-        ' with a message showing the percentage.
-        If (Me.CompletionPercent >= 75) Then
+        ' When TotalPageCount is at least 75 and IsIncomplete is not set, acceptance is refused
+        ' with a message showing that count.
+        If (Me.TotalPageCount >= 75) Then
             If (IsIncomplete <> True) Then
-                MsgBox(String.Concat(StringTable.ReadTextAt68818Len68(), Me.CompletionPercent.ToString, StringTable.ReadTextAt67276Len44()), MsgBoxStyle.OkOnly, StringTable.ReadTextAt25814Len18())
+                MsgBox(String.Concat(StringTable.ReadTextAt68818Len68(), Me.TotalPageCount.ToString, StringTable.ReadTextAt67276Len44()), MsgBoxStyle.OkOnly, StringTable.ReadTextAt25814Len18())
                 Return
             End If
         End If

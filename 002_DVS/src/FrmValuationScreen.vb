@@ -318,7 +318,7 @@ Partial Public Class FrmValuationScreen
     ''' </summary>
     Dim _pageImage As Image
     Dim ValuationDate As Date
-    Dim CompletionPercent As Integer
+    Dim TotalPageCount As Integer
     Dim _layoutOffset As Integer
     Dim _zoomFactor As Double
     Dim _rowIndex As Integer
