@@ -25,23 +25,23 @@ Partial Public Class FrmValuationScreen
 
         ''' <summary>
         ''' Writes the screen's annotations to a plain XML file, encrypts it into a second file and
-        ''' removes the plain copy. Errors are logged and never rethrown. a must be a
+        ''' removes the plain copy. Errors are logged and never rethrown. screen must be a
         ''' FrmValuationScreen.
         ''' </summary>
-        Friend Shared Sub ExportEncryptedXml(ByVal a As Object)
+        Friend Shared Sub ExportEncryptedXml(ByVal screen As Object)
             Dim absolutepath As String
             Try
                 ' When the selected key matches this value, DeleteEarlierPageFiles runs and the key is replaced
                 ' before the path is built.
-                If CType(a, FrmValuationScreen)._selectedKey = DirectCast(StringTable.ReadTextAt10Len2(), String) Then
-                    CType(a, FrmValuationScreen).DeleteEarlierPageFiles()
-                    CType(a, FrmValuationScreen)._selectedKey = DirectCast(StringTable.ReadTextAt1378Len2(), String)
+                If CType(screen, FrmValuationScreen)._selectedKey = DirectCast(StringTable.ReadTextAt10Len2(), String) Then
+                    CType(screen, FrmValuationScreen).DeleteEarlierPageFiles()
+                    CType(screen, FrmValuationScreen)._selectedKey = DirectCast(StringTable.ReadTextAt1378Len2(), String)
                 End If
 
-                absolutepath = System.AppDomain.CurrentDomain.BaseDirectory & DirectCast(StringTable.ReadTextAt86784Len44(), String) & CType(a, FrmValuationScreen).ValuationKey
+                absolutepath = System.AppDomain.CurrentDomain.BaseDirectory & DirectCast(StringTable.ReadTextAt86784Len44(), String) & CType(screen, FrmValuationScreen).ValuationKey
 
                 Try
-                    CType(a, FrmValuationScreen).AnnotationControl.Graphics_WriteXML(absolutepath & DirectCast(StringTable.ReadTextAt26684Len8(), String))
+                    CType(screen, FrmValuationScreen).AnnotationControl.Graphics_WriteXML(absolutepath & DirectCast(StringTable.ReadTextAt26684Len8(), String))
                     ' Any earlier encrypted copy is deleted first so the new output replaces it.
                     If System.IO.File.Exists(absolutepath & DirectCast(StringTable.ReadTextAt62092Len8(), String)) Then
                         System.IO.File.Delete(absolutepath & DirectCast(StringTable.ReadTextAt62092Len8(), String))
@@ -58,11 +58,11 @@ Partial Public Class FrmValuationScreen
                     ' handler logs the error instead.
                     Dim href As String = absolutepath & DirectCast(StringTable.ReadTextAt26684Len8(), String)
                     IO.File.Delete(href)
-                    CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & DirectCast(StringTable.ReadTextAt34960Len98(), String) & ex.Message)
+                    CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & DirectCast(StringTable.ReadTextAt34960Len98(), String) & ex.Message)
                 End Try
 
             Catch ex As Exception
-                CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & DirectCast(StringTable.ReadTextAt34960Len98(), String) & ex.Message)
+                CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & DirectCast(StringTable.ReadTextAt34960Len98(), String) & ex.Message)
             End Try
         End Sub
     End Class

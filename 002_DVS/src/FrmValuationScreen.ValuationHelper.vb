@@ -16,19 +16,19 @@ Partial Public Class FrmValuationScreen
     Inherits Form
 
     Partial Friend Class ValuationHelper
-        Friend Shared Sub RepaintPictureBoxes(ByVal a As Object)
+        Friend Shared Sub RepaintPictureBoxes(ByVal screen As Object)
             Try
                 ' One Try wraps the whole loop, so the first failure, such as an item that is not
                 ' a PictureBox, stops the repaint of every later item.
-                For pictureboxindex = 0 To CType(a, FrmValuationScreen)._pendingItems.Count - 1
+                For pictureboxindex = 0 To CType(screen, FrmValuationScreen)._pendingItems.Count - 1
                     Dim pic As New PictureBox
-                    pic = CType(CType(a, FrmValuationScreen)._pendingItems(pictureboxindex), PictureBox)
+                    pic = CType(CType(screen, FrmValuationScreen)._pendingItems(pictureboxindex), PictureBox)
                     ' The handler is called directly with a Graphics from CreateGraphics and an
                     ' empty rectangle, so e.ClipRectangle carries no area here.
-                    CType(a, FrmValuationScreen).AnnotationControl.pictureBox_Paint(pic, New PaintEventArgs(pic.CreateGraphics, New Rectangle))
+                    CType(screen, FrmValuationScreen).AnnotationControl.pictureBox_Paint(pic, New PaintEventArgs(pic.CreateGraphics, New Rectangle))
                 Next
             Catch ex As Exception
-                CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt82746Length68() & ex.Message)
+                CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt82746Length68() & ex.Message)
             End Try
         End Sub
 
@@ -37,7 +37,7 @@ Partial Public Class FrmValuationScreen
         ''' any other value returns False without touching the database. An empty fieldname makes
         ''' Substring throw, and any exception also returns False.
         ''' </summary>
-        Friend Shared Function LoadMarkDetails(ByVal a As Object, ByVal fieldname As String) As Boolean
+        Friend Shared Function LoadMarkDetails(ByVal screen As Object, ByVal fieldname As String) As Boolean
             Try
                 Dim action = fieldname.Substring(Len(fieldname) - 1)
                 Dim ds As New DataSet
@@ -51,14 +51,14 @@ Partial Public Class FrmValuationScreen
                     Dim Mtable As TableLayoutPanel
                     ' The second child of PBmarkdetails must be the TableLayoutPanel that holds
                     ' the mark boxes.
-                    Mtable = CType(a, FrmValuationScreen).PBmarkdetails.Controls(1)
-                    CType(a, FrmValuationScreen)._valuation2.OpenConnection()
-                    CType(a, FrmValuationScreen)._command.Parameters.Clear()
-                    CType(a, FrmValuationScreen)._command.CommandType = CommandType.StoredProcedure
-                    CType(a, FrmValuationScreen)._command.CommandText = StringTable.DecodeStringAt72578Length58()
-                    CType(a, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt87666Len10(), CType(a, FrmValuationScreen).strasid)
-                    lAdapter.SelectCommand = CType(a, FrmValuationScreen)._command
-                    CType(a, FrmValuationScreen)._command.Connection = CType(a, FrmValuationScreen)._valuation2.sqlcon
+                    Mtable = CType(screen, FrmValuationScreen).PBmarkdetails.Controls(1)
+                    CType(screen, FrmValuationScreen)._valuation2.OpenConnection()
+                    CType(screen, FrmValuationScreen)._command.Parameters.Clear()
+                    CType(screen, FrmValuationScreen)._command.CommandType = CommandType.StoredProcedure
+                    CType(screen, FrmValuationScreen)._command.CommandText = StringTable.DecodeStringAt72578Length58()
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt87666Len10(), CType(screen, FrmValuationScreen).strasid)
+                    lAdapter.SelectCommand = CType(screen, FrmValuationScreen)._command
+                    CType(screen, FrmValuationScreen)._command.Connection = CType(screen, FrmValuationScreen)._valuation2.sqlcon
                     lAdapter.Fill(ds, StringTable.ReadTextAt2650Len10())
                     For k = 0 To Mtable.Controls.Count - 1
 
@@ -71,7 +71,7 @@ Partial Public Class FrmValuationScreen
                             ' Column 3 of each row is the mark, and the same value is shown in the
                             ' tooltip.
                             txtmrk.Text = ds.Tables(0).Rows(markcolnumber)(3).ToString
-                            CType(a, FrmValuationScreen).ToolTip1.SetToolTip(txtmrk, StringTable.DecodeStringAt19290Length22() & ds.Tables(0).Rows(markcolnumber)(3).ToString)
+                            CType(screen, FrmValuationScreen).ToolTip1.SetToolTip(txtmrk, StringTable.DecodeStringAt19290Length22() & ds.Tables(0).Rows(markcolnumber)(3).ToString)
                             Dim dur As Double = 0
                             'getting editing rights if moderator to edit all marks
                             If UCase(Valuation.strEditAllMarksAtModeration = StringTable.ReadTextAt10Len2()) And UCase(Valuation.strroleid) = Valuation.strReviwerlogin Then
@@ -86,12 +86,12 @@ Partial Public Class FrmValuationScreen
 
                             End If
                             ' get editing rights for recheking questions at moderation 
-                            If UCase(Valuation.strEnableRecheckingQuestions = StringTable.ReadTextAt1378Len2()) And Valuation.strEditLevelofRecheckingQuestionMarks.Split(",").Contains(CType(a, FrmValuationScreen).ValuationKey.Substring(20, 2)) Then
+                            If UCase(Valuation.strEnableRecheckingQuestions = StringTable.ReadTextAt1378Len2()) And Valuation.strEditLevelofRecheckingQuestionMarks.Split(",").Contains(CType(screen, FrmValuationScreen).ValuationKey.Substring(20, 2)) Then
                                 Dim drlevelsecAttempted() As DataRow
 
                                 ' ValuationKey and txtmrk.Tag are placed into the filter text as
                                 ' they stand. Any matching row unlocks the box.
-                                drlevelsecAttempted = CType(a, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt8400Len50()).Select(StringTable.ReadTextAt78102Len16() & CType(a, FrmValuationScreen).ValuationKey & StringTable.ReadTextAt89080Len22() & txtmrk.Tag & StringTable.ReadTextAt784Len2())
+                                drlevelsecAttempted = CType(screen, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt8400Len50()).Select(StringTable.ReadTextAt78102Len16() & CType(screen, FrmValuationScreen).ValuationKey & StringTable.ReadTextAt89080Len22() & txtmrk.Tag & StringTable.ReadTextAt784Len2())
                                 If drlevelsecAttempted.Length > 0 Then
                                     txtmrk.Enabled = True
                                 Else
@@ -113,17 +113,17 @@ Partial Public Class FrmValuationScreen
                         End If
                     Next
 
-                    CType(a, FrmValuationScreen).lblObtainedmark.Text = Convert.ToString(totalduration)
+                    CType(screen, FrmValuationScreen).lblObtainedmark.Text = Convert.ToString(totalduration)
                     Return True
                 Else
                     Return False
                 End If
 
             Catch ex As Exception
-                CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt70420Length26() & ex.Message)
+                CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt70420Length26() & ex.Message)
             Finally
-                If CType(a, FrmValuationScreen)._valuation2.sqlcon.State = ConnectionState.Open Then
-                    CType(a, FrmValuationScreen)._valuation2.CloseConnection()
+                If CType(screen, FrmValuationScreen)._valuation2.sqlcon.State = ConnectionState.Open Then
+                    CType(screen, FrmValuationScreen)._valuation2.CloseConnection()
                 End If
             End Try
         End Function
@@ -133,72 +133,72 @@ Partial Public Class FrmValuationScreen
         ''' only when no file for strQPID exists yet. Returns Nothing when an exception reaches the
         ''' outer handler.
         ''' </summary>
-        Friend Shared Function CacheQuestionFile(ByVal a As Object)
+        Friend Shared Function CacheQuestionFile(ByVal screen As Object)
             Try
-                CType(a, FrmValuationScreen)._answerFolder = AppDomain.CurrentDomain.BaseDirectory
-                CType(a, FrmValuationScreen)._answerFolder = CType(a, FrmValuationScreen)._answerFolder & StringTable.DecodeStringAt10718Length18()
-                If Not File.Exists(CType(a, FrmValuationScreen)._answerFolder & StringTable.ReadTextAt5074Len2() & CType(a, FrmValuationScreen).strQPID & StringTable.DecodeStringAt74698Length8()) Then
+                CType(screen, FrmValuationScreen)._answerFolder = AppDomain.CurrentDomain.BaseDirectory
+                CType(screen, FrmValuationScreen)._answerFolder = CType(screen, FrmValuationScreen)._answerFolder & StringTable.DecodeStringAt10718Length18()
+                If Not File.Exists(CType(screen, FrmValuationScreen)._answerFolder & StringTable.ReadTextAt5074Len2() & CType(screen, FrmValuationScreen).strQPID & StringTable.DecodeStringAt74698Length8()) Then
                     'code for download answer copy
-                    CType(a, FrmValuationScreen)._valuation2.OpenConnection()
-                    CType(a, FrmValuationScreen)._command.Parameters.Clear()
-                    CType(a, FrmValuationScreen)._command.CommandType = CommandType.StoredProcedure
-                    CType(a, FrmValuationScreen)._command.CommandText = StringTable.DecodeStringAt57626Length68()
-                    CType(a, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt85808Len10(), CType(a, FrmValuationScreen).strQPID)
-                    CType(a, FrmValuationScreen)._dataAdapter.SelectCommand = CType(a, FrmValuationScreen)._command
-                    CType(a, FrmValuationScreen)._command.Connection = CType(a, FrmValuationScreen)._valuation2.sqlcon
-                    CType(a, FrmValuationScreen)._dataReader = CType(a, FrmValuationScreen)._command.ExecuteReader()
-                    Do While CType(a, FrmValuationScreen)._dataReader.Read()
+                    CType(screen, FrmValuationScreen)._valuation2.OpenConnection()
+                    CType(screen, FrmValuationScreen)._command.Parameters.Clear()
+                    CType(screen, FrmValuationScreen)._command.CommandType = CommandType.StoredProcedure
+                    CType(screen, FrmValuationScreen)._command.CommandText = StringTable.DecodeStringAt57626Length68()
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt85808Len10(), CType(screen, FrmValuationScreen).strQPID)
+                    CType(screen, FrmValuationScreen)._dataAdapter.SelectCommand = CType(screen, FrmValuationScreen)._command
+                    CType(screen, FrmValuationScreen)._command.Connection = CType(screen, FrmValuationScreen)._valuation2.sqlcon
+                    CType(screen, FrmValuationScreen)._dataReader = CType(screen, FrmValuationScreen)._command.ExecuteReader()
+                    Do While CType(screen, FrmValuationScreen)._dataReader.Read()
 
-                        CType(a, FrmValuationScreen)._errorMessage = CType(a, FrmValuationScreen)._answerFolder & StringTable.ReadTextAt5074Len2() & CType(a, FrmValuationScreen).strQPID & StringTable.DecodeStringAt74698Length8()
-                        CType(a, FrmValuationScreen)._fileStream = New FileStream(CType(a, FrmValuationScreen)._errorMessage, FileMode.OpenOrCreate, FileAccess.Write)
-                        CType(a, FrmValuationScreen)._binaryWriter = New BinaryWriter(CType(a, FrmValuationScreen)._fileStream)
+                        CType(screen, FrmValuationScreen)._errorMessage = CType(screen, FrmValuationScreen)._answerFolder & StringTable.ReadTextAt5074Len2() & CType(screen, FrmValuationScreen).strQPID & StringTable.DecodeStringAt74698Length8()
+                        CType(screen, FrmValuationScreen)._fileStream = New FileStream(CType(screen, FrmValuationScreen)._errorMessage, FileMode.OpenOrCreate, FileAccess.Write)
+                        CType(screen, FrmValuationScreen)._binaryWriter = New BinaryWriter(CType(screen, FrmValuationScreen)._fileStream)
                         Dim Bytesread2 As Long = 0
                         Dim Startindex2 As Long = 0
                         Try
                             ' Passing Nothing as the buffer makes GetBytes return the field's
                             ' total length, so Buffer2 is the size of the whole file and the first
                             ' read asks for all of it.
-                            Dim Buffer2 As Integer = CInt(CType(a, FrmValuationScreen)._dataReader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue))
+                            Dim Buffer2 As Integer = CInt(CType(screen, FrmValuationScreen)._dataReader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue))
                             Dim File2 As Byte() = New Byte(Buffer2) {}
-                            Bytesread2 = CType(a, FrmValuationScreen)._dataReader.GetBytes(0, Startindex2, File2, 0, Buffer2)
+                            Bytesread2 = CType(screen, FrmValuationScreen)._dataReader.GetBytes(0, Startindex2, File2, 0, Buffer2)
 
                             Do While (Bytesread2 = Buffer2)
 
-                                CType(a, FrmValuationScreen)._binaryWriter.Write(File2)
-                                CType(a, FrmValuationScreen)._binaryWriter.Flush()
+                                CType(screen, FrmValuationScreen)._binaryWriter.Write(File2)
+                                CType(screen, FrmValuationScreen)._binaryWriter.Flush()
                                 Startindex2 = Startindex2 + Buffer2
 
-                                Bytesread2 = CType(a, FrmValuationScreen)._dataReader.GetBytes(0, Startindex2, File2, 0, Buffer2)
+                                Bytesread2 = CType(screen, FrmValuationScreen)._dataReader.GetBytes(0, Startindex2, File2, 0, Buffer2)
 
                             Loop
 
-                            CType(a, FrmValuationScreen)._binaryWriter.Write(File2, 0, CInt(Bytesread2))
-                            CType(a, FrmValuationScreen)._binaryWriter.Flush()
-                            CType(a, FrmValuationScreen)._binaryWriter.Close()
+                            CType(screen, FrmValuationScreen)._binaryWriter.Write(File2, 0, CInt(Bytesread2))
+                            CType(screen, FrmValuationScreen)._binaryWriter.Flush()
+                            CType(screen, FrmValuationScreen)._binaryWriter.Close()
                         Catch ex As Exception
 
                             ' _errorMessage stays set, so the caller still receives the path after
                             ' a failed copy.
-                            CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt67320Length40() & ex.Message)
-                            CType(a, FrmValuationScreen)._binaryWriter.Close()
-                            CType(a, FrmValuationScreen)._answerFilePath = Nothing
+                            CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt67320Length40() & ex.Message)
+                            CType(screen, FrmValuationScreen)._binaryWriter.Close()
+                            CType(screen, FrmValuationScreen)._answerFilePath = Nothing
                             Exit Do
 
                         End Try
                     Loop
-                    CType(a, FrmValuationScreen)._dataReader.Close()
+                    CType(screen, FrmValuationScreen)._dataReader.Close()
 
                     'end of code for download answer copy
                 Else
-                    CType(a, FrmValuationScreen)._errorMessage = CType(a, FrmValuationScreen)._answerFolder & StringTable.ReadTextAt5074Len2() & CType(a, FrmValuationScreen).strQPID & StringTable.DecodeStringAt74698Length8()
+                    CType(screen, FrmValuationScreen)._errorMessage = CType(screen, FrmValuationScreen)._answerFolder & StringTable.ReadTextAt5074Len2() & CType(screen, FrmValuationScreen).strQPID & StringTable.DecodeStringAt74698Length8()
 
                 End If
-                Return CType(a, FrmValuationScreen)._errorMessage
+                Return CType(screen, FrmValuationScreen)._errorMessage
             Catch ex As Exception
-                CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt67320Length40() & ex.Message)
+                CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt67320Length40() & ex.Message)
             Finally
-                If CType(a, FrmValuationScreen)._valuation2.sqlcon.State = ConnectionState.Open Then
-                    CType(a, FrmValuationScreen)._valuation2.CloseConnection()
+                If CType(screen, FrmValuationScreen)._valuation2.sqlcon.State = ConnectionState.Open Then
+                    CType(screen, FrmValuationScreen)._valuation2.CloseConnection()
                 End If
             End Try
         End Function
@@ -206,58 +206,58 @@ Partial Public Class FrmValuationScreen
         ''' Always returns Nothing. Its results are the decrypted file next to the cached one, plus
         ''' outfile, _reportPath and the PDF viewer state.
         ''' </summary>
-        Friend Shared Function DecryptAndShowPdf(ByVal a As Object)
+        Friend Shared Function DecryptAndShowPdf(ByVal screen As Object)
             Try
                 'START  getting pdf file from server
-                If Not Directory.Exists(CType(a, FrmValuationScreen).getfolderpathforvaluation() & StringTable.ReadTextAt5074Len2() & StringTable.ReadTextAt1492Len16()) Then
-                    Directory.CreateDirectory(CType(a, FrmValuationScreen).getfolderpathforvaluation() & StringTable.ReadTextAt5074Len2() & StringTable.ReadTextAt1492Len16())
+                If Not Directory.Exists(CType(screen, FrmValuationScreen).getfolderpathforvaluation() & StringTable.ReadTextAt5074Len2() & StringTable.ReadTextAt1492Len16()) Then
+                    Directory.CreateDirectory(CType(screen, FrmValuationScreen).getfolderpathforvaluation() & StringTable.ReadTextAt5074Len2() & StringTable.ReadTextAt1492Len16())
                 End If
 
-                Dim strfnewPath As String = CType(a, FrmValuationScreen).getQuestionFile()
+                Dim strfnewPath As String = CType(screen, FrmValuationScreen).getQuestionFile()
                 Dim strfPath As String = strfnewPath
                 ' Errors in this block are caught without logging, and the display step in Finally
                 ' runs either way.
                 Try
 
-                    CType(a, FrmValuationScreen).getQuestionFile()
+                    CType(screen, FrmValuationScreen).getQuestionFile()
                     ' outfile is the cached path without its extension, and the decrypted copy is
                     ' written to outfile plus the extension for its type. If the extension is not
                     ' found, LastIndexOf gives -1 and Substring throws.
                     Dim index As Integer = strfPath.LastIndexOf(StringTable.DecodeStringAt74698Length8())
-                    CType(a, FrmValuationScreen).outfile = strfnewPath.Substring(0, index)
+                    CType(screen, FrmValuationScreen).outfile = strfnewPath.Substring(0, index)
 
-                    CType(a, FrmValuationScreen)._valuation2.OpenConnection()
-                    CType(a, FrmValuationScreen)._command.Parameters.Clear()
-                    CType(a, FrmValuationScreen)._command.CommandType = CommandType.Text
+                    CType(screen, FrmValuationScreen)._valuation2.OpenConnection()
+                    CType(screen, FrmValuationScreen)._command.Parameters.Clear()
+                    CType(screen, FrmValuationScreen)._command.CommandType = CommandType.Text
 
                     ' Single quotes in strQPID are doubled so the value stays inside the quoted
                     ' literal of the query text.
-                    CType(a, FrmValuationScreen)._command.CommandText = StringTable.DecodeStringAt66306Length108() & Replace(CType(a, FrmValuationScreen).strQPID, "'", "''") & StringTable.ReadTextAt784Len2()
-                    CType(a, FrmValuationScreen)._dataAdapter.SelectCommand = CType(a, FrmValuationScreen)._command
-                    CType(a, FrmValuationScreen)._command.Connection = CType(a, FrmValuationScreen)._valuation2.sqlcon
+                    CType(screen, FrmValuationScreen)._command.CommandText = StringTable.DecodeStringAt66306Length108() & Replace(CType(screen, FrmValuationScreen).strQPID, "'", "''") & StringTable.ReadTextAt784Len2()
+                    CType(screen, FrmValuationScreen)._dataAdapter.SelectCommand = CType(screen, FrmValuationScreen)._command
+                    CType(screen, FrmValuationScreen)._command.Connection = CType(screen, FrmValuationScreen)._valuation2.sqlcon
 
                     ' Fill adds rows to an existing table, so the table is emptied first to make
                     ' row 0 the result of this query.
-                    If CType(a, FrmValuationScreen)._dataSet.Tables.Contains(StringTable.ReadTextAt63392Len30()) Then
-                        CType(a, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt63392Len30()).Clear()
+                    If CType(screen, FrmValuationScreen)._dataSet.Tables.Contains(StringTable.ReadTextAt63392Len30()) Then
+                        CType(screen, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt63392Len30()).Clear()
                     End If
 
-                    CType(a, FrmValuationScreen)._dataAdapter.Fill(CType(a, FrmValuationScreen)._dataSet, StringTable.ReadTextAt63392Len30())
-                    If CType(a, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows.Count <> 0 Then
+                    CType(screen, FrmValuationScreen)._dataAdapter.Fill(CType(screen, FrmValuationScreen)._dataSet, StringTable.ReadTextAt63392Len30())
+                    If CType(screen, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows.Count <> 0 Then
                         ' Column 0 is passed to DecryptFile as its key argument, and column 1
                         ' picks which file type is decrypted and shown.
-                        Dim originalhashvalue As String = CType(a, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(0)(0).ToString.Trim
+                        Dim originalhashvalue As String = CType(screen, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(0)(0).ToString.Trim
                         ' _reportPath is Shared, so it outlives this call and is seen by every
                         ' form. The display step in Finally reads it even when this call failed
                         ' before assigning it, and then acts on the value from an earlier call. If
                         ' it was never set, ToLower throws and the error is logged.
-                        FrmValuationScreen._reportPath = CType(a, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(0)(1).ToString.Trim
+                        FrmValuationScreen._reportPath = CType(screen, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(0)(1).ToString.Trim
 
                         If FrmValuationScreen._reportPath.ToLower = StringTable.ReadTextAt72302Len8() Then
-                            CryptoHelp.DecryptFile(strfnewPath, CType(a, FrmValuationScreen).outfile & StringTable.DecodeStringAt74370Length8(), originalhashvalue)
+                            CryptoHelp.DecryptFile(strfnewPath, CType(screen, FrmValuationScreen).outfile & StringTable.DecodeStringAt74370Length8(), originalhashvalue)
                         ElseIf FrmValuationScreen._reportPath.ToLower = StringTable.ReadTextAt79560Len8() Then
                             If File.Exists(strfnewPath) Then
-                                CryptoHelp.DecryptFile(strfnewPath, CType(a, FrmValuationScreen).outfile & StringTable.ReadTextAt79560Len8(), originalhashvalue)
+                                CryptoHelp.DecryptFile(strfnewPath, CType(screen, FrmValuationScreen).outfile & StringTable.ReadTextAt79560Len8(), originalhashvalue)
                             End If
 
 
@@ -277,11 +277,11 @@ Partial Public Class FrmValuationScreen
 
                             ' The viewer source is set only once. When it already has one, the
                             ' viewer is hidden instead of being pointed at the new file.
-                            If CType(a, FrmValuationScreen).AxAcroPDF2.src Is Nothing Then
-                                CType(a, FrmValuationScreen).AxAcroPDF2.src = CType(a, FrmValuationScreen).outfile & StringTable.ReadTextAt79560Len8()
-                                CType(a, FrmValuationScreen).AxAcroPDF2.setShowToolbar(False)
+                            If CType(screen, FrmValuationScreen).AxAcroPDF2.src Is Nothing Then
+                                CType(screen, FrmValuationScreen).AxAcroPDF2.src = CType(screen, FrmValuationScreen).outfile & StringTable.ReadTextAt79560Len8()
+                                CType(screen, FrmValuationScreen).AxAcroPDF2.setShowToolbar(False)
                             Else
-                                CType(a, FrmValuationScreen).AxAcroPDF2.Visible = False
+                                CType(screen, FrmValuationScreen).AxAcroPDF2.Visible = False
 
                             End If
                         End If
@@ -289,52 +289,52 @@ Partial Public Class FrmValuationScreen
 
                     Catch ex As Exception
 
-                        CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt86738Length46() & ex.Message)
+                        CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt86738Length46() & ex.Message)
                     End Try
 
                 End Try
             Catch ex As Exception
 
-                CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt62766Length42() & ex.Message)
+                CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt62766Length42() & ex.Message)
 
             Finally
-                If CType(a, FrmValuationScreen)._valuation2.sqlcon.State = ConnectionState.Open Then
-                    CType(a, FrmValuationScreen)._valuation2.CloseConnection()
+                If CType(screen, FrmValuationScreen)._valuation2.sqlcon.State = ConnectionState.Open Then
+                    CType(screen, FrmValuationScreen)._valuation2.CloseConnection()
                 End If
             End Try
 
         End Function
-        Friend Shared Sub SetAnswerTable(ByVal a As Object, ByVal lTable As DataTable)
-            CType(a, FrmValuationScreen).AnswerTable = lTable
+        Friend Shared Sub SetAnswerTable(ByVal screen As Object, ByVal lTable As DataTable)
+            CType(screen, FrmValuationScreen).AnswerTable = lTable
         End Sub
 
-        Friend Shared Function LoadOfflineQuestionMark(ByVal a As Object, ByVal fieldname As String, ByVal markString As String)
+        Friend Shared Function LoadOfflineQuestionMark(ByVal screen As Object, ByVal fieldname As String, ByVal markString As String)
             Try
 
                 ' fieldname must have at least three "@"-separated parts, or indexing throws and
                 ' Nothing is returned. Example: "Q7@S2@F" gives question "Q7", section "S2" and
                 ' flag "F".
-                CType(a, FrmValuationScreen)._pageIds = fieldname.Split("@")
-                CType(a, FrmValuationScreen).strQsectionid = CType(a, FrmValuationScreen)._pageIds(1).Trim
-                CType(a, FrmValuationScreen).strQuestionid = CType(a, FrmValuationScreen)._pageIds(0).Trim
-                CType(a, FrmValuationScreen).strQflag = CType(a, FrmValuationScreen)._pageIds(2).Trim
-                If CType(a, FrmValuationScreen).strQflag = StringTable.ReadTextAt13946Len2() Or CType(a, FrmValuationScreen).strQflag = StringTable.ReadTextAt0Len2() Then
-                    Dim qNumber As String = CType(a, FrmValuationScreen)._questionNumber.getquestionnumber(markString, CType(a, FrmValuationScreen)._pageIds(2).Trim)
+                CType(screen, FrmValuationScreen)._pageIds = fieldname.Split("@")
+                CType(screen, FrmValuationScreen).strQsectionid = CType(screen, FrmValuationScreen)._pageIds(1).Trim
+                CType(screen, FrmValuationScreen).strQuestionid = CType(screen, FrmValuationScreen)._pageIds(0).Trim
+                CType(screen, FrmValuationScreen).strQflag = CType(screen, FrmValuationScreen)._pageIds(2).Trim
+                If CType(screen, FrmValuationScreen).strQflag = StringTable.ReadTextAt13946Len2() Or CType(screen, FrmValuationScreen).strQflag = StringTable.ReadTextAt0Len2() Then
+                    Dim qNumber As String = CType(screen, FrmValuationScreen)._questionNumber.getquestionnumber(markString, CType(screen, FrmValuationScreen)._pageIds(2).Trim)
 
                     ' This clears every table in _dataSet, not just this one. If the encrypted XML
                     ' file below is missing, _dataSet is not reloaded and the table lookup that
                     ' follows can fail.
-                    If CType(a, FrmValuationScreen)._dataSet.Tables.Contains(StringTable.ReadTextAt1272Len18()) Then
-                        CType(a, FrmValuationScreen)._dataSet.Tables.Clear()
+                    If CType(screen, FrmValuationScreen)._dataSet.Tables.Contains(StringTable.ReadTextAt1272Len18()) Then
+                        CType(screen, FrmValuationScreen)._dataSet.Tables.Clear()
                     End If
                     Dim ds As New DataSet
                     Dim path As String = System.AppDomain.CurrentDomain.BaseDirectory & StringTable.DecodeStringAt46594Length36()
                     If (File.Exists(path)) Then
-                        CType(a, FrmValuationScreen)._dataSet = CType(a, FrmValuationScreen)._xmlEncryptor.ReadEncryptedXML(path)
+                        CType(screen, FrmValuationScreen)._dataSet = CType(screen, FrmValuationScreen)._xmlEncryptor.ReadEncryptedXML(path)
                     End If
-                    If CType(a, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt87358Len12()).Rows.Count > 0 Then
+                    If CType(screen, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt87358Len12()).Rows.Count > 0 Then
 
-                        Dim drLength() As DataRow = CType(a, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt87358Len12()).Select(StringTable.ReadTextAt24674Len12() & CType(a, FrmValuationScreen).strQPID & StringTable.ReadTextAt45358Len36() & CType(a, FrmValuationScreen).strQuestionid & StringTable.ReadTextAt44514Len34() & qNumber & StringTable.ReadTextAt784Len2())
+                        Dim drLength() As DataRow = CType(screen, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt87358Len12()).Select(StringTable.ReadTextAt24674Len12() & CType(screen, FrmValuationScreen).strQPID & StringTable.ReadTextAt45358Len36() & CType(screen, FrmValuationScreen).strQuestionid & StringTable.ReadTextAt44514Len34() & qNumber & StringTable.ReadTextAt784Len2())
 
 
                         If drLength.Length > 0 Then
@@ -342,17 +342,17 @@ Partial Public Class FrmValuationScreen
                             ' table. With no matching row, or with a flag outside the two handled
                             ' values, _zoomFactor keeps its earlier value and that value is
                             ' returned.
-                            CType(a, FrmValuationScreen)._zoomFactor = CType(drLength(0)(StringTable.ReadTextAt87358Len12()), Integer)
+                            CType(screen, FrmValuationScreen)._zoomFactor = CType(drLength(0)(StringTable.ReadTextAt87358Len12()), Integer)
                         End If
 
                     End If
                 End If
-                Return CType(a, FrmValuationScreen)._zoomFactor
+                Return CType(screen, FrmValuationScreen)._zoomFactor
             Catch ex As Exception
-                CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt43540Len40() & ex.Message)
+                CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt43540Len40() & ex.Message)
             Finally
-                If CType(a, FrmValuationScreen)._valuation2.sqlcon.State = ConnectionState.Open Then
-                    CType(a, FrmValuationScreen)._valuation2.CloseConnection()
+                If CType(screen, FrmValuationScreen)._valuation2.sqlcon.State = ConnectionState.Open Then
+                    CType(screen, FrmValuationScreen)._valuation2.CloseConnection()
                 End If
             End Try
 
@@ -364,50 +364,50 @@ Partial Public Class FrmValuationScreen
         ''' the question number as a fourth parameter; other flags call a different procedure with
         ''' three parameters.
         ''' </summary>
-        Friend Shared Function LoadQuestionMark(ByVal a As Object, ByVal fieldname As String, ByVal markString As String)
+        Friend Shared Function LoadQuestionMark(ByVal screen As Object, ByVal fieldname As String, ByVal markString As String)
             Try
-                CType(a, FrmValuationScreen)._pageIds = fieldname.Split("@")
-                CType(a, FrmValuationScreen).strQsectionid = CType(a, FrmValuationScreen)._pageIds(1).Trim
-                CType(a, FrmValuationScreen).strQuestionid = CType(a, FrmValuationScreen)._pageIds(0).Trim
-                CType(a, FrmValuationScreen).strQflag = CType(a, FrmValuationScreen)._pageIds(2).Trim
-                If CType(a, FrmValuationScreen).strQflag = StringTable.ReadTextAt13946Len2() Or CType(a, FrmValuationScreen).strQflag = StringTable.ReadTextAt0Len2() Then
-                    Dim qNumber As String = CType(a, FrmValuationScreen)._questionNumber.getquestionnumber(markString, CType(a, FrmValuationScreen)._pageIds(2).Trim)
-                    CType(a, FrmValuationScreen)._valuation2.OpenConnection()
-                    CType(a, FrmValuationScreen)._command.Parameters.Clear()
-                    CType(a, FrmValuationScreen)._command.CommandType = CommandType.StoredProcedure
-                    CType(a, FrmValuationScreen)._command.CommandText = StringTable.ReadTextAt8888Len78()
-                    CType(a, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt85808Len10(), CType(a, FrmValuationScreen).strQPID)
-                    CType(a, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt79906Len22(), CType(a, FrmValuationScreen)._pageIds(1).Trim)
-                    CType(a, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt40662Len8(), CType(a, FrmValuationScreen)._pageIds(0).Trim)
-                    CType(a, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt40496Len20(), qNumber)
-                    CType(a, FrmValuationScreen)._dataAdapter.SelectCommand = CType(a, FrmValuationScreen)._command
-                    CType(a, FrmValuationScreen)._command.Connection = CType(a, FrmValuationScreen)._valuation2.sqlcon
+                CType(screen, FrmValuationScreen)._pageIds = fieldname.Split("@")
+                CType(screen, FrmValuationScreen).strQsectionid = CType(screen, FrmValuationScreen)._pageIds(1).Trim
+                CType(screen, FrmValuationScreen).strQuestionid = CType(screen, FrmValuationScreen)._pageIds(0).Trim
+                CType(screen, FrmValuationScreen).strQflag = CType(screen, FrmValuationScreen)._pageIds(2).Trim
+                If CType(screen, FrmValuationScreen).strQflag = StringTable.ReadTextAt13946Len2() Or CType(screen, FrmValuationScreen).strQflag = StringTable.ReadTextAt0Len2() Then
+                    Dim qNumber As String = CType(screen, FrmValuationScreen)._questionNumber.getquestionnumber(markString, CType(screen, FrmValuationScreen)._pageIds(2).Trim)
+                    CType(screen, FrmValuationScreen)._valuation2.OpenConnection()
+                    CType(screen, FrmValuationScreen)._command.Parameters.Clear()
+                    CType(screen, FrmValuationScreen)._command.CommandType = CommandType.StoredProcedure
+                    CType(screen, FrmValuationScreen)._command.CommandText = StringTable.ReadTextAt8888Len78()
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt85808Len10(), CType(screen, FrmValuationScreen).strQPID)
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt79906Len22(), CType(screen, FrmValuationScreen)._pageIds(1).Trim)
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt40662Len8(), CType(screen, FrmValuationScreen)._pageIds(0).Trim)
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt40496Len20(), qNumber)
+                    CType(screen, FrmValuationScreen)._dataAdapter.SelectCommand = CType(screen, FrmValuationScreen)._command
+                    CType(screen, FrmValuationScreen)._command.Connection = CType(screen, FrmValuationScreen)._valuation2.sqlcon
                     ' ExecuteScalar returns the first column of the first row, or Nothing when
                     ' there are no rows.
-                    CType(a, FrmValuationScreen)._zoomFactor = CType(a, FrmValuationScreen)._command.ExecuteScalar
+                    CType(screen, FrmValuationScreen)._zoomFactor = CType(screen, FrmValuationScreen)._command.ExecuteScalar
                 Else
-                    CType(a, FrmValuationScreen)._valuation2.OpenConnection()
-                    CType(a, FrmValuationScreen)._command.Parameters.Clear()
-                    CType(a, FrmValuationScreen)._command.CommandType = CommandType.StoredProcedure
-                    CType(a, FrmValuationScreen)._command.CommandText = StringTable.ReadTextAt8888Len74()
-                    CType(a, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt85808Len10(), CType(a, FrmValuationScreen).strQPID)
-                    CType(a, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt79906Len22(), CType(a, FrmValuationScreen)._pageIds(1).Trim)
-                    CType(a, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt40662Len8(), CType(a, FrmValuationScreen)._pageIds(0).Trim)
-                    CType(a, FrmValuationScreen)._dataAdapter.SelectCommand = CType(a, FrmValuationScreen)._command
-                    CType(a, FrmValuationScreen)._command.Connection = CType(a, FrmValuationScreen)._valuation2.sqlcon
-                    CType(a, FrmValuationScreen)._zoomFactor = CType(a, FrmValuationScreen)._command.ExecuteScalar
+                    CType(screen, FrmValuationScreen)._valuation2.OpenConnection()
+                    CType(screen, FrmValuationScreen)._command.Parameters.Clear()
+                    CType(screen, FrmValuationScreen)._command.CommandType = CommandType.StoredProcedure
+                    CType(screen, FrmValuationScreen)._command.CommandText = StringTable.ReadTextAt8888Len74()
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt85808Len10(), CType(screen, FrmValuationScreen).strQPID)
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt79906Len22(), CType(screen, FrmValuationScreen)._pageIds(1).Trim)
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt40662Len8(), CType(screen, FrmValuationScreen)._pageIds(0).Trim)
+                    CType(screen, FrmValuationScreen)._dataAdapter.SelectCommand = CType(screen, FrmValuationScreen)._command
+                    CType(screen, FrmValuationScreen)._command.Connection = CType(screen, FrmValuationScreen)._valuation2.sqlcon
+                    CType(screen, FrmValuationScreen)._zoomFactor = CType(screen, FrmValuationScreen)._command.ExecuteScalar
                 End If
-                Return CType(a, FrmValuationScreen)._zoomFactor
+                Return CType(screen, FrmValuationScreen)._zoomFactor
             Catch ex As Exception
-                CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt43540Len40() & ex.Message)
+                CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt43540Len40() & ex.Message)
             Finally
-                If CType(a, FrmValuationScreen)._valuation2.sqlcon.State = ConnectionState.Open Then
-                    CType(a, FrmValuationScreen)._valuation2.CloseConnection()
+                If CType(screen, FrmValuationScreen)._valuation2.sqlcon.State = ConnectionState.Open Then
+                    CType(screen, FrmValuationScreen)._valuation2.CloseConnection()
                 End If
             End Try
         End Function
 
-        Friend Shared Sub ProcessMarkEntry(ByVal a As Object, ByVal sender As Object, ByVal e As EventArgs)
+        Friend Shared Sub ProcessMarkEntry(ByVal screen As Object, ByVal sender As Object, ByVal e As EventArgs)
             ' The dialog is modal, and entry processing continues after it closes whatever the
             ' connection state.
             If Not NetworkStatus.IsConnected() And Not Frmlogin.isOffline Then
@@ -421,19 +421,19 @@ Partial Public Class FrmValuationScreen
                 txtmark = CType(sender, TextBox)
                 ' Empty text skips validation, but the marks are still collected.
                 If txtmark.Text <> "" Then
-                    CType(a, FrmValuationScreen).validatetxtmark(txtmark)
+                    CType(screen, FrmValuationScreen).validatetxtmark(txtmark)
                 End If
-                CType(a, FrmValuationScreen).CollectMarks()
+                CType(screen, FrmValuationScreen).CollectMarks()
             Catch ex As Exception
-                CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt28300Len38() & ex.Message)
+                CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt28300Len38() & ex.Message)
             End Try
             ' AnswerTable must have been set through SetAnswerTable. This check sits outside any
             ' Try, so a Nothing table throws to the caller.
-            If CType(a, FrmValuationScreen).AnswerTable.Rows.Count > 0 Then
+            If CType(screen, FrmValuationScreen).AnswerTable.Rows.Count > 0 Then
                 ' There is one file per author and course, and each entry overwrites it with the
                 ' whole table.
-                Dim answerPath As String = AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt52556Len36() & Frmlogin.authorid & StringTable.ReadTextAt1512Len2() & CType(a, FrmValuationScreen).strcourseid
-                CType(a, FrmValuationScreen).AnswerTable.WriteXml(answerPath & StringTable.ReadTextAt26684Len8())
+                Dim answerPath As String = AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt52556Len36() & Frmlogin.authorid & StringTable.ReadTextAt1512Len2() & CType(screen, FrmValuationScreen).strcourseid
+                CType(screen, FrmValuationScreen).AnswerTable.WriteXml(answerPath & StringTable.ReadTextAt26684Len8())
                 Try
                     ' The previous encrypted file is removed before the new one is written. If
                     ' EncryptFile then fails, no encrypted copy of this author's marks for the
@@ -442,7 +442,7 @@ Partial Public Class FrmValuationScreen
                         File.Delete(answerPath & StringTable.ReadTextAt62092Len8())
                     End If
                 Catch ex As Exception
-                    CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt68972Len42() & ex.Message)
+                    CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt68972Len42() & ex.Message)
                 End Try
                 Try
                     CryptoHelp.EncryptFile(answerPath & StringTable.ReadTextAt26684Len8(), answerPath & StringTable.ReadTextAt62092Len8(), StringTable.ReadTextAt202Len6())
@@ -450,11 +450,11 @@ Partial Public Class FrmValuationScreen
                     ' removed on failure below.
                     File.Delete(answerPath & StringTable.ReadTextAt26684Len8())
                 Catch ex As Exception
-                    CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt68364Len42() & ex.Message)
+                    CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt68364Len42() & ex.Message)
                     Try
                         File.Delete(answerPath & StringTable.ReadTextAt26684Len8())
                     Catch deleteEx As Exception
-                        CType(a, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt27348Len98() & ex.Message)
+                        CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt27348Len98() & ex.Message)
                     End Try
                 End Try
             End If
