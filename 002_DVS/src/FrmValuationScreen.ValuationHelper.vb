@@ -149,8 +149,8 @@ Partial Public Class FrmValuationScreen
                     CType(screen, FrmValuationScreen)._dataReader = CType(screen, FrmValuationScreen)._command.ExecuteReader()
                     Do While CType(screen, FrmValuationScreen)._dataReader.Read()
 
-                        CType(screen, FrmValuationScreen)._errorMessage = CType(screen, FrmValuationScreen)._answerFolder & StringTable.ReadTextAt5074Len2() & CType(screen, FrmValuationScreen).strQPID & StringTable.DecodeStringAt74698Length8()
-                        CType(screen, FrmValuationScreen)._fileStream = New FileStream(CType(screen, FrmValuationScreen)._errorMessage, FileMode.OpenOrCreate, FileAccess.Write)
+                        CType(screen, FrmValuationScreen)._questionFilePath = CType(screen, FrmValuationScreen)._answerFolder & StringTable.ReadTextAt5074Len2() & CType(screen, FrmValuationScreen).strQPID & StringTable.DecodeStringAt74698Length8()
+                        CType(screen, FrmValuationScreen)._fileStream = New FileStream(CType(screen, FrmValuationScreen)._questionFilePath, FileMode.OpenOrCreate, FileAccess.Write)
                         CType(screen, FrmValuationScreen)._binaryWriter = New BinaryWriter(CType(screen, FrmValuationScreen)._fileStream)
                         Dim Bytesread2 As Long = 0
                         Dim Startindex2 As Long = 0
@@ -177,7 +177,7 @@ Partial Public Class FrmValuationScreen
                             CType(screen, FrmValuationScreen)._binaryWriter.Close()
                         Catch ex As Exception
 
-                            ' _errorMessage stays set, so the caller still receives the path after
+                            ' _questionFilePath stays set, so the caller still receives the path after
                             ' a failed copy.
                             CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt67320Length40() & ex.Message)
                             CType(screen, FrmValuationScreen)._binaryWriter.Close()
@@ -190,10 +190,10 @@ Partial Public Class FrmValuationScreen
 
                     'end of code for download answer copy
                 Else
-                    CType(screen, FrmValuationScreen)._errorMessage = CType(screen, FrmValuationScreen)._answerFolder & StringTable.ReadTextAt5074Len2() & CType(screen, FrmValuationScreen).strQPID & StringTable.DecodeStringAt74698Length8()
+                    CType(screen, FrmValuationScreen)._questionFilePath = CType(screen, FrmValuationScreen)._answerFolder & StringTable.ReadTextAt5074Len2() & CType(screen, FrmValuationScreen).strQPID & StringTable.DecodeStringAt74698Length8()
 
                 End If
-                Return CType(screen, FrmValuationScreen)._errorMessage
+                Return CType(screen, FrmValuationScreen)._questionFilePath
             Catch ex As Exception
                 CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt67320Length40() & ex.Message)
             Finally
@@ -204,7 +204,7 @@ Partial Public Class FrmValuationScreen
         End Function
         ''' <summary>
         ''' Always returns Nothing. Its results are the decrypted file next to the cached one, plus
-        ''' outfile, _reportPath and the PDF viewer state.
+        ''' outfile, _questionFileType and the PDF viewer state.
         ''' </summary>
         Friend Shared Function DecryptAndShowPdf(ByVal screen As Object)
             Try
@@ -247,15 +247,15 @@ Partial Public Class FrmValuationScreen
                         ' Column 0 is passed to DecryptFile as its key argument, and column 1
                         ' picks which file type is decrypted and shown.
                         Dim originalhashvalue As String = CType(screen, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(0)(0).ToString.Trim
-                        ' _reportPath is Shared, so it outlives this call and is seen by every
+                        ' _questionFileType is Shared, so it outlives this call and is seen by every
                         ' form. The display step in Finally reads it even when this call failed
                         ' before assigning it, and then acts on the value from an earlier call. If
                         ' it was never set, ToLower throws and the error is logged.
-                        FrmValuationScreen._reportPath = CType(screen, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(0)(1).ToString.Trim
+                        FrmValuationScreen._questionFileType = CType(screen, FrmValuationScreen)._dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(0)(1).ToString.Trim
 
-                        If FrmValuationScreen._reportPath.ToLower = StringTable.ReadTextAt72302Len8() Then
+                        If FrmValuationScreen._questionFileType.ToLower = StringTable.ReadTextAt72302Len8() Then
                             CryptoHelp.DecryptFile(strfnewPath, CType(screen, FrmValuationScreen).outfile & StringTable.DecodeStringAt74370Length8(), originalhashvalue)
-                        ElseIf FrmValuationScreen._reportPath.ToLower = StringTable.ReadTextAt79560Len8() Then
+                        ElseIf FrmValuationScreen._questionFileType.ToLower = StringTable.ReadTextAt79560Len8() Then
                             If File.Exists(strfnewPath) Then
                                 CryptoHelp.DecryptFile(strfnewPath, CType(screen, FrmValuationScreen).outfile & StringTable.ReadTextAt79560Len8(), originalhashvalue)
                             End If
@@ -270,9 +270,9 @@ Partial Public Class FrmValuationScreen
 
                     Try
 
-                        If FrmValuationScreen._reportPath.ToLower = StringTable.ReadTextAt72302Len8() Then
+                        If FrmValuationScreen._questionFileType.ToLower = StringTable.ReadTextAt72302Len8() Then
 
-                        ElseIf FrmValuationScreen._reportPath.ToLower = StringTable.ReadTextAt79560Len8() Then
+                        ElseIf FrmValuationScreen._questionFileType.ToLower = StringTable.ReadTextAt79560Len8() Then
 
 
                             ' The viewer source is set only once. When it already has one, the
@@ -314,12 +314,12 @@ Partial Public Class FrmValuationScreen
                 ' fieldname must have at least three "@"-separated parts, or indexing throws and
                 ' Nothing is returned. Example: "Q7@S2@F" gives question "Q7", section "S2" and
                 ' flag "F".
-                CType(screen, FrmValuationScreen)._pageIds = fieldname.Split("@")
-                CType(screen, FrmValuationScreen).strQsectionid = CType(screen, FrmValuationScreen)._pageIds(1).Trim
-                CType(screen, FrmValuationScreen).strQuestionid = CType(screen, FrmValuationScreen)._pageIds(0).Trim
-                CType(screen, FrmValuationScreen).strQflag = CType(screen, FrmValuationScreen)._pageIds(2).Trim
+                CType(screen, FrmValuationScreen)._questionKeyParts = fieldname.Split("@")
+                CType(screen, FrmValuationScreen).strQsectionid = CType(screen, FrmValuationScreen)._questionKeyParts(1).Trim
+                CType(screen, FrmValuationScreen).strQuestionid = CType(screen, FrmValuationScreen)._questionKeyParts(0).Trim
+                CType(screen, FrmValuationScreen).strQflag = CType(screen, FrmValuationScreen)._questionKeyParts(2).Trim
                 If CType(screen, FrmValuationScreen).strQflag = StringTable.ReadTextAt13946Len2() Or CType(screen, FrmValuationScreen).strQflag = StringTable.ReadTextAt0Len2() Then
-                    Dim qNumber As String = CType(screen, FrmValuationScreen)._questionNumber.getquestionnumber(markString, CType(screen, FrmValuationScreen)._pageIds(2).Trim)
+                    Dim qNumber As String = CType(screen, FrmValuationScreen)._questionNumber.getquestionnumber(markString, CType(screen, FrmValuationScreen)._questionKeyParts(2).Trim)
 
                     ' This clears every table in _dataSet, not just this one. If the encrypted XML
                     ' file below is missing, _dataSet is not reloaded and the table lookup that
@@ -340,14 +340,14 @@ Partial Public Class FrmValuationScreen
                         If drLength.Length > 0 Then
                             ' The value is read from the column that has the same name as the
                             ' table. With no matching row, or with a flag outside the two handled
-                            ' values, _zoomFactor keeps its earlier value and that value is
+                            ' values, _questionMaxMark keeps its earlier value and that value is
                             ' returned.
-                            CType(screen, FrmValuationScreen)._zoomFactor = CType(drLength(0)(StringTable.ReadTextAt87358Len12()), Integer)
+                            CType(screen, FrmValuationScreen)._questionMaxMark = CType(drLength(0)(StringTable.ReadTextAt87358Len12()), Integer)
                         End If
 
                     End If
                 End If
-                Return CType(screen, FrmValuationScreen)._zoomFactor
+                Return CType(screen, FrmValuationScreen)._questionMaxMark
             Catch ex As Exception
                 CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt43540Len40() & ex.Message)
             Finally
@@ -366,38 +366,38 @@ Partial Public Class FrmValuationScreen
         ''' </summary>
         Friend Shared Function LoadQuestionMark(ByVal screen As Object, ByVal fieldname As String, ByVal markString As String)
             Try
-                CType(screen, FrmValuationScreen)._pageIds = fieldname.Split("@")
-                CType(screen, FrmValuationScreen).strQsectionid = CType(screen, FrmValuationScreen)._pageIds(1).Trim
-                CType(screen, FrmValuationScreen).strQuestionid = CType(screen, FrmValuationScreen)._pageIds(0).Trim
-                CType(screen, FrmValuationScreen).strQflag = CType(screen, FrmValuationScreen)._pageIds(2).Trim
+                CType(screen, FrmValuationScreen)._questionKeyParts = fieldname.Split("@")
+                CType(screen, FrmValuationScreen).strQsectionid = CType(screen, FrmValuationScreen)._questionKeyParts(1).Trim
+                CType(screen, FrmValuationScreen).strQuestionid = CType(screen, FrmValuationScreen)._questionKeyParts(0).Trim
+                CType(screen, FrmValuationScreen).strQflag = CType(screen, FrmValuationScreen)._questionKeyParts(2).Trim
                 If CType(screen, FrmValuationScreen).strQflag = StringTable.ReadTextAt13946Len2() Or CType(screen, FrmValuationScreen).strQflag = StringTable.ReadTextAt0Len2() Then
-                    Dim qNumber As String = CType(screen, FrmValuationScreen)._questionNumber.getquestionnumber(markString, CType(screen, FrmValuationScreen)._pageIds(2).Trim)
+                    Dim qNumber As String = CType(screen, FrmValuationScreen)._questionNumber.getquestionnumber(markString, CType(screen, FrmValuationScreen)._questionKeyParts(2).Trim)
                     CType(screen, FrmValuationScreen)._valuation2.OpenConnection()
                     CType(screen, FrmValuationScreen)._command.Parameters.Clear()
                     CType(screen, FrmValuationScreen)._command.CommandType = CommandType.StoredProcedure
                     CType(screen, FrmValuationScreen)._command.CommandText = StringTable.ReadTextAt8888Len78()
                     CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt85808Len10(), CType(screen, FrmValuationScreen).strQPID)
-                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt79906Len22(), CType(screen, FrmValuationScreen)._pageIds(1).Trim)
-                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt40662Len8(), CType(screen, FrmValuationScreen)._pageIds(0).Trim)
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt79906Len22(), CType(screen, FrmValuationScreen)._questionKeyParts(1).Trim)
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt40662Len8(), CType(screen, FrmValuationScreen)._questionKeyParts(0).Trim)
                     CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt40496Len20(), qNumber)
                     CType(screen, FrmValuationScreen)._dataAdapter.SelectCommand = CType(screen, FrmValuationScreen)._command
                     CType(screen, FrmValuationScreen)._command.Connection = CType(screen, FrmValuationScreen)._valuation2.sqlcon
                     ' ExecuteScalar returns the first column of the first row, or Nothing when
                     ' there are no rows.
-                    CType(screen, FrmValuationScreen)._zoomFactor = CType(screen, FrmValuationScreen)._command.ExecuteScalar
+                    CType(screen, FrmValuationScreen)._questionMaxMark = CType(screen, FrmValuationScreen)._command.ExecuteScalar
                 Else
                     CType(screen, FrmValuationScreen)._valuation2.OpenConnection()
                     CType(screen, FrmValuationScreen)._command.Parameters.Clear()
                     CType(screen, FrmValuationScreen)._command.CommandType = CommandType.StoredProcedure
                     CType(screen, FrmValuationScreen)._command.CommandText = StringTable.ReadTextAt8888Len74()
                     CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt85808Len10(), CType(screen, FrmValuationScreen).strQPID)
-                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt79906Len22(), CType(screen, FrmValuationScreen)._pageIds(1).Trim)
-                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt40662Len8(), CType(screen, FrmValuationScreen)._pageIds(0).Trim)
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt79906Len22(), CType(screen, FrmValuationScreen)._questionKeyParts(1).Trim)
+                    CType(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt40662Len8(), CType(screen, FrmValuationScreen)._questionKeyParts(0).Trim)
                     CType(screen, FrmValuationScreen)._dataAdapter.SelectCommand = CType(screen, FrmValuationScreen)._command
                     CType(screen, FrmValuationScreen)._command.Connection = CType(screen, FrmValuationScreen)._valuation2.sqlcon
-                    CType(screen, FrmValuationScreen)._zoomFactor = CType(screen, FrmValuationScreen)._command.ExecuteScalar
+                    CType(screen, FrmValuationScreen)._questionMaxMark = CType(screen, FrmValuationScreen)._command.ExecuteScalar
                 End If
-                Return CType(screen, FrmValuationScreen)._zoomFactor
+                Return CType(screen, FrmValuationScreen)._questionMaxMark
             Catch ex As Exception
                 CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt43540Len40() & ex.Message)
             Finally

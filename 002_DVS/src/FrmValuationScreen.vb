@@ -237,7 +237,7 @@ Partial Public Class FrmValuationScreen
     Dim _pageId As String
     Dim _modeFlag As String
     Dim ValuationKey As String
-    Dim _pageIds() As String
+    Dim _questionKeyParts() As String
     Dim _isLoaded As Boolean
     Dim _isFiltering As Boolean
     Dim _annotationFilePath As String
@@ -320,7 +320,7 @@ Partial Public Class FrmValuationScreen
     Dim ValuationDate As Date
     Dim TotalPageCount As Integer
     Dim _layoutOffset As Integer
-    Dim _zoomFactor As Double
+    Dim _questionMaxMark As Double
     Dim _rowIndex As Integer
     Dim _gridLayoutPanel As TableLayoutPanel
     Dim _sectionList As ArrayList
@@ -332,7 +332,7 @@ Partial Public Class FrmValuationScreen
     Dim _selectedIndex As Integer
     Dim _answerLayoutPanel As TableLayoutPanel
     Dim _markLayoutPanel As TableLayoutPanel
-    Private Shared _reportPath As String
+    Private Shared _questionFileType As String
     Private Shared _reportFolder As String
     Dim _lastClickedSender As Object
     Dim _lastItem As Object
@@ -370,7 +370,7 @@ Partial Public Class FrmValuationScreen
     Dim _annotationState As Object
     Dim _pointerCursor As Cursor
     Dim _scrollOffset As Integer
-    Dim _errorMessage As String
+    Dim _questionFilePath As String
     ''' <summary>
     ''' Stack is last-in, first-out. Pop or Peek on an empty stack throws InvalidOperationException,
     ''' so check Count first.
