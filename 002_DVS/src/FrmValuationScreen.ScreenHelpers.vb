@@ -345,15 +345,15 @@ Partial Public Class FrmValuationScreen
         ''' be converted to String, so it is logged and Nothing is returned, as for any other
         ''' failure.
         ''' </summary>
-        Friend Shared Function QueryStoredValue(ByVal screen As Object, ByVal CInfoCode As String, ByVal color As String) As Object
+        Friend Shared Function QueryStoredValue(ByVal screen As Object, ByVal sectionId As String, ByVal questionId As String) As Object
             Try
                 DirectCast(screen, FrmValuationScreen)._valuation2.OpenConnection()
                 DirectCast(screen, FrmValuationScreen)._command.Parameters.Clear()
                 DirectCast(screen, FrmValuationScreen)._command.CommandType = CommandType.StoredProcedure
                 DirectCast(screen, FrmValuationScreen)._command.CommandText = StringTable.ReadTextAt8888Len52()
                 DirectCast(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt85808Len10(), DirectCast(screen, FrmValuationScreen).strQPID)
-                DirectCast(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt79906Len22(), CInfoCode)
-                DirectCast(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt44740Len22(), color)
+                DirectCast(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt79906Len22(), sectionId)
+                DirectCast(screen, FrmValuationScreen)._command.Parameters.AddWithValue(StringTable.ReadTextAt44740Len22(), questionId)
                 DirectCast(screen, FrmValuationScreen)._dataAdapter.SelectCommand = DirectCast(screen, FrmValuationScreen)._command
                 DirectCast(screen, FrmValuationScreen)._command.Connection = DirectCast(screen, FrmValuationScreen)._valuation2.sqlcon
                 ' This start value is always overwritten by the next line.
@@ -373,28 +373,28 @@ Partial Public Class FrmValuationScreen
             End Try
         End Function
 
-        'Gets rubric color for respective annotation object
+        'Gets the evaluated mark of a question
 
-        Friend Shared Function FindEvaluatedMark(ByVal screen As Object, ByVal strObjectColor As String) As Object
-            ' Looks up the first AnswerTable row matching strObjectColor and returns its fourth
+        Friend Shared Function FindEvaluatedMark(ByVal screen As Object, ByVal questionNumber As String) As Object
+            ' Looks up the first AnswerTable row matching questionNumber and returns its fourth
             ' column, trimmed. The default text is returned when the table is Nothing, empty or
             ' has no match. _isFiltering is set only when the table has rows: True on a match,
             ' False otherwise. On error the exception is logged and Nothing is returned.
             Dim objRow() As DataRow
             Try
-                Dim color As String = StringTable.ReadTextAt1512Len2()
+                Dim mark As String = StringTable.ReadTextAt1512Len2()
                 If DirectCast(screen, FrmValuationScreen).AnswerTable IsNot Nothing Then
                     If DirectCast(screen, FrmValuationScreen).AnswerTable.Rows.Count > 0 Then
-                        objRow = DirectCast(screen, FrmValuationScreen).AnswerTable.Select(StringTable.ReadTextAt41408Len10() & strObjectColor + StringTable.ReadTextAt784Len2())
+                        objRow = DirectCast(screen, FrmValuationScreen).AnswerTable.Select(StringTable.ReadTextAt41408Len10() & questionNumber + StringTable.ReadTextAt784Len2())
                         If objRow.Length > 0 Then
                             DirectCast(screen, FrmValuationScreen)._isFiltering = True
-                            color = objRow(0).ItemArray(3).ToString().Trim()
+                            mark = objRow(0).ItemArray(3).ToString().Trim()
                         Else
                             DirectCast(screen, FrmValuationScreen)._isFiltering = False
                         End If
                     End If
                 End If
-                Return color
+                Return mark
             Catch ex As Exception
                 DirectCast(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid + StringTable.ReadTextAt75332Len42() + ex.Message)
             End Try

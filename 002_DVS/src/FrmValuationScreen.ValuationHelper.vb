@@ -33,20 +33,20 @@ Partial Public Class FrmValuationScreen
         End Sub
 
         ''' <summary>
-        ''' Marks load only when the last character of fieldname equals the expected action value;
-        ''' any other value returns False without touching the database. An empty fieldname makes
+        ''' Marks load only when the last character of asalId equals the expected action value;
+        ''' any other value returns False without touching the database. An empty asalId makes
         ''' Substring throw, and any exception also returns False.
         ''' </summary>
-        Friend Shared Function LoadMarkDetails(ByVal screen As Object, ByVal fieldname As String) As Boolean
+        Friend Shared Function LoadMarkDetails(ByVal screen As Object, ByVal asalId As String) As Boolean
             Try
-                Dim action = fieldname.Substring(Len(fieldname) - 1)
+                Dim action = asalId.Substring(Len(asalId) - 1)
                 Dim ds As New DataSet
                 Dim lAdapter As New SqlDataAdapter
                 ' Nothing converts to 0 here. The counter advances only on matching text boxes, so
                 ' the nth mark box in control order takes row n. More boxes than rows throws,
                 ' which returns False and leaves lblObtainedmark unchanged.
                 Dim markcolnumber As Integer = Nothing
-                Dim totalduration As Double = 0
+                Dim totalMark As Double = 0
                 If action.Equals(StringTable.ReadTextAt1752Len2()) Then
                     Dim Mtable As TableLayoutPanel
                     ' The second child of PBmarkdetails must be the TableLayoutPanel that holds
@@ -72,7 +72,7 @@ Partial Public Class FrmValuationScreen
                             ' tooltip.
                             txtmrk.Text = ds.Tables(0).Rows(markcolnumber)(3).ToString
                             CType(screen, FrmValuationScreen).ToolTip1.SetToolTip(txtmrk, StringTable.DecodeStringAt19290Length22() & ds.Tables(0).Rows(markcolnumber)(3).ToString)
-                            Dim dur As Double = 0
+                            Dim mark As Double = 0
                             'getting editing rights if moderator to edit all marks
                             If UCase(Valuation.strEditAllMarksAtModeration = StringTable.ReadTextAt10Len2()) And UCase(Valuation.strroleid) = Valuation.strReviwerlogin Then
                                 ' For a moderator with edit-all enabled, only boxes whose text
@@ -102,18 +102,18 @@ Partial Public Class FrmValuationScreen
                             ' converted to Double, so non-numeric text throws and the whole load
                             ' returns False. Example: boxes "4", "2.5" and the marker give 6.5.
                             If UCase(txtmrk.Text) = StringTable.ReadTextAt810Len4() Then
-                                dur = 0
+                                mark = 0
                             Else
-                                dur = txtmrk.Text
+                                mark = txtmrk.Text
                             End If
-                            totalduration = totalduration + Convert.ToDouble(dur)
+                            totalMark = totalMark + Convert.ToDouble(mark)
                             markcolnumber = markcolnumber + 1
 
 
                         End If
                     Next
 
-                    CType(screen, FrmValuationScreen).lblObtainedmark.Text = Convert.ToString(totalduration)
+                    CType(screen, FrmValuationScreen).lblObtainedmark.Text = Convert.ToString(totalMark)
                     Return True
                 Else
                     Return False
