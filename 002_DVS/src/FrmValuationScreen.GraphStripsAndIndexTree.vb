@@ -330,31 +330,31 @@ Partial Public Class FrmValuationScreen
                 End If
 
                 If _dataSet.Tables("BuildTree").Rows.Count > 0 Then
-                    For _elapsedHours = 0 To _dataSet.Tables("BuildTree").Rows.Count - 1
-                        strcurstrip = _dataSet.Tables("BuildTree").Rows(_elapsedHours)(11).ToString
+                    For _treeRowIndex = 0 To _dataSet.Tables("BuildTree").Rows.Count - 1
+                        strcurstrip = _dataSet.Tables("BuildTree").Rows(_treeRowIndex)(11).ToString
                         ' Only the text before the first '@' in column 11 decides placement. A row
                         ' is a root when that part contains "1" anywhere: "1@4" and "21@4" are
                         ' roots, "2@4" is a child.
                         strarrdescriptioncode = strcurstrip.Split("@"c)
                         _strarrDecriptionParentcode = strarrdescriptioncode(0)
                         If _strarrDecriptionParentcode.Contains(("1")) Then
-                            Me.trvIndex.Nodes.Add(_dataSet.Tables("BuildTree").Rows(_elapsedHours)("QuestionID").ToString.Trim, _dataSet.Tables("BuildTree").Rows(_elapsedHours)(5).ToString.Trim)
+                            Me.trvIndex.Nodes.Add(_dataSet.Tables("BuildTree").Rows(_treeRowIndex)("QuestionID").ToString.Trim, _dataSet.Tables("BuildTree").Rows(_treeRowIndex)(5).ToString.Trim)
 
                         Else
-                            parentsection = _dataSet.Tables("BuildTree").Rows(_elapsedHours)(0).ToString
+                            parentsection = _dataSet.Tables("BuildTree").Rows(_treeRowIndex)(0).ToString
                             ' Nodes are added in table order, so a parent row must come before its
                             ' children. If no node has this key, GetValue(0) throws and the outer
                             ' handler ends the whole tree build.
                             pnode = DirectCast(Me.trvIndex.Nodes.Find(parentsection, True).GetValue(0), TreeNode)
                             If Not pnode Is Nothing Then
-                                pnode.Nodes.Add(_dataSet.Tables("BuildTree").Rows(_elapsedHours)("QuestionID").ToString.Trim, _dataSet.Tables("BuildTree").Rows(_elapsedHours)(5).ToString.Trim)
+                                pnode.Nodes.Add(_dataSet.Tables("BuildTree").Rows(_treeRowIndex)("QuestionID").ToString.Trim, _dataSet.Tables("BuildTree").Rows(_treeRowIndex)(5).ToString.Trim)
                             End If
                         End If
 
                     Next
 
                     Dim arrlist As New ArrayList
-                    _elapsedHours = 0
+                    _treeRowIndex = 0
                     If Not Frmlogin.isOffline = True Then
 
                         _valuation2.OpenConnection()
@@ -375,13 +375,13 @@ Partial Public Class FrmValuationScreen
                     Dim countnode As Integer
                     countnode = 0
 
-                    For _elapsedHours = 0 To _dataSet.Tables("BuildTree").Rows.Count - 1
+                    For _treeRowIndex = 0 To _dataSet.Tables("BuildTree").Rows.Count - 1
 
-                        strcurstrip = _dataSet.Tables("BuildTree").Rows(_elapsedHours)(11).ToString
+                        strcurstrip = _dataSet.Tables("BuildTree").Rows(_treeRowIndex)(11).ToString
                         strarrdescriptioncode = strcurstrip.Split("@"c)
                         _strarrDecriptionParentcode = strarrdescriptioncode(0)
                         If _strarrDecriptionParentcode.Contains(("1")) Then
-                            pnode = DirectCast(Me.trvIndex.Nodes.Find(_dataSet.Tables("BuildTree").Rows(_elapsedHours)("QuestionID").ToString.Trim, True).GetValue(0), TreeNode)
+                            pnode = DirectCast(Me.trvIndex.Nodes.Find(_dataSet.Tables("BuildTree").Rows(_treeRowIndex)("QuestionID").ToString.Trim, True).GetValue(0), TreeNode)
                             ' arrlist records nodes whose answers are already attached, so a node
                             ' named by several rows, or visited once per matching SUBSEC row, gets
                             ' its questions only once.
@@ -416,10 +416,10 @@ Partial Public Class FrmValuationScreen
                                 Next
                             End If
                         Else
-                            parentname = _dataSet.Tables("BuildTree").Rows(_elapsedHours)(0).ToString
+                            parentname = _dataSet.Tables("BuildTree").Rows(_treeRowIndex)(0).ToString
                             subsecs = _dataSet.Tables("BuildTree").Select("SUBSEC='" & parentname & "'")
                             For _intSubSecLevelCounterOuterLoop = 0 To subsecs.Length - 1
-                                pnode = DirectCast(Me.trvIndex.Nodes.Find(_dataSet.Tables("BuildTree").Rows(_elapsedHours)("QuestionID").ToString.Trim, True).GetValue(0), TreeNode)
+                                pnode = DirectCast(Me.trvIndex.Nodes.Find(_dataSet.Tables("BuildTree").Rows(_treeRowIndex)("QuestionID").ToString.Trim, True).GetValue(0), TreeNode)
                                 If Not arrlist.Contains(pnode) Then
                                     arrlist.Add(pnode)
                                     countnode += 1
@@ -446,7 +446,7 @@ Partial Public Class FrmValuationScreen
                                     Next
                                 End If
                                 If Not pnode Is Nothing Then
-                                    pnode = DirectCast(Me.trvIndex.Nodes.Find(_dataSet.Tables("BuildTree").Rows(_elapsedHours)("QuestionID").ToString.Trim, True).GetValue(0), TreeNode)
+                                    pnode = DirectCast(Me.trvIndex.Nodes.Find(_dataSet.Tables("BuildTree").Rows(_treeRowIndex)("QuestionID").ToString.Trim, True).GetValue(0), TreeNode)
                                     If Not arrlist.Contains(pnode) Then
                                         arrlist(countnode) = pnode
                                         countnode += 1
@@ -503,7 +503,7 @@ Partial Public Class FrmValuationScreen
             strTemplateID = _questionIds(1).Trim
         End If
         If strflag = "QUESTION" Then
-            _attemptedCount = 1
+            _imageRowIndex = 1
             ' Shared, so the start time is shared by every instance of this form.
             _startTime = Now
             If Not Frmlogin.isOffline = True Then

@@ -49,7 +49,7 @@ Partial Public Class FrmValuationScreen
 
             _bottomLayoutPanel.Height = 0
 
-            For _attemptedCount = 0 To _fileTable.Rows.Count() - 1
+            For _imageRowIndex = 0 To _fileTable.Rows.Count() - 1
                 Dim picturebox1 As New PictureBox()
                 Dim lbl1 As New Label
                 lbl1.AutoSize = True
@@ -64,7 +64,7 @@ Partial Public Class FrmValuationScreen
 
                 ' A null or non-binary value fails this cast. The outer Catch then stops the loop
                 ' for the remaining images and skips the XML write.
-                Dim blob As Byte() = DirectCast(_fileTable.Rows(_attemptedCount)(StringTable.ReadTextAt72380Len18()), Byte())
+                Dim blob As Byte() = DirectCast(_fileTable.Rows(_imageRowIndex)(StringTable.ReadTextAt72380Len18()), Byte())
                 ' The stream is left open because GDI+ needs the source stream for as long as the
                 ' Image is in use.
                 Dim stream As New MemoryStream(blob)
@@ -75,14 +75,14 @@ Partial Public Class FrmValuationScreen
                 picturebox1.Height = picturebox1.Image.Height + 12
                 picturebox1.SizeMode = PictureBoxSizeMode.CenterImage
                 ' Names are 1-based and match the label text and the page value in both mask rows.
-                picturebox1.Name = CStr(_attemptedCount + 1)
-                lbl1.Name = CStr(_attemptedCount + 1)
+                picturebox1.Name = CStr(_imageRowIndex + 1)
+                lbl1.Name = CStr(_imageRowIndex + 1)
                 _pendingItems.Add(picturebox1)
                 ' _maskTable stores the configured Valuation point for each page, while
                 ' _maskTable2 stores 1,1. Both are written to the XML file at the end.
                 If UCase(Valuation.strisSignatureMasked) = StringTable.ReadTextAt1378Len2() Then
                     _maskRow = _maskTable.NewRow()
-                    _maskRow(StringTable.ReadTextAt6284Len10()) = _attemptedCount + 1
+                    _maskRow(StringTable.ReadTextAt6284Len10()) = _imageRowIndex + 1
                     _maskRow(StringTable.ReadTextAt29056Len24()) = picturebox1.Name
                     _maskRow(StringTable.ReadTextAt28428Len26()) = StringTable.ReadTextAt2040Len12()
                     _maskRow(StringTable.ReadTextAt3350Len12()) = Valuation.intPointX
@@ -90,14 +90,14 @@ Partial Public Class FrmValuationScreen
                     _maskTable.Rows.Add(_maskRow)
 
                     _maskRow2 = _maskTable2.NewRow()
-                    _maskRow2(StringTable.ReadTextAt6284Len10()) = _attemptedCount + 1
+                    _maskRow2(StringTable.ReadTextAt6284Len10()) = _imageRowIndex + 1
                     _maskRow2(StringTable.ReadTextAt29056Len24()) = picturebox1.Name
                     _maskRow2(StringTable.ReadTextAt3350Len12()) = 1
                     _maskRow2(StringTable.ReadTextAt3088Len12()) = 1
                     _maskTable2.Rows.Add(_maskRow2)
                 End If
                 Dim panel As New Panel()
-                panel.Name = CStr(_attemptedCount + 1)
+                panel.Name = CStr(_imageRowIndex + 1)
                 panel.Height = 5
                 panel.Width = picturebox1.Width
                 panel.BorderStyle = BorderStyle.FixedSingle
@@ -107,9 +107,9 @@ Partial Public Class FrmValuationScreen
                 panel.Anchor = AnchorStyles.None
                 lbl1.Anchor = AnchorStyles.None
                 Dim pointLocation As New Point(0, 0)
-                If _attemptedCount <= 35 Then
+                If _imageRowIndex <= 35 Then
 
-                    lbl1.Text = CStr(_attemptedCount + 1)
+                    lbl1.Text = CStr(_imageRowIndex + 1)
                     ' Records the panel's size before this image is added, so each _historyList
                     ' entry marks where its image begins. There is one entry per placed image, in
                     ' order.
@@ -153,8 +153,8 @@ Partial Public Class FrmValuationScreen
                     PBPage.Controls.Add(_answerLayoutPanel)
                     _layoutOffset = _layoutOffset + 2
 
-                ElseIf _attemptedCount > 35 And _attemptedCount < 74 Then
-                    lbl1.Text = CStr(_attemptedCount + 1)
+                ElseIf _imageRowIndex > 35 And _imageRowIndex < 74 Then
+                    lbl1.Text = CStr(_imageRowIndex + 1)
                     pointLocation.X = _markLayoutPanel.Width
                     ' The mark panel sits below the answer panel, so its offsets include the
                     ' answer panel height.
@@ -162,7 +162,7 @@ Partial Public Class FrmValuationScreen
                     _historyList.Add(pointLocation)
                     ' The first image of this range pins the mark panel directly under the answer
                     ' panel on PBPage.
-                    If (_attemptedCount = 36) Then
+                    If (_imageRowIndex = 36) Then
                         Dim pointLocation1 As New Point(0, _answerLayoutPanel.Height)
                         _markLayoutPanel.Location = pointLocation1
                     End If
@@ -181,8 +181,8 @@ Partial Public Class FrmValuationScreen
 
                     PBPage.Controls.Add(_markLayoutPanel)
 
-                ElseIf _attemptedCount >= 74 And _attemptedCount < 110 Then
-                    lbl1.Text = CStr(_attemptedCount + 1)
+                ElseIf _imageRowIndex >= 74 And _imageRowIndex < 110 Then
+                    lbl1.Text = CStr(_imageRowIndex + 1)
                     pointLocation.X = _mainLayoutPanel.Width
                     pointLocation.Y = _mainLayoutPanel.Height
                     _historyList.Add(pointLocation)
@@ -208,14 +208,14 @@ Partial Public Class FrmValuationScreen
                     PBPage2.Controls.Add(_mainLayoutPanel)
                     _layoutOffset = _layoutOffset + 2
 
-                ElseIf _attemptedCount >= 110 And _attemptedCount < 150 Then
-                    lbl1.Text = CStr(_attemptedCount + 1)
+                ElseIf _imageRowIndex >= 110 And _imageRowIndex < 150 Then
+                    lbl1.Text = CStr(_imageRowIndex + 1)
                     pointLocation.X = _mainLayoutPanel.Width
                     pointLocation.Y = _mainLayoutPanel.Height + _bottomLayoutPanel.Height
                     _historyList.Add(pointLocation)
                     ' The first image of this range pins the bottom panel directly under the main
                     ' panel on PBPage2.
-                    If (_attemptedCount = 110) Then
+                    If (_imageRowIndex = 110) Then
                         Dim pointLocation2 As New Point(0, _mainLayoutPanel.Height)
                         _bottomLayoutPanel.Location = pointLocation2
                     End If

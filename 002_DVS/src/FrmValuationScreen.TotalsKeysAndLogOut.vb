@@ -39,8 +39,8 @@ Partial Public Class FrmValuationScreen
         _dataAdapter.Fill(_dataSet, CStr(StringTable.ReadTextAt63392Len30()))
 
         If _dataSet.Tables(CStr(StringTable.ReadTextAt63392Len30())).Rows.Count <> 0 Then
-            For _loadedPages = 0 To _dataSet.Tables(CStr(StringTable.ReadTextAt63392Len30())).Rows.Count - 1
-                Dim pageFilter As String = CStr(StringTable.ReadTextAt19266Len24()) & _dataSet.Tables(CStr(StringTable.ReadTextAt63392Len30())).Rows(_loadedPages)(0).ToString() & CStr(StringTable.ReadTextAt784Len2())
+            For _templateRowIndex = 0 To _dataSet.Tables(CStr(StringTable.ReadTextAt63392Len30())).Rows.Count - 1
+                Dim pageFilter As String = CStr(StringTable.ReadTextAt19266Len24()) & _dataSet.Tables(CStr(StringTable.ReadTextAt63392Len30())).Rows(_templateRowIndex)(0).ToString() & CStr(StringTable.ReadTextAt784Len2())
                 Dim sortAscending As String = CStr(StringTable.ReadTextAt18750Len40())
                 Dim sortDescending As String = CStr(StringTable.ReadTextAt18114Len14())
                 LoadModeFlag()

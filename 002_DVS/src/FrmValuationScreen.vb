@@ -287,10 +287,10 @@ Partial Public Class FrmValuationScreen
     Dim _pageCount As Integer
     Dim ConfirmResult As Integer
     Dim _totalPages As Integer
-    Dim _loadedPages As Integer
+    Dim _templateRowIndex As Integer
     Dim _questionCount As Integer
     Dim _currentQuestion As Integer
-    Dim _attemptedCount As Integer
+    Dim _imageRowIndex As Integer
     Dim _evaluatedCount As Integer
     Dim _remainingCount As Integer
     Dim _skippedCount As Integer
@@ -304,11 +304,11 @@ Partial Public Class FrmValuationScreen
     ''' </summary>
     Dim _marksObtained As Integer
     Dim _marksAvailable As Integer
+    Dim _treeRowIndex As Integer
     ''' <summary>
     ''' TimeSpan.Hours, Minutes and Seconds are components, not totals. For 1 day 2 h 5 min, Hours
     ''' is 2 while TotalHours is about 26.08.
     ''' </summary>
-    Dim _elapsedHours As Integer
     Dim _elapsedMinutes As Integer
     Dim _elapsedSeconds2 As Integer
     Dim _scrollStep As Integer
