@@ -68,7 +68,7 @@ Partial Public Class FrmValuationScreen
 
     Private Sub LoadGraphLinks()
         Dim combinedstrip As Bitmap
-        Dim ds As DataRow
+        Dim stripRow As DataRow
         Dim lnklbl As LinkLabel
         Dim realpath As String
         Dim msk As SignatureMasking.clsStripBlocking
@@ -119,10 +119,10 @@ Partial Public Class FrmValuationScreen
                     AddHandler lnklbl.Click, AddressOf OnGraphLinkClick
                     ' Each strip starts with ClickCount "0". OnGraphLinkClick sets it to "1", and
                     ' that is how opened strips are tracked.
-                    ds = AnnotationTable.NewRow
-                    ds("QuestionID") = _dataReader.GetValue(0)
-                    ds("ClickCount") = "0"
-                    AnnotationTable.Rows.Add(ds)
+                    stripRow = AnnotationTable.NewRow
+                    stripRow("QuestionID") = _dataReader.GetValue(0)
+                    stripRow("ClickCount") = "0"
+                    AnnotationTable.Rows.Add(stripRow)
                     Me.flpGraphs.Controls.Add(lnklbl)
                 Loop
                 ' The reader is closed here, before the Finally closes the connection it uses.
@@ -143,10 +143,10 @@ Partial Public Class FrmValuationScreen
                             lnklbl.Font = New Font("Calibri", 12, FontStyle.Bold, GraphicsUnit.Pixel, CType(255, Byte))
                             lnklbl.Name = drStripDetails(iStrip)("QuestionID").ToString
                             AddHandler lnklbl.Click, AddressOf OnGraphLinkClick
-                            ds = AnnotationTable.NewRow
-                            ds("QuestionID") = drStripDetails(iStrip)("QuestionID").ToString
-                            ds("ClickCount") = "0"
-                            AnnotationTable.Rows.Add(ds)
+                            stripRow = AnnotationTable.NewRow
+                            stripRow("QuestionID") = drStripDetails(iStrip)("QuestionID").ToString
+                            stripRow("ClickCount") = "0"
+                            AnnotationTable.Rows.Add(stripRow)
 
                             Me.flpGraphs.Controls.Add(lnklbl)
                         Next

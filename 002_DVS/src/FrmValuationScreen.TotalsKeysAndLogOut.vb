@@ -51,8 +51,8 @@ Partial Public Class FrmValuationScreen
                     Dim questionNo As String = questionRows(t)(CStr(StringTable.ReadTextAt1682Len20())).ToString()
                     Dim answerText As String = questionRows(t)(CStr(StringTable.ReadTextAt17756Len20())).ToString()
                     Dim subRows() As DataRow = summary.Select(CStr(StringTable.ReadTextAt1682Len24()) & questionNo & CStr(StringTable.ReadTextAt784Len2()))
-                    For go As Integer = 0 To subRows.Length - 1
-                        questionMarks += Convert.ToDecimal(subRows(go)(CStr(StringTable.ReadTextAt9972Len30())).ToString())
+                    For subRowIndex As Integer = 0 To subRows.Length - 1
+                        questionMarks += Convert.ToDecimal(subRows(subRowIndex)(CStr(StringTable.ReadTextAt9972Len30())).ToString())
                     Next
                     AddMarkRow(questionNo, questionMarks)
                     AddAnswerRow(questionNo, questionMarks, answerText)
