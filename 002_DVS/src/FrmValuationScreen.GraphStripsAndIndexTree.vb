@@ -51,8 +51,7 @@ Partial Public Class FrmValuationScreen
                 ' ".xml". For parentsection "S" and key "K1", that gives "S K1\SK1.xml" under the
                 ' base folder. Skipped when the annotation type is "1".
                 ZipPath = System.AppDomain.CurrentDomain.BaseDirectory & parentsection & strCandidateFolderName & "\" & parentsection & strCandidateFolderName & ".xml"
-                Dim NameOfFolder As New List(Of String)
-                NameOfFolder = GetFilesRecursive(System.AppDomain.CurrentDomain.BaseDirectory & parentsection & strCandidateFolderName & "\")
+                Dim NameOfFolder As List(Of String) = GetFilesRecursive(System.AppDomain.CurrentDomain.BaseDirectory & parentsection & strCandidateFolderName & "\")
                 If NameOfFolder.Count > 0 Then
                     ' ZipPath is cleared whenever the folder holds any file.
                     ZipPath = ""

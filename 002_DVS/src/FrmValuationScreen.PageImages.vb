@@ -316,7 +316,6 @@ Partial Public Class FrmValuationScreen
             _annotationText = StringTable.ReadTextAt10Len2()
             _annotationState = ""
             _annotationActive = False
-            dt = New System.Data.DataTable
             dt = _dataSet.Tables(StringTable.ReadTextAt22224Len30())
             ' Row 0 is removed and a fresh placeholder is inserted at index 0 below. While dt is
             ' still this shared table, repeated double-clicks therefore keep a single placeholder

@@ -584,7 +584,7 @@ Partial Public Class FrmValuationScreen
     ''' </summary>
     Protected Sub CreateMarksTable()
         Try
-            Dim markColumn As DataColumn = New DataColumn()
+            Dim markColumn As DataColumn
             MarksTable = New DataTable(CStr(StringTable.ReadTextAt26990Len22()))
             markColumn = New DataColumn()
             markColumn.ColumnName = "QuestionNumber"

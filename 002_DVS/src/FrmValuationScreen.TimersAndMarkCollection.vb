@@ -393,8 +393,7 @@ Partial Public Class FrmValuationScreen
                 ' Only controls whose type name matches are treated as mark boxes; other controls
                 ' in the panel are skipped.
                 If tblQestion.Controls.Item(intI).GetType().[Name] = StringTable.ReadTextAt4244Len14() Then
-                    Dim tblMark As New TextBox
-                    tblMark = CType(tblQestion.Controls.Item(intI), TextBox)
+                    Dim tblMark As TextBox = CType(tblQestion.Controls.Item(intI), TextBox)
                     If tblMark.Text <> "" Then
                         validatetxtmark(tblMark)
                     End If
@@ -427,8 +426,7 @@ Partial Public Class FrmValuationScreen
             Dim intI As Integer = intJ
             Do While intI <= intTotalRows
                 If tblQestion.Controls.Item(intI).GetType().[Name] = StringTable.ReadTextAt4244Len14() Then
-                    Dim tblMark As New TextBox()
-                    tblMark = CType(tblQestion.Controls.Item(intI), TextBox)
+                    Dim tblMark As TextBox = CType(tblQestion.Controls.Item(intI), TextBox)
                     If tblMark.Text <> "" Then
                         ' AccessibleName must have the form "A*x@y@z". Here "A" becomes
                         ' strsubLevel(0) and x, y and z become location parts 0, 1 and 2. Fewer

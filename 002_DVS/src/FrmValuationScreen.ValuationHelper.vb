@@ -21,8 +21,7 @@ Partial Public Class FrmValuationScreen
                 ' One Try wraps the whole loop, so the first failure, such as an item that is not
                 ' a PictureBox, stops the repaint of every later item.
                 For pictureboxindex = 0 To CType(screen, FrmValuationScreen)._pendingItems.Count - 1
-                    Dim pic As New PictureBox
-                    pic = CType(CType(screen, FrmValuationScreen)._pendingItems(pictureboxindex), PictureBox)
+                    Dim pic As PictureBox = CType(CType(screen, FrmValuationScreen)._pendingItems(pictureboxindex), PictureBox)
                     ' The handler is called directly with a Graphics from CreateGraphics and an
                     ' empty rectangle, so e.ClipRectangle carries no area here.
                     CType(screen, FrmValuationScreen).AnnotationControl.pictureBox_Paint(pic, New PaintEventArgs(pic.CreateGraphics, New Rectangle))
@@ -66,8 +65,7 @@ Partial Public Class FrmValuationScreen
                         ' derived from TextBox is skipped and does not use up a row.
                         If Mtable.Controls(k).GetType().Name = StringTable.ReadTextAt4244Len14() Then
 
-                            Dim txtmrk As New TextBox
-                            txtmrk = CType(Mtable.Controls(k), TextBox)
+                            Dim txtmrk As TextBox = CType(Mtable.Controls(k), TextBox)
                             ' Column 3 of each row is the mark, and the same value is shown in the
                             ' tooltip.
                             txtmrk.Text = ds.Tables(0).Rows(markcolnumber)(3).ToString
@@ -415,7 +413,7 @@ Partial Public Class FrmValuationScreen
                 connectionForm.ShowDialog()
             End If
             Try
-                Dim txtmark As New TextBox
+                Dim txtmark As TextBox
                 ' sender must be a TextBox. Otherwise the cast throws, the error is logged, and
                 ' the save below still runs.
                 txtmark = CType(sender, TextBox)
