@@ -399,7 +399,6 @@ Partial Public Class FrmValuationScreen
                 DirectCast(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid + StringTable.ReadTextAt75332Len42() + ex.Message)
             End Try
         End Function
-        ''Case: 41137:    Show Close window Alert msg
         Friend Shared Sub ShowLoadedPages(ByVal screen As Object)
             ' Errors from LoadImages are logged, but MovePage is outside the Try and runs even then.
             ' An exception from MovePage reaches the caller.
