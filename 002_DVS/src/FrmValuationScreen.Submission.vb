@@ -119,8 +119,8 @@ Partial Public Class FrmValuationScreen
             Else
                 ConfirmResult = MessageBox.Show("Do you want to confirm the final marks?", "IEValuation", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
             End If
-            ' 1 is the value of DialogResult.OK. Cancel turns the timer back on.
-            If ConfirmResult = 1 Then
+            ' Cancel turns the timer back on.
+            If ConfirmResult = DialogResult.OK Then
                 If Not NetworkStatus.IsConnected() And Not Frmlogin.isOffline Then frmConnectionFailure.ShowDialog()
                 If SaveAnnotationArchive() = False Then
                     MessageBox.Show("Server down, Please Click End Valuation Again", "IEValuation", MessageBoxButtons.OK, MessageBoxIcon.Warning)

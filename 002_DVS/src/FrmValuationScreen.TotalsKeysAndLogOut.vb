@@ -335,7 +335,7 @@ Partial Public Class FrmValuationScreen
 
         _dialogResult = MessageBox.Show(CStr(StringTable.ReadTextAt82156Len118()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
 
-        If _dialogResult = 1 Then
+        If _dialogResult = DialogResult.OK Then
 
             PBPage.Controls.Clear()
 
