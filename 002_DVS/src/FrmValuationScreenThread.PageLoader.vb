@@ -429,8 +429,8 @@ Partial Public Class FrmValuationScreenThread
                 End If
                 ' This runs only after the first page, assuming _currentIndex started at 0.
                 If _currentIndex = 1 Then
-                    cvc()
-                    cvb()
+                    CreatePageColumns()
+                    CreateImageGrids()
                     ' Each layout table gets three grid rows per GraphDetailsTable row counted at
                     ' this moment. For example, one row gives a RowCount of 3.
                     LeftColumnPanel.ColumnCount = 1
@@ -513,12 +513,12 @@ Partial Public Class FrmValuationScreenThread
     ''' The worker calls these directly, so they only create the panels: LoadAllPages adds them to
     ''' the pages on the UI thread, keeping the order the Anchor handlers rely on.
     ''' </summary>
-    Private Sub cvc()
+    Private Sub CreatePageColumns()
         LeftColumnPanel = New TableLayoutPanel
         RightColumnPanel = New TableLayoutPanel
     End Sub
 
-    Private Sub cvb()
+    Private Sub CreateImageGrids()
         _imageGridOne = New TableLayoutPanel
         _imageGridTwo = New TableLayoutPanel
     End Sub
