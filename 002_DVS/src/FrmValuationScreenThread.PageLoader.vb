@@ -416,16 +416,16 @@ Partial Public Class FrmValuationScreenThread
                     If (PageCount < 75) Then
                         ' Invoke runs the callback on the UI thread and blocks this worker until
                         ' it returns, so the callbacks run strictly in the order written.
-                        Me.Invoke(New MethodInvoker(AddressOf cyh))
-                        Me.Invoke(New MethodInvoker(AddressOf cyi))
+                        Me.Invoke(New MethodInvoker(AddressOf ShowPageCountOnFirstTab))
+                        Me.Invoke(New MethodInvoker(AddressOf RemoveSecondPageTab))
                     Else
-                        Me.Invoke(New MethodInvoker(AddressOf cyj))
-                        Me.Invoke(New MethodInvoker(AddressOf cyk))
+                        Me.Invoke(New MethodInvoker(AddressOf NameFirstPageTab))
+                        Me.Invoke(New MethodInvoker(AddressOf ShowPageCountOnSecondTab))
                     End If
                 End If
                 'End Added : Jira DVS-754
                 If _currentIndex < PageCount Then
-                    Me.Invoke(New MethodInvoker(AddressOf cyl))
+                    Me.Invoke(New MethodInvoker(AddressOf AdvanceProgressBar))
                 End If
                 ' This runs only after the first page, assuming _currentIndex started at 0.
                 If _currentIndex = 1 Then
@@ -465,7 +465,7 @@ Partial Public Class FrmValuationScreenThread
             Catch ex As Exception
                 ProgressForm.Close()
                 ProgressForm.Dispose()
-                Me.Invoke(New MethodInvoker(AddressOf cym))
+                Me.Invoke(New MethodInvoker(AddressOf HideProgressBarOnFailure))
                 loadAll(_currentIndex - 1)
                 _logger.Error(Frmlogin.authorid + StringTable.ReadTextAt76718Len48() + ex.Message)
             End Try
@@ -477,32 +477,32 @@ Partial Public Class FrmValuationScreenThread
                 _elapsed = _endTime.Subtract(_startTime)
                 Dim elapsedSeconds As Double = _elapsed.TotalSeconds
                 _elapsedText = elapsedSeconds.ToString(StringTable.ReadTextAt75586Len16())
-                Me.Invoke(New MethodInvoker(AddressOf cyn))
-                Me.Invoke(New MethodInvoker(AddressOf cyo))
-                Me.Invoke(New MethodInvoker(AddressOf cyp))
-                Me.Invoke(New MethodInvoker(AddressOf cyq))
-                Me.Invoke(New MethodInvoker(AddressOf cyr))
-                Me.Invoke(New MethodInvoker(AddressOf cys))
-                Me.Invoke(New MethodInvoker(AddressOf cyt))
-                Me.Invoke(New MethodInvoker(AddressOf cyu))
-                Me.Invoke(New MethodInvoker(AddressOf cyv))
-                Me.Invoke(New MethodInvoker(AddressOf cyw))
-                Me.Invoke(New MethodInvoker(AddressOf cyx))
-                Me.Invoke(New MethodInvoker(AddressOf cyy))
-                Me.Invoke(New MethodInvoker(AddressOf cyz))
+                Me.Invoke(New MethodInvoker(AddressOf RecordAnswerScriptDownload))
+                Me.Invoke(New MethodInvoker(AddressOf HideProgressBar))
+                Me.Invoke(New MethodInvoker(AddressOf HideLoadingLabel))
+                Me.Invoke(New MethodInvoker(AddressOf ShowStartTimeCaption))
+                Me.Invoke(New MethodInvoker(AddressOf ShowStartTime))
+                Me.Invoke(New MethodInvoker(AddressOf ShowTimeCaption))
+                Me.Invoke(New MethodInvoker(AddressOf ShowHours))
+                Me.Invoke(New MethodInvoker(AddressOf ShowMinuteSecondSeparator))
+                Me.Invoke(New MethodInvoker(AddressOf ShowMinutes))
+                Me.Invoke(New MethodInvoker(AddressOf ShowSeconds))
+                Me.Invoke(New MethodInvoker(AddressOf ShowHourMinuteSeparator))
+                Me.Invoke(New MethodInvoker(AddressOf ShowTotalPagesCaption))
+                Me.Invoke(New MethodInvoker(AddressOf ShowTotalPages))
                 ' Only one of these two sets of final callbacks runs, chosen by
                 ' _useAlternateSequence.
                 If _useAlternateSequence = True Then
-                    Me.Invoke(New MethodInvoker(AddressOf cza))
-                    Me.Invoke(New MethodInvoker(AddressOf czb))
-                    Me.Invoke(New MethodInvoker(AddressOf czc))
-                    Me.Invoke(New MethodInvoker(AddressOf czd))
-                    Me.Invoke(New MethodInvoker(AddressOf cze))
+                    Me.Invoke(New MethodInvoker(AddressOf ShowAcceptButton))
+                    Me.Invoke(New MethodInvoker(AddressOf EnableMarkDetails))
+                    Me.Invoke(New MethodInvoker(AddressOf EnableFinishButton))
+                    Me.Invoke(New MethodInvoker(AddressOf ShowFinishButton))
+                    Me.Invoke(New MethodInvoker(AddressOf ShowRejectButton))
                 Else
-                    Me.Invoke(New MethodInvoker(AddressOf czf))
-                    Me.Invoke(New MethodInvoker(AddressOf czg))
-                    Me.Invoke(New MethodInvoker(AddressOf czh))
-                    Me.Invoke(New MethodInvoker(AddressOf czi))
+                    Me.Invoke(New MethodInvoker(AddressOf DisableFinishButton))
+                    Me.Invoke(New MethodInvoker(AddressOf HideFinishButton))
+                    Me.Invoke(New MethodInvoker(AddressOf HideRejectButton))
+                    Me.Invoke(New MethodInvoker(AddressOf DisableMarkDetails))
                 End If
             End If
         Next
@@ -524,93 +524,96 @@ Partial Public Class FrmValuationScreenThread
     End Sub
 
     ''' <summary>
-    ''' UI-thread steps of the page loader, run in order through Me.Invoke. cyh to cyk name the
-    ''' page tabs once every page is read (fewer than 75 pages keep only the first tab), cyl moves
-    ''' the progress bar one page on, cym hides it after a failed page, cyn to cyz record the
-    ''' download and show the timing labels, cza to cze open marking and czf to czi close it.
+    ''' UI-thread steps of the page loader, run in order through Me.Invoke.
+    ''' ShowPageCountOnFirstTab to ShowPageCountOnSecondTab name the page tabs once every page is
+    ''' read (fewer than 75 pages keep only the first tab), AdvanceProgressBar moves the progress
+    ''' bar one page on, HideProgressBarOnFailure hides it after a failed page,
+    ''' RecordAnswerScriptDownload to ShowTotalPages record the download and show the timing labels,
+    ''' ShowAcceptButton to ShowRejectButton open marking and DisableFinishButton to
+    ''' DisableMarkDetails close it.
     ''' </summary>
-    Private Sub cyh()
+    Private Sub ShowPageCountOnFirstTab()
         TabPage5.Text = StringTable.ReadTextAt702Len18() & PageCount.ToString()
     End Sub
-    Private Sub cyi()
+    Private Sub RemoveSecondPageTab()
         tbcImages.TabPages.RemoveAt(1)
     End Sub
-    Private Sub cyj()
+    Private Sub NameFirstPageTab()
         TabPage5.Text = StringTable.ReadTextAt702Len24()
     End Sub
-    Private Sub cyk()
+    Private Sub ShowPageCountOnSecondTab()
         TabPage6.Text = StringTable.ReadTextAt256Len22() & PageCount.ToString()
     End Sub
-    Private Sub cyl()
+    Private Sub AdvanceProgressBar()
         ProgressBar1.Value = ProgressBar1.Value + 1
     End Sub
-    Private Sub cym()
+    Private Sub HideProgressBarOnFailure()
         ProgressBar1.Visible = False
     End Sub
-    Private Sub cyn()
+    Private Sub RecordAnswerScriptDownload()
         SaveAnswerScriptDownload()
     End Sub
-    Private Sub cyo()
+    Private Sub HideProgressBar()
         ProgressBar1.Visible = False
     End Sub
-    Private Sub cyp()
+    Private Sub HideLoadingLabel()
         lblLoaded.Visible = False
     End Sub
-    Private Sub cyq()
+    Private Sub ShowStartTimeCaption()
         lblstarttime.Visible = True
     End Sub
-    Private Sub cyr()
+    Private Sub ShowStartTime()
         lblst.Visible = True
     End Sub
-    Private Sub cys()
+    Private Sub ShowTimeCaption()
         TimeLabel.Visible = True
     End Sub
-    Private Sub cyt()
+    Private Sub ShowHours()
         lblhours.Visible = True
     End Sub
-    Private Sub cyu()
+    Private Sub ShowMinuteSecondSeparator()
         lblseperator2.Visible = True
     End Sub
-    Private Sub cyv()
+    Private Sub ShowMinutes()
         lblminutes.Visible = True
     End Sub
-    Private Sub cyw()
+    Private Sub ShowSeconds()
         lblseconds.Visible = True
     End Sub
-    Private Sub cyx()
+    Private Sub ShowHourMinuteSeparator()
         lblseperator1.Visible = True
     End Sub
-    Private Sub cyy()
+    Private Sub ShowTotalPagesCaption()
         lblTotPages.Visible = True
     End Sub
-    Private Sub cyz()
+    Private Sub ShowTotalPages()
         lblTotalPgs.Visible = True
     End Sub
-    Private Sub cza()
+    Private Sub ShowAcceptButton()
         Btnaccept.Visible = True
     End Sub
-    Private Sub czb()
+    Private Sub EnableMarkDetails()
         PBmarkdetails.Enabled = True
     End Sub
-    Private Sub czc()
+    Private Sub EnableFinishButton()
         BtnFinish.Enabled = True
     End Sub
-    Private Sub czd()
+    Private Sub ShowFinishButton()
         BtnFinish.Visible = True
     End Sub
-    Private Sub cze()
+    Private Sub ShowRejectButton()
         RejectButton.Visible = True
     End Sub
-    Private Sub czf()
+    Private Sub DisableFinishButton()
         BtnFinish.Enabled = False
     End Sub
-    Private Sub czg()
+    Private Sub HideFinishButton()
         BtnFinish.Visible = False
     End Sub
-    Private Sub czh()
+    Private Sub HideRejectButton()
         RejectButton.Visible = False
     End Sub
-    Private Sub czi()
+    Private Sub DisableMarkDetails()
         PBmarkdetails.Enabled = False
     End Sub
 #End Region
