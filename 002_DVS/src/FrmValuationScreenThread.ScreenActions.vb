@@ -11,70 +11,70 @@ Partial Public Class FrmValuationScreenThread
         ''' clears the box, refocuses it and stops. The box's Name must parse as a number, because
         ''' it is read as the maximum mark below.
         ''' </summary>
-        Friend Shared Sub ValidateFractionInput(ByVal b As Object, ByVal c As TextBox)
+        Friend Shared Sub ValidateFractionInput(ByVal owner As Object, ByVal markTextBox As TextBox)
             Try
                 ' This check only shows a message. It does not clear the box or exit, so
                 ' validation carries on.
-                If (UCase(c.Text) = CStr(StringTable.ReadTextAt810Len4())) Then
+                If (UCase(markTextBox.Text) = CStr(StringTable.ReadTextAt810Len4())) Then
                     MessageBox.Show(CStr(StringTable.ReadTextAt59586Len36()), CStr(StringTable.ReadTextAt25814Len18()))
                 End If
-                For z As Integer = 0 To c.Text.Length - 1
+                For z As Integer = 0 To markTextBox.Text.Length - 1
                     If (Valuation.strisMarksInFraction = CStr(StringTable.ReadTextAt10Len2())) Then
-                        If (c.Text(z) = CStr(StringTable.ReadTextAt82Len2())) Then
+                        If (markTextBox.Text(z) = CStr(StringTable.ReadTextAt82Len2())) Then
                             MessageBox.Show(CStr(StringTable.ReadTextAt58710Len40()), CStr(StringTable.ReadTextAt25814Len18()))
-                            c.Text = ""
-                            c.Focus()
+                            markTextBox.Text = ""
+                            markTextBox.Focus()
                             Exit Sub
                         End If
                     End If
                     ' Rejects any character that is not a digit or has code 63 or above, except
                     ' space (32) and period (46).
-                    If (Not IsNumeric(c.Text(z)) Or Asc(c.Text(z)) >= 63) Then
-                        If Asc(c.Text(z)) = 32 Or Asc(c.Text(z)) = 46 Then
+                    If (Not IsNumeric(markTextBox.Text(z)) Or Asc(markTextBox.Text(z)) >= 63) Then
+                        If Asc(markTextBox.Text(z)) = 32 Or Asc(markTextBox.Text(z)) = 46 Then
 
                         Else
                             MessageBox.Show(CStr(StringTable.ReadTextAt58710Len40()), CStr(StringTable.ReadTextAt25814Len18()))
-                            c.Text = ""
-                            c.Focus()
+                            markTextBox.Text = ""
+                            markTextBox.Focus()
                             Exit Sub
                         End If
                     End If
                     ' Guards the look-ahead at z + 1, so the pair test never runs on the last
                     ' character.
-                    If (z + 1 < c.Text.Length) Then
-                        If c.Text(z) = CStr(StringTable.ReadTextAt8Len2()) Or (c.Text(z) = CStr(StringTable.ReadTextAt82Len2()) And c.Text(z + 1) = CStr(StringTable.ReadTextAt82Len2())) Then
+                    If (z + 1 < markTextBox.Text.Length) Then
+                        If markTextBox.Text(z) = CStr(StringTable.ReadTextAt8Len2()) Or (markTextBox.Text(z) = CStr(StringTable.ReadTextAt82Len2()) And markTextBox.Text(z + 1) = CStr(StringTable.ReadTextAt82Len2())) Then
                             MessageBox.Show(CStr(StringTable.ReadTextAt58710Len40()), CStr(StringTable.ReadTextAt25814Len18()))
-                            c.Text = ""
-                            c.Focus()
+                            markTextBox.Text = ""
+                            markTextBox.Focus()
                             Exit Sub
                         End If
                     End If
-                    If (c.Text(z) = CStr(StringTable.ReadTextAt1436Len2()) Or c.Text(z) = CStr(StringTable.ReadTextAt23608Len2()) Or c.Text(z) = CStr(StringTable.ReadTextAt23592Len2()) Or c.Text(z) = CStr(StringTable.ReadTextAt156Len2()) Or c.Text(z) = CStr(StringTable.ReadTextAt23406Len2()) Or c.Text(z) = CStr(StringTable.ReadTextAt77026Len2())) Then
+                    If (markTextBox.Text(z) = CStr(StringTable.ReadTextAt1436Len2()) Or markTextBox.Text(z) = CStr(StringTable.ReadTextAt23608Len2()) Or markTextBox.Text(z) = CStr(StringTable.ReadTextAt23592Len2()) Or markTextBox.Text(z) = CStr(StringTable.ReadTextAt156Len2()) Or markTextBox.Text(z) = CStr(StringTable.ReadTextAt23406Len2()) Or markTextBox.Text(z) = CStr(StringTable.ReadTextAt77026Len2())) Then
                         MessageBox.Show(CStr(StringTable.ReadTextAt58710Len40()), CStr(StringTable.ReadTextAt25814Len18()))
-                        c.Text = ""
-                        c.Focus()
+                        markTextBox.Text = ""
+                        markTextBox.Focus()
                         Exit Sub
                     End If
                     ' Tests only the first and last characters, so the result is the same on every
                     ' pass.
-                    If (c.Text(0) = CStr(StringTable.ReadTextAt8Len2())) Or (c.Text.Substring(c.Text.Length - 1, 1) = CStr(StringTable.ReadTextAt8Len2())) Then
+                    If (markTextBox.Text(0) = CStr(StringTable.ReadTextAt8Len2())) Or (markTextBox.Text.Substring(markTextBox.Text.Length - 1, 1) = CStr(StringTable.ReadTextAt8Len2())) Then
                         MessageBox.Show(CStr(StringTable.ReadTextAt58710Len40()), CStr(StringTable.ReadTextAt25814Len18()))
-                        c.Text = ""
-                        c.Focus()
+                        markTextBox.Text = ""
+                        markTextBox.Focus()
                         Exit Sub
                     End If
                 Next
                 ' Runs after every character has passed. For empty text the loop is skipped and
                 ' CDbl("") throws, so the catch below only logs it and the box keeps its text.
-                If (CDbl(c.Text.Trim) > CDbl(c.Name.Trim)) Then
+                If (CDbl(markTextBox.Text.Trim) > CDbl(markTextBox.Name.Trim)) Then
                     MessageBox.Show(CStr(StringTable.ReadTextAt58710Len40()), CStr(StringTable.ReadTextAt25814Len18()))
-                    c.Text = ""
-                    c.Focus()
+                    markTextBox.Text = ""
+                    markTextBox.Focus()
                     Exit Sub
                 End If
             Catch ex As Exception
                 ' Any failure here is logged with the author id. No message is shown to the user.
-                CType(b, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt57534Len38()) & ex.Message)
+                CType(owner, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt57534Len38()) & ex.Message)
             End Try
         End Sub
 
@@ -82,7 +82,7 @@ Partial Public Class FrmValuationScreenThread
         ''' Returns True unless both annotation flags match and some required page lacks
         ''' annotations, or an exception occurs.
         ''' </summary>
-        Friend Shared Function CollectAnnotatedPages(ByVal b As Object) As Boolean
+        Friend Shared Function CollectAnnotatedPages(ByVal owner As Object) As Boolean
             CollectAnnotatedPages = True
             Try
                 If (UCase(Valuation.strAnnotationinAllPages) = CStr(StringTable.ReadTextAt1378Len2())) And UCase(Valuation.strISAnnotationAllowed) = CStr(StringTable.ReadTextAt1378Len2()) Then
@@ -90,7 +90,7 @@ Partial Public Class FrmValuationScreenThread
                     Dim numbers As String()
                     Dim dtNumbers As DataTable, dtnumbers1 As DataTable
                     Dim dc As DataColumn
-                    CType(b, FrmValuationScreenThread).PBPage.AutoScroll = True
+                    CType(owner, FrmValuationScreenThread).PBPage.AutoScroll = True
                     pagenumber = Valuation.intmaskedpagedetails
                     ' The masked pages and the mandatory pages are joined into one list so that a
                     ' single comma split covers both.
@@ -110,7 +110,7 @@ Partial Public Class FrmValuationScreenThread
 
                     dtNumbers.Columns.Add(dc)
                     Dim pictureindex As Integer = 0
-                    For Each pict As PictureBox In CType(b, FrmValuationScreenThread)._pendingItems
+                    For Each pict As PictureBox In CType(owner, FrmValuationScreenThread)._pendingItems
                         ' Find returns Nothing when no entry occurs in the name, and Nothing = ""
                         ' is True in VB. Matching is by substring, so entry "1" also matches a
                         ' name containing "10". If pagenumber is empty, numbers is {""}, every
@@ -127,8 +127,8 @@ Partial Public Class FrmValuationScreenThread
                         pictureindex += 1
                     Next
 
-                    dtnumbers1 = CType(b, FrmValuationScreenThread).AnnotationView.GetPictureBoxID()
-                    Dim values As Object = CType(b, FrmValuationScreenThread).BuildMissingQuestionList(dtNumbers, dtnumbers1).ToString
+                    dtnumbers1 = CType(owner, FrmValuationScreenThread).AnnotationView.GetPictureBoxID()
+                    Dim values As Object = CType(owner, FrmValuationScreenThread).BuildMissingQuestionList(dtNumbers, dtnumbers1).ToString
                     ' A non-empty result lists the pages still missing annotations, which blocks
                     ' the save.
                     If values <> "" Then
@@ -137,22 +137,22 @@ Partial Public Class FrmValuationScreenThread
                         CollectAnnotatedPages = False
                     End If
                 End If
-            Catch h As Exception
+            Catch ex As Exception
                 CollectAnnotatedPages = False
-                CType(b, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt83420Len68()) & h.Message)
+                CType(owner, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt83420Len68()) & ex.Message)
             End Try
         End Function
 
 
-        Friend Shared Sub SaveEncryptedValuation(ByVal b As Object)
+        Friend Shared Sub SaveEncryptedValuation(ByVal owner As Object)
             Try
-                If (CType(b, FrmValuationScreenThread).CalibrationMode = CStr(StringTable.ReadTextAt10Len2())) Then
-                    CType(b, FrmValuationScreenThread).DeleteTemporaryPageFiles()
-                    CType(b, FrmValuationScreenThread).CalibrationMode = CStr(StringTable.ReadTextAt1378Len2())
+                If (CType(owner, FrmValuationScreenThread).CalibrationMode = CStr(StringTable.ReadTextAt10Len2())) Then
+                    CType(owner, FrmValuationScreenThread).DeleteTemporaryPageFiles()
+                    CType(owner, FrmValuationScreenThread).CalibrationMode = CStr(StringTable.ReadTextAt1378Len2())
                 End If
-                Dim annotationpath As String = AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.ReadTextAt86784Len44()) & CType(b, FrmValuationScreenThread).QuestionId
+                Dim annotationpath As String = AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.ReadTextAt86784Len44()) & CType(owner, FrmValuationScreenThread).QuestionId
                 Try
-                    CType(b, FrmValuationScreenThread).AnnotationView.Graphics_WriteXML(annotationpath & CStr(StringTable.ReadTextAt26684Len8()))
+                    CType(owner, FrmValuationScreenThread).AnnotationView.Graphics_WriteXML(annotationpath & CStr(StringTable.ReadTextAt26684Len8()))
 
                     ' The old encrypted file is removed first, so a failed encryption leaves no
                     ' encrypted file rather than the previous one.
@@ -175,10 +175,10 @@ Partial Public Class FrmValuationScreenThread
 
                 Catch ex As Exception
                     File.Delete(annotationpath & CStr(StringTable.ReadTextAt26684Len8()))
-                    CType(b, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt34960Len98()) & ex.Message)
+                    CType(owner, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt34960Len98()) & ex.Message)
                 End Try
             Catch ex As Exception
-                CType(b, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt34960Len98()) & ex.Message)
+                CType(owner, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt34960Len98()) & ex.Message)
             End Try
         End Sub
     End Class
