@@ -11,7 +11,7 @@ Partial Public Class FrmValuationScreenThread
     ''' and 2 of PBPage, and 0 and 1 of PBPage2. Reordering those children changes which panels are
     ''' aligned.
     ''' </summary>
-    Private Sub AnchorControlsLeft(ByVal b As Object, ByVal c As EventArgs)
+    Private Sub AnchorControlsLeft(ByVal sender As Object, ByVal e As EventArgs)
         Try
             Dim tableOne As TableLayoutPanel
             ' Each table has its own Try, so a missing or mistyped child skips only that table.
@@ -126,7 +126,7 @@ Partial Public Class FrmValuationScreenThread
     ''' This works the same way as AnchorControlsLeft, but with no sides anchored, so each control
     ''' is centred in its cell.
     ''' </summary>
-    Private Sub AnchorControlsNone(ByVal b As Object, ByVal c As EventArgs)
+    Private Sub AnchorControlsNone(ByVal sender As Object, ByVal e As EventArgs)
         Try
             Dim tableOne As TableLayoutPanel
             tableOne = CType(PBPage.Controls(1), TableLayoutPanel)
@@ -231,7 +231,7 @@ Partial Public Class FrmValuationScreenThread
     ''' This works the same way as AnchorControlsLeft, but every matching control is pinned to the
     ''' right edge of its cell.
     ''' </summary>
-    Private Sub AnchorControlsRight(ByVal b As Object, ByVal c As EventArgs)
+    Private Sub AnchorControlsRight(ByVal sender As Object, ByVal e As EventArgs)
 
         Try
             Dim tableOne As TableLayoutPanel
