@@ -277,51 +277,51 @@ Partial Public Class FrmValuationScreenThread
                 Dim BankCodefirst As String = BankCode.Substring(BankCode.Length - 2, 2)
 
                 If BankCodefirst = StringTable.ReadTextAt2000Len4() Then
-                    For cpd11 = 0 To CategoryOneCount - 1
+                    For rowIndex = 0 To CategoryOneCount - 1
                         ' Total is a Double and the cell text is converted implicitly, so
                         ' non-numeric text throws InvalidCastException.
-                        Total = Total + ar(cpd11)(1).ToString
+                        Total = Total + ar(rowIndex)(1).ToString
                     Next
-                    For cpd11 = CategoryOneCount To ar.Length - 1
+                    For rowIndex = CategoryOneCount To ar.Length - 1
                         ' CInt rounds to the nearest whole number, so fractional amounts lose
                         ' their fraction before ranking.
-                        _amounts.Add(CInt(ar(cpd11)(1)))
+                        _amounts.Add(CInt(ar(rowIndex)(1)))
                     Next
                 End If
 
                 If BankCodefirst = StringTable.ReadTextAt35566Len4() Then
-                    For cpd11 = 0 To CategoryTwoCount - 1
-                        Total = Total + ar(cpd11)(1).ToString
+                    For rowIndex = 0 To CategoryTwoCount - 1
+                        Total = Total + ar(rowIndex)(1).ToString
                     Next
-                    For cpd11 = CategoryTwoCount To ar.Length - 1
-                        _amounts.Add(CInt(ar(cpd11)(1)))
+                    For rowIndex = CategoryTwoCount To ar.Length - 1
+                        _amounts.Add(CInt(ar(rowIndex)(1)))
                     Next
                 End If
 
                 If BankCodefirst = StringTable.ReadTextAt41194Len4() Then
-                    For cpd11 = 0 To CategoryThreeCount - 1
+                    For rowIndex = 0 To CategoryThreeCount - 1
 
-                        Total = Total + ar(cpd11)(1).ToString
+                        Total = Total + ar(rowIndex)(1).ToString
                     Next
-                    For cpd11 = CategoryThreeCount To ar.Length - 1
-                        _amounts.Add(CInt(ar(cpd11)(1)))
+                    For rowIndex = CategoryThreeCount To ar.Length - 1
+                        _amounts.Add(CInt(ar(rowIndex)(1)))
                     Next
                 End If
                 If BankCodefirst = StringTable.ReadTextAt62142Len4() Then
-                    For cpd11 = 0 To CategoryFourCount - 1
+                    For rowIndex = 0 To CategoryFourCount - 1
 
-                        Total = Total + ar(cpd11)(1).ToString
+                        Total = Total + ar(rowIndex)(1).ToString
                     Next
-                    For cpd11 = CategoryFourCount To ar.Length - 1
-                        _amounts.Add(CInt(ar(cpd11)(1)))
+                    For rowIndex = CategoryFourCount To ar.Length - 1
+                        _amounts.Add(CInt(ar(rowIndex)(1)))
                     Next
                 End If
                 If BankCodefirst = StringTable.ReadTextAt2018Len4() Then
-                    For cpd11 = 0 To CategoryFiveCount - 1
-                        Total = Total + ar(cpd11)(1).ToString
+                    For rowIndex = 0 To CategoryFiveCount - 1
+                        Total = Total + ar(rowIndex)(1).ToString
                     Next
-                    For cpd11 = CategoryFiveCount To ar.Length - 1
-                        _amounts.Add(CInt(ar(cpd11)(1)))
+                    For rowIndex = CategoryFiveCount To ar.Length - 1
+                        _amounts.Add(CInt(ar(rowIndex)(1)))
                     Next
                 End If
                 Dim drSrch1() As DataRow
@@ -382,13 +382,13 @@ Partial Public Class FrmValuationScreenThread
         Dim Collecamt As Integer = TotalRecordsToBeFiltered1 - (CategoryOneCount + CategoryTwoCount + CategoryThreeCount + CategoryFourCount + CategoryFiveCount)
         If Collecamt > 0 Then
 
-            For cqr As Integer = 0 To Collecamt - 1
+            For rank As Integer = 0 To Collecamt - 1
 
-                ' Sort then Reverse leaves _amounts in descending order, so index cqr picks the
-                ' cqr-th largest amount.
+                ' Sort then Reverse leaves _amounts in descending order, so index rank picks the
+                ' rank-th largest amount.
                 _amounts.Sort()
                 _amounts.Reverse()
-                Total = Total + _amounts(cqr).ToString
+                Total = Total + _amounts(rank).ToString
             Next
         End If
     End Sub
