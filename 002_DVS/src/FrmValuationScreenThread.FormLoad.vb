@@ -204,7 +204,7 @@ Partial Public Class FrmValuationScreenThread
                     ImportedTable = ds1.Tables(StringTable.ReadTextAt2650Len10()).Copy()
                     System.IO.File.Delete(strxmldocpath1 + StringTable.ReadTextAt26684Len8())
                 Else
-                    chek_lov(QuestionId)
+                    LoadStoredMarks(QuestionId)
                 End If
 
                 BuildValuationRows()
@@ -219,7 +219,7 @@ Partial Public Class FrmValuationScreenThread
                     ImportedTable = ds2.Tables(StringTable.ReadTextAt2650Len10()).Copy()
                     System.IO.File.Delete(strxmldocpath + StringTable.ReadTextAt26684Len8())
                 Else
-                    chek_lov(QuestionId)
+                    LoadStoredMarks(QuestionId)
                 End If
 
                 BuildValuationRows()

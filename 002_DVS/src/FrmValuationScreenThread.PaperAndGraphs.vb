@@ -289,7 +289,7 @@ Partial Public Class FrmValuationScreenThread
             _logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt87396Length38() & ex.Message)
         End Try
     End Sub
-    Public Function chek_lov(ByVal aslid As String) As Boolean
+    Public Function LoadStoredMarks(ByVal aslid As String) As Boolean
         Return FrmValuationScreenThread.ValuationHelper.LoadObtainedMarks(Me, aslid)
     End Function
     Private Sub TabValuationChanged(ByVal sender As Object, ByVal e As System.EventArgs)
