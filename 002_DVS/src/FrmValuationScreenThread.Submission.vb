@@ -562,11 +562,11 @@ Partial Public Class FrmValuationScreenThread
             End If
             ' Offline, this uses whatever rows the dataset already holds.
             If _dataSet.Tables(StringTable.ReadTextAt4512Len28()).Rows.Count <> 0 Then
-                Dim Dtacowb As DataTable
+                Dim inputMarks As DataTable
 
-                Dtacowb = _dataSet.Tables(StringTable.ReadTextAt4512Len28())
+                inputMarks = _dataSet.Tables(StringTable.ReadTextAt4512Len28())
                 'Create an instance of Rule Engine component
-                Dim clsmDVSFilterationRule1 As New clsmDVSFilterationRule(Dtacowb, _rulesTable)
+                Dim clsmDVSFilterationRule1 As New clsmDVSFilterationRule(inputMarks, _rulesTable)
                 'Filter the table corresponding the rules stored in the structure template table and            structure answer table
                 Dim dtfilter As DataTable = clsmDVSFilterationRule1.GetFilteredMarks
                 ' The total used for confirmation and the later comparison comes from the filtered
