@@ -19,24 +19,19 @@ Partial Public Class FrmValuationScreenThread
             ' controls.
             tableOne = CType(PBPage.Controls(1), TableLayoutPanel)
             Dim picture As PictureBox
-            Dim captionLabel As Label
             For index = 0 To tableOne.Controls.Count - 1
                 ' Controls are matched by type name against StringTable entries and then cast. If
                 ' a name matches but the cast fails, the pass over this table stops.
                 If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
-                    picture = New PictureBox()
-                    captionLabel = New Label()
                     picture = CType(tableOne.Controls(index), PictureBox)
                     picture.Anchor = AnchorStyles.Left
                 End If
                 If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
-                    Dim textLabel As Label = New Label()
-                    textLabel = CType(tableOne.Controls(index), Label)
+                    Dim textLabel As Label = CType(tableOne.Controls(index), Label)
                     textLabel.Anchor = AnchorStyles.Left
                 End If
                 If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
-                    Dim innerPanel As Panel = New Panel()
-                    innerPanel = CType(tableOne.Controls(index), Panel)
+                    Dim innerPanel As Panel = CType(tableOne.Controls(index), Panel)
                     innerPanel.Anchor = AnchorStyles.Left
                 End If
             Next
@@ -47,22 +42,17 @@ Partial Public Class FrmValuationScreenThread
             Dim tableTwo As TableLayoutPanel
             tableTwo = CType(PBPage.Controls(2), TableLayoutPanel)
             Dim picture As PictureBox
-            Dim captionLabel As Label
             For index = 0 To tableTwo.Controls.Count - 1
                 If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
-                    picture = New PictureBox()
-                    captionLabel = New Label()
                     picture = CType(tableTwo.Controls(index), PictureBox)
                     picture.Anchor = AnchorStyles.Left
                 End If
                 If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
-                    Dim textLabel As Label = New Label()
-                    textLabel = CType(tableTwo.Controls(index), Label)
+                    Dim textLabel As Label = CType(tableTwo.Controls(index), Label)
                     textLabel.Anchor = AnchorStyles.Left
                 End If
                 If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
-                    Dim innerPanel As Panel = New Panel()
-                    innerPanel = CType(tableTwo.Controls(index), Panel)
+                    Dim innerPanel As Panel = CType(tableTwo.Controls(index), Panel)
                     innerPanel.Anchor = AnchorStyles.Left
                 End If
             Next
@@ -72,22 +62,17 @@ Partial Public Class FrmValuationScreenThread
             Dim tableThree As TableLayoutPanel
             tableThree = CType(PBPage2.Controls(0), TableLayoutPanel)
             Dim picture As PictureBox
-            Dim captionLabel As Label
             For index = 0 To tableThree.Controls.Count - 1
                 If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
-                    picture = New PictureBox()
-                    captionLabel = New Label()
                     picture = CType(tableThree.Controls(index), PictureBox)
                     picture.Anchor = AnchorStyles.Left
                 End If
                 If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
-                    Dim textLabel As Label = New Label()
-                    textLabel = CType(tableThree.Controls(index), Label)
+                    Dim textLabel As Label = CType(tableThree.Controls(index), Label)
                     textLabel.Anchor = AnchorStyles.Left
                 End If
                 If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
-                    Dim innerPanel As Panel = New Panel()
-                    innerPanel = CType(tableThree.Controls(index), Panel)
+                    Dim innerPanel As Panel = CType(tableThree.Controls(index), Panel)
                     innerPanel.Anchor = AnchorStyles.Left
                 End If
             Next
@@ -97,22 +82,17 @@ Partial Public Class FrmValuationScreenThread
             Dim tableFour As TableLayoutPanel
             tableFour = CType(PBPage2.Controls(1), TableLayoutPanel)
             Dim picture As PictureBox
-            Dim captionLabel As Label
             For index = 0 To tableFour.Controls.Count - 1
                 If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
-                    picture = New PictureBox()
-                    captionLabel = New Label()
                     picture = CType(tableFour.Controls(index), PictureBox)
                     picture.Anchor = AnchorStyles.Left
                 End If
                 If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
-                    Dim textLabel As Label = New Label()
-                    textLabel = CType(tableFour.Controls(index), Label)
+                    Dim textLabel As Label = CType(tableFour.Controls(index), Label)
                     textLabel.Anchor = AnchorStyles.Left
                 End If
                 If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
-                    Dim innerPanel As Panel = New Panel()
-                    innerPanel = CType(tableFour.Controls(index), Panel)
+                    Dim innerPanel As Panel = CType(tableFour.Controls(index), Panel)
                     innerPanel.Anchor = AnchorStyles.Left
                 End If
             Next
@@ -134,18 +114,15 @@ Partial Public Class FrmValuationScreenThread
             Dim captionLabel As Label
             For index = 0 To tableOne.Controls.Count - 1
                 If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
-                    picture = New PictureBox()
                     picture = CType(tableOne.Controls(index), PictureBox)
                     picture.Anchor = AnchorStyles.None
                 End If
                 If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
-                    captionLabel = New Label()
                     captionLabel = CType(tableOne.Controls(index), Label)
                     captionLabel.Anchor = AnchorStyles.None
                 End If
                 If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
-                    Dim innerPanel As Panel = New Panel()
-                    innerPanel = CType(tableOne.Controls(index), Panel)
+                    Dim innerPanel As Panel = CType(tableOne.Controls(index), Panel)
                     innerPanel.Anchor = AnchorStyles.None
                 End If
             Next
@@ -158,18 +135,15 @@ Partial Public Class FrmValuationScreenThread
             Dim captionLabel As Label
             For index = 0 To tableTwo.Controls.Count - 1
                 If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
-                    picture = New PictureBox()
                     picture = CType(tableTwo.Controls(index), PictureBox)
                     picture.Anchor = AnchorStyles.None
                 End If
                 If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
-                    captionLabel = New Label()
                     captionLabel = CType(tableTwo.Controls(index), Label)
                     captionLabel.Anchor = AnchorStyles.None
                 End If
                 If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
-                    Dim innerPanel As Panel = New Panel()
-                    innerPanel = CType(tableTwo.Controls(index), Panel)
+                    Dim innerPanel As Panel = CType(tableTwo.Controls(index), Panel)
                     innerPanel.Anchor = AnchorStyles.None
                 End If
             Next
@@ -184,18 +158,15 @@ Partial Public Class FrmValuationScreenThread
             Dim captionLabel As Label
             For index = 0 To tableThree.Controls.Count - 1
                 If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
-                    picture = New PictureBox()
                     picture = CType(tableThree.Controls(index), PictureBox)
                     picture.Anchor = AnchorStyles.None
                 End If
                 If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
-                    captionLabel = New Label()
                     captionLabel = CType(tableThree.Controls(index), Label)
                     captionLabel.Anchor = AnchorStyles.None
                 End If
                 If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
-                    Dim innerPanel As Panel = New Panel()
-                    innerPanel = CType(tableThree.Controls(index), Panel)
+                    Dim innerPanel As Panel = CType(tableThree.Controls(index), Panel)
                     innerPanel.Anchor = AnchorStyles.None
                 End If
             Next
@@ -208,18 +179,15 @@ Partial Public Class FrmValuationScreenThread
             Dim captionLabel As Label
             For index = 0 To tableFour.Controls.Count - 1
                 If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
-                    picture = New PictureBox()
                     picture = CType(tableFour.Controls(index), PictureBox)
                     picture.Anchor = AnchorStyles.None
                 End If
                 If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
-                    captionLabel = New Label()
                     captionLabel = CType(tableFour.Controls(index), Label)
                     captionLabel.Anchor = AnchorStyles.None
                 End If
                 If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
-                    Dim innerPanel As Panel = New Panel()
-                    innerPanel = CType(tableFour.Controls(index), Panel)
+                    Dim innerPanel As Panel = CType(tableFour.Controls(index), Panel)
                     innerPanel.Anchor = AnchorStyles.None
                 End If
             Next
@@ -240,18 +208,15 @@ Partial Public Class FrmValuationScreenThread
             Dim captionLabel As Label
             For index = 0 To tableOne.Controls.Count - 1
                 If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
-                    picture = New PictureBox()
                     picture = CType(tableOne.Controls(index), PictureBox)
                     picture.Anchor = AnchorStyles.Right
                 End If
                 If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
-                    captionLabel = New Label()
                     captionLabel = CType(tableOne.Controls(index), Label)
                     captionLabel.Anchor = AnchorStyles.Right
                 End If
                 If tableOne.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
-                    Dim innerPanel As Panel = New Panel()
-                    innerPanel = CType(tableOne.Controls(index), Panel)
+                    Dim innerPanel As Panel = CType(tableOne.Controls(index), Panel)
                     innerPanel.Anchor = AnchorStyles.Right
                 End If
             Next
@@ -264,18 +229,15 @@ Partial Public Class FrmValuationScreenThread
             Dim captionLabel As Label
             For index = 0 To tableTwo.Controls.Count - 1
                 If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
-                    picture = New PictureBox()
                     picture = CType(tableTwo.Controls(index), PictureBox)
                     picture.Anchor = AnchorStyles.Right
                 End If
                 If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
-                    captionLabel = New Label()
                     captionLabel = CType(tableTwo.Controls(index), Label)
                     captionLabel.Anchor = AnchorStyles.Right
                 End If
                 If tableTwo.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
-                    Dim innerPanel As Panel = New Panel()
-                    innerPanel = CType(tableTwo.Controls(index), Panel)
+                    Dim innerPanel As Panel = CType(tableTwo.Controls(index), Panel)
                     innerPanel.Anchor = AnchorStyles.Right
                 End If
             Next
@@ -288,18 +250,15 @@ Partial Public Class FrmValuationScreenThread
             Dim captionLabel As Label
             For index = 0 To tableThree.Controls.Count - 1
                 If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
-                    picture = New PictureBox()
                     picture = CType(tableThree.Controls(index), PictureBox)
                     picture.Anchor = AnchorStyles.Right
                 End If
                 If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
-                    captionLabel = New Label()
                     captionLabel = CType(tableThree.Controls(index), Label)
                     captionLabel.Anchor = AnchorStyles.Right
                 End If
                 If tableThree.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
-                    Dim innerPanel As Panel = New Panel()
-                    innerPanel = CType(tableThree.Controls(index), Panel)
+                    Dim innerPanel As Panel = CType(tableThree.Controls(index), Panel)
                     innerPanel.Anchor = AnchorStyles.Right
                 End If
             Next
@@ -312,18 +271,15 @@ Partial Public Class FrmValuationScreenThread
             Dim captionLabel As Label
             For index = 0 To tableFour.Controls.Count - 1
                 If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt11910Len20() Then
-                    picture = New PictureBox()
                     picture = CType(tableFour.Controls(index), PictureBox)
                     picture.Anchor = AnchorStyles.Right
                 End If
                 If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt20998Len10() Then
-                    captionLabel = New Label()
                     captionLabel = CType(tableFour.Controls(index), Label)
                     captionLabel.Anchor = AnchorStyles.Right
                 End If
                 If tableFour.Controls(index).[GetType]().Name = StringTable.ReadTextAt8052Len10() Then
-                    Dim innerPanel As Panel = New Panel()
-                    innerPanel = CType(tableFour.Controls(index), Panel)
+                    Dim innerPanel As Panel = CType(tableFour.Controls(index), Panel)
                     innerPanel.Anchor = AnchorStyles.Right
                 End If
             Next
