@@ -628,8 +628,7 @@ Partial Public Class FrmValuationScreenThread
             tble = DirectCast(Me.PBmarkdetails.Controls(1), TableLayoutPanel)
             For p As Integer = 0 To tble.Controls.Count - 1
                 If tble.Controls(p).GetType.Name = StringTable.ReadTextAt4244Len14() Then
-                    Dim Objcheck As New TextBox
-                    Objcheck = DirectCast(tble.Controls(p), TextBox)
+                    Dim Objcheck As TextBox = DirectCast(tble.Controls(p), TextBox)
                     ' Both Tags are read through the same named property by late binding, so each
                     ' Tag must expose that property. Only the first matching text box is updated.
                     If CallByName(Objcheck.Tag, CStr(StringTable.ReadTextAt49116Len18()), CallType.Get) = CallByName(txtmarks.Tag, CStr(StringTable.ReadTextAt49116Len18()), CallType.Get) Then

@@ -444,7 +444,6 @@ Partial Public Class FrmValuationScreenThread
                 ' Only controls whose type name matches are treated as mark boxes, and empty boxes
                 ' are skipped.
                 If tlMarkallocationpanel.Controls.Item(i).GetType().Name = StringTable.ReadTextAt4244Len14() Then
-                    txtbox = New TextBox
                     txtbox = tlMarkallocationpanel.Controls.Item(i)
                     If Not txtbox.Text = "" Then
                         validatetxtmark(txtbox)
@@ -479,7 +478,6 @@ Partial Public Class FrmValuationScreenThread
             For intColumncount = 0 To tlMarkallocationpanel.Controls.Count - 1
                 Dim txtbox As TextBox
                 If tlMarkallocationpanel.Controls.Item(intColumncount).GetType().Name = StringTable.ReadTextAt4244Len14() Then
-                    txtbox = New TextBox
                     txtbox = CType(tlMarkallocationpanel.Controls.Item(intColumncount), TextBox)
                     If Not txtbox.Text = "" Then
 

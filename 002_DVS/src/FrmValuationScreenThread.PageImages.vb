@@ -36,8 +36,7 @@ Partial Public Class FrmValuationScreenThread
             _annotationMode = CStr(StringTable.ReadTextAt10Len2())
             _annotationState = ""
             _annotationPending = False
-            Dim dtdisplayquestion As New DataTable
-            dtdisplayquestion = _dataSet.Tables(CStr(StringTable.ReadTextAt22224Len30())).Copy()
+            Dim dtdisplayquestion As DataTable = _dataSet.Tables(CStr(StringTable.ReadTextAt22224Len30())).Copy()
             ' The first row of the copy is dropped, and the placeholder inserted at index 0 takes
             ' its place as the default selection.
             dtdisplayquestion.Rows(0).Delete()

@@ -28,8 +28,7 @@ Partial Public Class FrmValuationScreenThread
                 cda.Fill(ds_Obtained_Mark, StringTable.ReadTextAt2650Len10())
                 For i As Integer = 0 To tlp.Controls.Count - 1
                     If tlp.Controls(i).GetType().Name = StringTable.ReadTextAt4244Len14() Then
-                        Dim txtob1 As New TextBox
-                        txtob1 = tlp.Controls(i)
+                        Dim txtob1 As TextBox = tlp.Controls(i)
 
                         txtob1.Text = ds_Obtained_Mark.Tables(0).Rows(CallCOunt).Item(3).ToString()
                         CType(form, FrmValuationScreenThread).ToolTip1.SetToolTip(txtob1, StringTable.DecodeStringAt19290Length22() & ds_Obtained_Mark.Tables(0).Rows(CallCOunt).Item(3).ToString())
@@ -314,8 +313,7 @@ Partial Public Class FrmValuationScreenThread
                 f.ShowDialog()
             End If
             Try
-                Dim TXTbox As New TextBox
-                TXTbox = CType(sender, TextBox)
+                Dim TXTbox As TextBox = CType(sender, TextBox)
                 If TXTbox.Text <> "" Then
                     CType(form, FrmValuationScreenThread).validatetxtmark(TXTbox)
                 End If
