@@ -357,7 +357,6 @@ Partial Public Class FrmValuationScreenThread
                 ' unchanged and the next pass works on the same row again. Each such failure still
                 ' uses up one of the PageCount passes.
                 _currentIndex = _currentIndex + 1
-                'Start Added : Jira DVS-754
                 If _currentIndex = _dataSet.Tables(StringTable.ReadTextAt33076Len36()).Rows.Count Then
 
                     ' This block must run at most once per DataSet. A DataTable can belong to only
@@ -379,7 +378,6 @@ Partial Public Class FrmValuationScreenThread
                         Me.Invoke(New MethodInvoker(AddressOf ShowPageCountOnSecondTab))
                     End If
                 End If
-                'End Added : Jira DVS-754
                 If _currentIndex < PageCount Then
                     Me.Invoke(New MethodInvoker(AddressOf AdvanceProgressBar))
                 End If

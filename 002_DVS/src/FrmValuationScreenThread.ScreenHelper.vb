@@ -47,7 +47,6 @@ Partial Public Class FrmValuationScreenThread
                         End If
                     End If
 
-                    ''DVS-2927
                     If Not IsNumeric(markTextBox.Text(index)) Or Asc(markTextBox.Text(index)) >= 63 Then
                         ' A character passes only if it is a digit below code 63, a space (32) or
                         ' a period (46). For example, "7.5" passes and "7a" is refused.
