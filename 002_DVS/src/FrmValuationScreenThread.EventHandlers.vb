@@ -312,7 +312,7 @@ Partial Public Class FrmValuationScreenThread
         Me.ToolTip1.SetToolTip(Me.btnLogOut, CStr(StringTable.ReadTextAt15954Len12()))
     End Sub
 
-    Private Sub OnPreviousPageClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnFirstPageButton(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' This jumps straight to the first page, index 0. If already there, it only shows a
         ' message.
         If _pageIndex = 0 Then

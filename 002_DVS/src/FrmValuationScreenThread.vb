@@ -547,7 +547,7 @@ Partial Public Class FrmValuationScreenThread
         AddHandler btnASLeft.Click, AddressOf AnchorControlsLeft
         AddHandler btnASCenter.Click, AddressOf AnchorControlsNone
         AddHandler btnASRight.Click, AddressOf AnchorControlsRight
-        AddHandler btnFirst.Click, AddressOf OnPreviousPageClicked
+        AddHandler btnFirst.Click, AddressOf OnFirstPageButton
         AddHandler btnPrevious.Click, AddressOf OnPreviousPageButton
         AddHandler btnNext.Click, AddressOf OnNextPageButton
         AddHandler btnLast.Click, AddressOf OnLastPageButton
