@@ -15,7 +15,7 @@ Partial Public Class FrmValuationScreenThread
     Private Shared _elapsedText As Object
 
 #Region "toolkit remove confirmation"
-    Private Sub SubmitAnswerScript()
+    Private Sub LogOut()
         _closeResult = MessageBox.Show(StringTable.ReadTextAt82156Len118(), StringTable.ReadTextAt25814Len18(), MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
         ' A result of 1 is DialogResult.OK. Cancel leaves the script open with nothing released.
         If _closeResult = 1 Then
@@ -82,8 +82,8 @@ Partial Public Class FrmValuationScreenThread
         End If
     End Sub
 
-    Private Sub HandleSubmitClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        SubmitAnswerScript()
+    Private Sub OnLogOutClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        LogOut()
     End Sub
 #End Region
 

@@ -528,7 +528,7 @@ Partial Public Class FrmValuationScreenThread
         AddHandler RejectButton.Click, AddressOf HandleConnectionRetry
         AddHandler RejectButton.MouseEnter, AddressOf OnSecondIconEnter
         AddHandler RejectButton.MouseLeave, AddressOf OnSecondIconLeave
-        AddHandler btnLogOut.Click, AddressOf HandleSubmitClick
+        AddHandler btnLogOut.Click, AddressOf OnLogOutClick
         AddHandler btnLogOut.MouseHover, AddressOf SetLogOutToolTip
         AddHandler BtnZoomIn.Click, AddressOf OnValidateClick
         AddHandler BtnZoomIn.MouseEnter, AddressOf OnThirdIconEnter
