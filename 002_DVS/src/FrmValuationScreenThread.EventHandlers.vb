@@ -6,7 +6,7 @@ Partial Public Class FrmValuationScreenThread
 
     Private _errorClickCount As Integer
 
-    Private Sub HandleConnectionRetry(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ReportErrorPages(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim oFrmErrorPageDetails As FrmErrorPageDetails
         Try
             ' The connection is checked before the confirmation, so in online mode a missing
@@ -666,7 +666,7 @@ Partial Public Class FrmValuationScreenThread
     ''' </summary>
     Private Sub NotifyIncompletePages()
         HasIncompletePages = False
-        HandleConnectionRetry(Me, EventArgs.Empty)
+        ReportErrorPages(Me, EventArgs.Empty)
     End Sub
 
     ''' <summary>

@@ -285,7 +285,7 @@ Partial Public Class FrmValuationScreenThread
 #End Region
 
 #Region "Continue button code for marking "
-    Private Sub ValidateAndSubmit2(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ValidateAndContinue(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim result As DataRow()
         ' Scripts of 75 pages or more cannot be continued until the second page has been shown.
         If PageCount >= 75 Then

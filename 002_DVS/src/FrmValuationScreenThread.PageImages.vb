@@ -455,7 +455,7 @@ Partial Public Class FrmValuationScreenThread
 
     End Function
 
-    Private Sub OnValidateClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnZoomInClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The connection failure dialog is modal, and the graph viewer check still runs after it
         ' closes.
         If NetworkStatus.IsConnected() = False And Frmlogin.isOffline = False Then

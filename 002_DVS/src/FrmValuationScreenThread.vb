@@ -521,16 +521,16 @@ Partial Public Class FrmValuationScreenThread
         AddHandler tbcImages.SelectedIndexChanged, AddressOf OnTabIndexChanged
         AddHandler PBPage.Paint, AddressOf PBPage_Paint
         AddHandler PBPage.Click, AddressOf FocusPage
-        AddHandler Btnaccept.Click, AddressOf ValidateAndSubmit2
+        AddHandler Btnaccept.Click, AddressOf ValidateAndContinue
         AddHandler Btnaccept.MouseEnter, AddressOf OnFirstIconEnter
         AddHandler Btnaccept.MouseLeave, AddressOf OnFirstIconLeave
         AddHandler BtnFinish.Click, AddressOf ValidateAndSubmit
-        AddHandler RejectButton.Click, AddressOf HandleConnectionRetry
+        AddHandler RejectButton.Click, AddressOf ReportErrorPages
         AddHandler RejectButton.MouseEnter, AddressOf OnSecondIconEnter
         AddHandler RejectButton.MouseLeave, AddressOf OnSecondIconLeave
         AddHandler btnLogOut.Click, AddressOf OnLogOutClick
         AddHandler btnLogOut.MouseHover, AddressOf SetLogOutToolTip
-        AddHandler BtnZoomIn.Click, AddressOf OnValidateClick
+        AddHandler BtnZoomIn.Click, AddressOf OnZoomInClick
         AddHandler BtnZoomIn.MouseEnter, AddressOf OnThirdIconEnter
         AddHandler BtnZoomIn.MouseLeave, AddressOf OnThirdIconLeave
         AddHandler lblcoursename.Click, AddressOf OpenTotalAnswerKey
