@@ -547,14 +547,11 @@ namespace Annotation
                 AreaRegion = new System.Drawing.Region(AreaPath);
                 // Widening turns the stroke into its drawn outline, which is added to the region,
                 // so a straight stroke, which encloses no area, can be hit as well.
-                if (AreaPath.PointCount > 0)
+                using (Pen widenPen = new Pen(Color.Black, myPenWidth))
                 {
-                    using (Pen widenPen = new Pen(Color.Black, myPenWidth))
-                    {
-                        AreaPath.Widen(widenPen);
-                    }
-                    AreaRegion.Union(AreaPath);
+                    AreaPath.Widen(widenPen);
                 }
+                AreaRegion.Union(AreaPath);
             
         }
        

@@ -488,14 +488,11 @@ namespace Annotation
             AreaRegion = new Region(AreaPath);
             // The widened outline is added, so a straight stroke, which encloses no area, can be
             // hit as well.
-            if (AreaPath.PointCount > 0)
+            using (Pen widenPen = new Pen(Color.Black, myPenWidth))
             {
-                using (Pen widenPen = new Pen(Color.Black, myPenWidth))
-                {
-                    AreaPath.Widen(widenPen);
-                }
-                AreaRegion.Union(AreaPath);
+                AreaPath.Widen(widenPen);
             }
+            AreaRegion.Union(AreaPath);
         }
 
         #endregion Create GraphicsPath Object

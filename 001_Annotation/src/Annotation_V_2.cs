@@ -753,14 +753,11 @@ namespace Annotation
                 AreaRegion = new Region(AreaPath);
                 // The widened outline is added, so a straight stroke, which encloses no area, can
                 // be hit as well.
-                if (AreaPath.PointCount > 0)
+                using (Pen widenPen = new Pen(Color.Black, 2))
                 {
-                    using (Pen widenPen = new Pen(Color.Black, 2))
-                    {
-                        AreaPath.Widen(widenPen);
-                    }
-                    AreaRegion.Union(AreaPath);
+                    AreaPath.Widen(widenPen);
                 }
+                AreaRegion.Union(AreaPath);
 
             }
             catch (Exception)

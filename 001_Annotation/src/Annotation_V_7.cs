@@ -1227,14 +1227,11 @@ namespace Annotation
                 this.AreaRegion = new Region(this.AreaPath);
                 // The widened outline is added, so a straight stroke, which encloses no area, can
                 // be hit as well.
-                if (this.AreaPath.PointCount > 0)
+                using (Pen widenPen = new Pen(Color.Black, this.iPenSize))
                 {
-                    using (Pen widenPen = new Pen(Color.Black, this.iPenSize))
-                    {
-                        this.AreaPath.Widen(widenPen);
-                    }
-                    this.AreaRegion.Union(this.AreaPath);
+                    this.AreaPath.Widen(widenPen);
                 }
+                this.AreaRegion.Union(this.AreaPath);
             }
             catch (Exception ex)
             {
