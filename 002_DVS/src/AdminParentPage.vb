@@ -10,6 +10,16 @@ Public Class AdminParentPage
 
     End Sub
 
+    Private Sub ClearScreens()
+        Dim oldScreens(Me.PBfrm.Controls.Count - 1) As Control
+        Me.PBfrm.Controls.CopyTo(oldScreens, 0)
+        Me.PBfrm.Controls.Clear()
+        For Each oldScreen As Control In oldScreens
+            ' Only the screen forms are disposed; the designer's own button in the panel is not.
+            If TypeOf oldScreen Is Form Then oldScreen.Dispose()
+        Next
+    End Sub
+
     ''' <summary>
     ''' This button is also the form's CancelButton, so pressing Esc runs this logout as well.
     ''' </summary>
@@ -28,7 +38,7 @@ Public Class AdminParentPage
         FrmUnlock.WindowState = FormWindowState.Maximized
         ' Clearing first keeps only one admin screen in PBfrm, so each menu click replaces the
         ' current screen rather than stacking it.
-        Me.PBfrm.Controls.Clear()
+        ClearScreens()
         Me.PBfrm.Controls.Add(FrmUnlock)
         FrmUnlock.Show()
     End Sub
@@ -37,7 +47,7 @@ Public Class AdminParentPage
         Dim FrmResetPassword As New ResetPassword
         FrmResetPassword.MdiParent = Me
         FrmResetPassword.WindowState = FormWindowState.Maximized
-        Me.PBfrm.Controls.Clear()
+        ClearScreens()
         Me.PBfrm.Controls.Add(FrmResetPassword)
         FrmResetPassword.Show()
     End Sub
@@ -46,7 +56,7 @@ Public Class AdminParentPage
         Dim frmAppsetting As New frmAppsettings
         frmAppsetting.MdiParent = Me
         frmAppsetting.WindowState = FormWindowState.Maximized
-        Me.PBfrm.Controls.Clear()
+        ClearScreens()
         Me.PBfrm.Controls.Add(frmAppsetting)
         frmAppsetting.Show()
     End Sub
@@ -55,7 +65,7 @@ Public Class AdminParentPage
         Dim frmAnnotationSelection As New frmAnnotationSelection
         frmAnnotationSelection.MdiParent = Me
         frmAnnotationSelection.WindowState = FormWindowState.Maximized
-        Me.PBfrm.Controls.Clear()
+        ClearScreens()
         Me.PBfrm.Controls.Add(frmAnnotationSelection)
         frmAnnotationSelection.Show()
     End Sub
@@ -64,7 +74,7 @@ Public Class AdminParentPage
         Dim frmQuestionDetails As New frmViewQuestionDetails
         frmQuestionDetails.MdiParent = Me
         frmQuestionDetails.WindowState = FormWindowState.Maximized
-        Me.PBfrm.Controls.Clear()
+        ClearScreens()
         Me.PBfrm.Controls.Add(frmQuestionDetails)
         frmQuestionDetails.Show()
     End Sub
@@ -73,7 +83,7 @@ Public Class AdminParentPage
         Dim frmClearOfflineFiles As New frmClearOfflineFiles()
         frmClearOfflineFiles.MdiParent = Me
         frmClearOfflineFiles.WindowState = FormWindowState.Maximized
-        Me.PBfrm.Controls.Clear()
+        ClearScreens()
         Me.PBfrm.Controls.Add(frmClearOfflineFiles)
         frmClearOfflineFiles.Show()
     End Sub
@@ -83,7 +93,7 @@ Public Class AdminParentPage
             Dim frmBatchAnnotationCreation as New frmBatchAnnotationCreation
             frmBatchAnnotationCreation.MdiParent = Me
             frmBatchAnnotationCreation.WindowState = FormWindowState.Maximized
-            Me.PBfrm.Controls.Clear()
+            ClearScreens()
             Me.PBfrm.Controls.Add(frmBatchAnnotationCreation)
             frmBatchAnnotationCreation.Show()
 
@@ -96,7 +106,7 @@ Public Class AdminParentPage
         Dim frmpdfconversion as New frmpdfconversion
         frmpdfconversion.MdiParent=me
         frmpdfconversion.WindowState=FormWindowState.Maximized
-        Me.PBfrm.Controls.Clear()
+        ClearScreens()
         Me.PBfrm.Controls.Add(frmpdfconversion)
         frmpdfconversion.Show()
         
