@@ -30,7 +30,7 @@ Public Class AdminVerficationPage
         frm.MdiParent = Me
         frm.WindowState = FormWindowState.Maximized
         ' The panel holds only one page at a time.
-        PBfrm.Controls.Clear()
+        ClearPage()
         PBfrm.Controls.Add(frm)
         frm.Show()
     End Sub
@@ -39,7 +39,7 @@ Public Class AdminVerficationPage
         Dim frm As New ResetPassword
         frm.MdiParent = Me
         frm.WindowState = FormWindowState.Maximized
-        PBfrm.Controls.Clear()
+        ClearPage()
         PBfrm.Controls.Add(frm)
         frm.Show()
     End Sub
@@ -48,7 +48,7 @@ Public Class AdminVerficationPage
         Dim frm As New frmAppsettings
         frm.MdiParent = Me
         frm.WindowState = FormWindowState.Maximized
-        PBfrm.Controls.Clear()
+        ClearPage()
         PBfrm.Controls.Add(frm)
         frm.Show()
     End Sub
@@ -59,7 +59,7 @@ Public Class AdminVerficationPage
         Dim frm As New frmAnnotationSelection
         frm.MdiParent = Me
         frm.WindowState = FormWindowState.Maximized
-        PBfrm.Controls.Clear()
+        ClearPage()
         PBfrm.Controls.Add(frm)
         frm.Show()
     End Sub
@@ -67,7 +67,7 @@ Public Class AdminVerficationPage
         Dim frm As New frmViewQuestionDetails
         frm.MdiParent = Me
         frm.WindowState = FormWindowState.Maximized
-        PBfrm.Controls.Clear()
+        ClearPage()
         PBfrm.Controls.Add(frm)
         frm.Show()
     End Sub
@@ -76,7 +76,7 @@ Public Class AdminVerficationPage
         Dim frm As New frmClearOfflineFiles
         frm.MdiParent = Me
         frm.WindowState = FormWindowState.Maximized
-        PBfrm.Controls.Clear()
+        ClearPage()
         PBfrm.Controls.Add(frm)
         frm.Show()
     End Sub
@@ -86,7 +86,7 @@ Public Class AdminVerficationPage
         Dim frm As New frmBatchAnnotationCreation
         frm.MdiParent = Me
         frm.WindowState = FormWindowState.Maximized
-        PBfrm.Controls.Clear()
+        ClearPage()
         PBfrm.Controls.Add(frm)
         frm.Show()
     End Sub
@@ -95,9 +95,18 @@ Public Class AdminVerficationPage
         Dim frm As New frmpdfconversion
         frm.MdiParent = Me
         frm.WindowState = FormWindowState.Maximized
-        PBfrm.Controls.Clear()
+        ClearPage()
         PBfrm.Controls.Add(frm)
         frm.Show()
+    End Sub
+
+    Private Sub ClearPage()
+        Dim pages(PBfrm.Controls.Count - 1) As Control
+        PBfrm.Controls.CopyTo(pages, 0)
+        PBfrm.Controls.Clear()
+        For Each page As Control In pages
+            page.Dispose()
+        Next
     End Sub
 
 End Class
