@@ -39,9 +39,9 @@ Partial Public Class FrmValuationScreen
                     For i As Integer = 0 To ParagraphWiseGrace.Length - 1
                         filterString += ParagraphWiseGrace(i)("Narrative") + ",  "
                     Next
-                    ' Only the last character is cut, so for narratives A and B the text "A,  B,
-                    ' " is shown as "A,  B, ".
-                    MsgBox("Grace mark has awarded to the paragraph " + filterString.Substring(0, filterString.Length - 1), (MsgBoxStyle.OkOnly), "IEValuation")
+                    ' The trailing separator is cut, so for narratives A and B the text "A,  B,
+                    ' " is shown as "A,  B".
+                    MsgBox("Grace mark has awarded to the paragraph " + filterString.Substring(0, filterString.Length - 3), (MsgBoxStyle.OkOnly), "IEValuation")
                     TValuationtime.Enabled = True
                     Exit Sub
                 End If
@@ -209,8 +209,10 @@ Partial Public Class FrmValuationScreen
         Dim isuploadsucceed As Boolean
         Try
             ZipPath = AppDomain.CurrentDomain.BaseDirectory() + "Annotation/" + "stream_" + ValuationKey + ".xml"             'Getting the Annotation xml final file path
-            ' The XML and the zip are only written when absent, so a retry after a failed upload
-            ' reuses the files from the earlier attempt.
+            ' Files left from an earlier attempt are removed first, so the XML and the zip are
+            ' written again from the current annotations.
+            If System.IO.File.Exists(ZipPath) Then System.IO.File.Delete(ZipPath)
+            If System.IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory() + "Annotation/" + "stream_" + ValuationKey + ".zip") Then System.IO.File.Delete(AppDomain.CurrentDomain.BaseDirectory() + "Annotation/" + "stream_" + ValuationKey + ".zip")
             If System.IO.File.Exists(ZipPath) = False Then
                 isuploadsucceed = AnnotationControl.Graphics_WriteXML(ZipPath)
             End If
@@ -531,10 +533,10 @@ Partial Public Class FrmValuationScreen
                                 Next
 
                                 SummaryTable.Rows.Add(SummaryRow)
-                                ' When the sub-group held more than one row, p is advanced once
-                                ' more, so the next _select entry is not used to start a
+                                ' When the sub-group held more than one row, p is advanced past
+                                ' its other rows, so none of them is used to start a
                                 ' sub-group.
-                                If _subselect.Length > 1 Then p = p + 1
+                                If _subselect.Length > 1 Then p = p + _subselect.Length - 1
                             Next
                         End If
 
