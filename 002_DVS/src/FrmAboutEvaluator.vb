@@ -74,6 +74,10 @@ Public Class FrmAboutEvaluator
         End Try
     End Sub
 
+    Private Sub FrmAboutEvaluator_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Application.RemoveMessageFilter(Me)
+    End Sub
+
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
         FrmDVSParentPage.Dispose()
         FrmDVSParentPage.Show()
