@@ -491,6 +491,7 @@ Public Class FrmDVSParentPage
                 If UCase(objCenterResult) <> StringTable.ReadTextAt1378Len2() Then
                     MessageBox.Show(CStr(objCenterResult + StringTable.DecodeText13124Len4() + StringTable.DecodeText13124Len4() + StringTable.DecodeText48398Len54()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OK, MessageBoxIcon.Information)
                     CloseLoginForm()
+                    Exit Sub
                 End If
             End If
 
@@ -536,7 +537,7 @@ Public Class FrmDVSParentPage
             ' Dialog choice: the summary flag forces the plain details dialog. Otherwise a nonzero
             ' rechecking allocation picks the rechecking dialog, else the plain dialog if any
             ' pattern row exists. Rows(0) throws on an empty table, and a blank rechecking count
-            ' makes Convert.ToInt32 throw. The empty Catch then skips the dialog without logging.
+            ' makes Convert.ToInt32 throw. The Catch then logs the error and skips the dialog.
             If (UCase(Valuation.strEnableRecheckingSummary)) = CStr(StringTable.ReadTextAt10Len2()) Then
                 Dim ChildForm As New frmEvaluationDetails
                 ChildForm.lblMaxAS.Text = dtblQuestionDetails.Rows(0).Item(CStr(StringTable.DecodeText84260Len12())).ToString
@@ -563,7 +564,7 @@ Public Class FrmDVSParentPage
                 ChildForm.ShowDialog()
             End If
         Catch ex As Exception
-
+            appLogger.Error(Frmlogin.authorid, ex)
         End Try
     End Sub
 
