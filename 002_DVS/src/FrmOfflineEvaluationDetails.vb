@@ -42,10 +42,11 @@ Public Class FrmOfflineEvaluationDetails
 
     Protected Sub CreateTable()
 
-        ' Columns get no DataType, so all hold strings; sorting by S.No. puts 10 before 2.
+        ' S.No. and Marks are numeric so they sort by value; SrCode holds strings.
         dt = New DataTable("Table1")
         dc = New DataColumn()
         dc.ColumnName = "SNO"
+        dc.DataType = GetType(Integer)
         dt.Columns.Add(dc)
 
         dc = New DataColumn()
@@ -54,6 +55,7 @@ Public Class FrmOfflineEvaluationDetails
 
         dc = New DataColumn()
         dc.ColumnName = "Marks"
+        dc.DataType = GetType(Decimal)
         dt.Columns.Add(dc)
 
     End Sub

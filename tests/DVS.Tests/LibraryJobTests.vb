@@ -105,6 +105,33 @@ Public Class OfflineSummaryJobTests
             If Directory.GetFileSystemEntries(folder.TrimEnd("\"c)).Length = 0 Then Directory.Delete(folder.TrimEnd("\"c))
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The detail view that the summary's View link opens, with the rows read from the evaluated
+    ''' papers file as text: sorting by S.No. or Marks orders by value, so 10 comes after 9.
+    ''' </summary>
+    <Fact>
+    Public Sub Details_SortBySerialAndMarksByValue()
+        Dim evaluated As New DataTable("EvaluationData")
+        evaluated.Columns.Add("SrCode")
+        evaluated.Columns.Add("Marks")
+        For Each paper As String() In {New String() {"R1", "9"}, New String() {"R2", "10"}, New String() {"R3", "2.5"}}
+            evaluated.Rows.Add(paper(0), paper(1))
+        Next
+        Dim papers As New List(Of DataRow)
+        For i As Integer = 1 To 10
+            papers.Add(evaluated.Rows((i - 1) Mod 3))
+        Next
+        Using details As New FrmOfflineEvaluationDetails(papers.ToArray(), "Physics")
+            details.Show()
+            Dim grid As DataGridView = details.dgvEvaluationDetails
+            grid.Sort(grid.Columns("Marks"), System.ComponentModel.ListSortDirection.Descending)
+            Assert.Equal({"10", "10"}, {grid.Rows(0).Cells("Marks").Value.ToString(), grid.Rows(1).Cells("Marks").Value.ToString()})
+            grid.Sort(grid.Columns("SNO"), System.ComponentModel.ListSortDirection.Descending)
+            Assert.Equal({"10", "9"}, {grid.Rows(0).Cells("SNO").Value.ToString(), grid.Rows(1).Cells("SNO").Value.ToString()})
+            details.Close()
+        End Using
+    End Sub
 End Class
 
 Public Class XmlEncryptorRuleTests
