@@ -374,6 +374,10 @@ Public Class FrmStatusIndication
         End If
     End Sub
 
+    Private Sub FrmStatusIndication_Disposed(sender As Object, e As System.EventArgs) Handles MyBase.Disposed
+        Application.RemoveMessageFilter(Me)
+    End Sub
+
     ''' <summary>
     ''' Returning False lets every message continue to its control. The filter only observes input
     ''' to reset the idle counter.
