@@ -62,7 +62,9 @@ Public Class FrmSummaryReport
         Try
 
             Call FillExam()
-            cbExams.Items.Add(AppConfiguration.CmbTextAppendAll)
+            If cbExams.DataSource Is Nothing Then
+                cbExams.Items.Add(AppConfiguration.CmbTextAppendAll)
+            End If
             ' Every handler treats index 0 as "nothing chosen", so the first entry of each combo
             ' can never be used to run a report.
             cbExams.SelectedIndex = 0
@@ -73,6 +75,10 @@ Public Class FrmSummaryReport
             log.Error(Frmlogin.authorid + ":" + " Error in FrmSummaryReport_Load Function " + ex.Message)
         End Try
     End Sub
+    Private Sub FrmSummaryReport_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        Application.RemoveMessageFilter(Me)
+    End Sub
+
     ''' <summary>
     ''' Loads report types for the selected exam. cbExams must be bound (SelectedValue not Nothing)
     ''' before this runs.
