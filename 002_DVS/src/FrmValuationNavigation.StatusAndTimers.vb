@@ -29,15 +29,18 @@ Partial Public Class FrmValuationNavigation
 
     Private Sub LoadValuationStatus()
         Me._valuation.OpenConnection()
-        Me._command.Parameters.Clear()
-        Me._command.CommandType = CommandType.Text
-        Me._command.CommandText = CStr(StringTable.ReadTextAt88432Len134())
-        Me._adapter.SelectCommand = Me._command
-        Me._command.Connection = Me._valuation.sqlcon
-        ' ExecuteScalar returns Nothing when there is no row, which leaves CurrentFilter as
-        ' Nothing. A DBNull result cannot convert to String and throws.
-        CurrentFilter = Me._command.ExecuteScalar
-        Me._valuation.CloseConnection()
+        Try
+            Me._command.Parameters.Clear()
+            Me._command.CommandType = CommandType.Text
+            Me._command.CommandText = CStr(StringTable.ReadTextAt88432Len134())
+            Me._adapter.SelectCommand = Me._command
+            Me._command.Connection = Me._valuation.sqlcon
+            ' ExecuteScalar returns Nothing when there is no row, which leaves CurrentFilter as
+            ' Nothing. A DBNull result cannot convert to String and throws.
+            CurrentFilter = Me._command.ExecuteScalar
+        Finally
+            Me._valuation.CloseConnection()
+        End Try
     End Sub
 
 
@@ -145,6 +148,7 @@ Partial Public Class FrmValuationNavigation
                         EncDecFIles.CryptoHelp.EncryptFile(direname & CStr(StringTable.ReadTextAt26684Len8()), direname & CStr(StringTable.ReadTextAt62092Len8()), CStr(StringTable.ReadTextAt202Len6()))
                         IO.File.Delete(direname & CStr(StringTable.ReadTextAt26684Len8()))
                     Catch ex As Exception
+                        _logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt27348Len98()) & ex.Message)
                         Try
                             IO.File.Delete(direname & CStr(StringTable.ReadTextAt26684Len8()))
                         Catch ex1 As Exception
@@ -391,6 +395,7 @@ Partial Public Class FrmValuationNavigation
                         ' stepped back one, using characters 15 and 16 of the file name.
                         Try
                             imagesrc = Image.FromFile(SelectedSection)
+                            imagesrc.Dispose()
                         Catch ex As Exception
                             ''Deleting the ASID if it not opened by the valuator 
                             IO.File.Delete(SelectedSection)
@@ -492,6 +497,7 @@ Partial Public Class FrmValuationNavigation
             Me._command.ExecuteNonQuery()
             _valuation.CloseConnection()
         Catch ex As Exception
+            _valuation.CloseConnection()
             _logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt70470Len68()) & ex.Message)
         End Try
     End Sub
@@ -522,13 +528,13 @@ Partial Public Class FrmValuationNavigation
                             Me.lblhours.Text = (CType((Me.lblhours.Text.Trim), Integer) + 1).ToString
                         End If
                         Me.lblminutes.Text = CStr(StringTable.ReadTextAt2000Len2())
-                        Me.lblminutes.Text = (CType((Me.lblminutes.Text.Trim), Integer) + 1).ToString
+                        Me.lblminutes.Text = CType((Me.lblminutes.Text.Trim), Integer).ToString("00")
                     Else
                         Me.lblminutes.Text = (CType((Me.lblminutes.Text.Trim), Integer) + 1).ToString
                     End If
                 End If
                 Me.lblseconds.Text = CStr(StringTable.ReadTextAt2000Len2())
-                Me.lblseconds.Text = (CType((Me.lblseconds.Text.Trim), Integer) + 1).ToString
+                Me.lblseconds.Text = CType((Me.lblseconds.Text.Trim), Integer).ToString("00")
             Else
                 Me.lblseconds.Text = (CType((Me.lblseconds.Text.Trim), Integer) + 1).ToString
             End If
