@@ -121,7 +121,7 @@ Partial Public Class FrmValuationNavigation
                                 SummaryRow(StringTable.ReadTextAt7440Len18()) = txtdispmark.AccessibleDescription.Trim
 
                                 Dim ainputmark As Double = 0.0
-                                If UCase(txtdispmark.Text) = StringTable.ReadTextAt810Len4() Then
+                                If UCase(txtdispmark.Text.Trim) = StringTable.ReadTextAt810Len4() Then
                                     ainputmark = 0.0
                                 Else
                                     ' Any text that is neither a number nor the special text
@@ -552,20 +552,18 @@ Partial Public Class FrmValuationNavigation
 
     Private Sub OnGoToPageClick(ByVal sender As Object, ByVal e As EventArgs)
         Dim flag As Integer
-        If IsNumeric(txtGoTo.Text.ToString) = True Then
-            QuestionSpacing = Convert.ToInt32(txtGoTo.Text.ToString)
-        End If
+        Dim pageNo As Integer
 
-        If txtGoTo.Text.ToString = "" Then
+        If txtGoTo.Text.ToString = "" OrElse Not Integer.TryParse(txtGoTo.Text.ToString, pageNo) Then
 
             MessageBox.Show(StringTable.ReadTextAt8642Len50(), StringTable.ReadTextAt25814Len18(), MessageBoxButtons.OK, MessageBoxIcon.Error)
             flag = 1
 
-        ElseIf QuestionSpacing = 0 Then
+        ElseIf pageNo = 0 Then
 
             MessageBox.Show(StringTable.ReadTextAt37140Len62(), StringTable.ReadTextAt25814Len18(), MessageBoxButtons.OK, MessageBoxIcon.Information)
             flag = 1
-        ElseIf QuestionSpacing > SelectedNodes.Count Then
+        ElseIf pageNo > SelectedNodes.Count Then
 
             picBoxScroll.Enabled = False
 
@@ -579,7 +577,7 @@ Partial Public Class FrmValuationNavigation
         End If
         ' The entered page is 1-based, so "3" moves to index 2. The checks above reject 0 and
         ' anything beyond the page count.
-        QuestionSpacing -= 1
+        QuestionSpacing = pageNo - 1
         picBoxScroll.Enabled = True
     End Sub
 

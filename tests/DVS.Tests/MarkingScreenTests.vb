@@ -2,6 +2,7 @@
 'MarkingScreenTests.vb
 'Marking a page on FrmValuationScreen as FrmValuation opens it: with the tick-or-cross tool chosen, a
 'left click stamps a tick and a right click a cross, drawn from the image files beside DVS.exe
+'Going to a typed page on FrmValuationNavigation: only a whole page number in range moves the page
 '*****************************************************************************************************/
 <Collection("DVS forms")>
 Public Class MarkingScreenTests
@@ -42,6 +43,28 @@ Public Class MarkingScreenTests
                 Assert.Equal(stamp.ToArgb(), shown.GetPixel(275, 175).ToArgb())
                 Assert.Equal(Color.White.ToArgb(), shown.GetPixel(200, 250).ToArgb())
             End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A page number that is not whole, zero or past the last page is refused with a message and
+    ''' leaves the current page as it was; a page in range becomes the 0-based current page.
+    ''' </summary>
+    <Fact>
+    Public Sub GoToPage_RefusesWhatIsNotAPageAndKeepsTheCurrentPage()
+        Dim screenType As Type = GetType(DVS.FrmValuationNavigation)
+        Using screen As New DVS.FrmValuationNavigation("AS1", "C1", "Physics", "", "KEY", 0)
+            CType(Member(screenType, screen, "SelectedNodes"), ArrayList).AddRange({"page1", "page2", "page3"})
+            SetMember(screenType, screen, "QuestionSpacing", 1)
+            Dim goToClick As Reflection.MethodInfo = screenType.GetMethod("OnGoToPageClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each typed As String In {"2.5", "0", "4", "3"}
+                screen.txtGoTo.Text = typed
+                Dim thrown As Exception = Nothing
+                Dim shown = CloseEach(Sub() goToClick.Invoke(screen, {Nothing, EventArgs.Empty}), thrown)
+                Assert.Null(thrown)
+                Assert.Equal(If(typed = "3", 0, 1), shown.Count)
+                Assert.Equal(If(typed = "3", 2, 1), CInt(Member(screenType, screen, "QuestionSpacing")))
+            Next
         End Using
     End Sub
 End Class
