@@ -239,6 +239,7 @@ Partial Class FrmValuationNavigation
                     instance._adapter.SelectCommand = instance._command
                     instance._command.Connection = instance._valuation.sqlcon
                     instance.Reader = instance._command.ExecuteReader
+                    instance.EncryptedText = Nothing
                     ' Every row returned writes to the same file path.
                     While (instance.Reader.Read())
                         instance.EncryptedText = instance.SignatureText & CStr(StringTable.ReadTextAt5074Len2()) & instance.strQPID & CStr(StringTable.ReadTextAt79560Len8())
@@ -250,10 +251,10 @@ Partial Class FrmValuationNavigation
                         Try
                             'get the size of the stored image to set the buffer size
                             bufferSize = instance.Reader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue)
-                            Dim outByte(bufferSize) As Byte
+                            Dim outByte(bufferSize - 1) As Byte
                             retval = instance.Reader.GetBytes(0, startIndex, outByte, 0, bufferSize)
                             'while a full buffer is read, write it to the file and read on from the next index
-                            While retval = bufferSize
+                            While retval = bufferSize AndAlso bufferSize > 0
                                 instance.Writer.Write(outByte)
                                 instance.Writer.Flush()
                                 startIndex += bufferSize
@@ -267,6 +268,7 @@ Partial Class FrmValuationNavigation
                         Catch ex As Exception
                             instance._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt66220Len34()) & ex.Message)
                             instance.Writer.Close()
+                            File.Delete(instance.EncryptedText)
                             ' Setting EncryptedText to Nothing makes the caller receive Nothing
                             ' when an image read fails. Exit While stops reading any further rows.
                             instance.EncryptedText = Nothing
@@ -336,9 +338,9 @@ Partial Class FrmValuationNavigation
 
                         'get the size of the stored image to set the buffer size
                         bufferSize = instance.Reader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue)
-                        Dim outByte(bufferSize) As Byte
+                        Dim outByte(bufferSize - 1) As Byte
                         retval = instance.Reader.GetBytes(0, startIndex, outByte, 0, bufferSize)
-                        While retval = bufferSize
+                        While retval = bufferSize AndAlso bufferSize > 0
                             instance.Writer.Write(outByte)
                             instance.Writer.Flush()
                             startIndex += bufferSize
@@ -355,6 +357,7 @@ Partial Class FrmValuationNavigation
 
             Catch ex As Exception
                 instance._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt74986Len42()) & ex.Message)
+                If instance.Writer IsNot Nothing Then instance.Writer.Close()
             Finally
                 If instance._valuation.sqlcon.State = ConnectionState.Open Then
                     instance._valuation.CloseConnection()
