@@ -126,8 +126,8 @@ Partial Public Class FrmValuationNavigation
         Friend Shared Sub SaveAndEncryptReport(ByVal owner As Object)
 
 
-            ' The outer handler discards every exception, so the caller never learns that saving
-            ' failed.
+            ' The outer handler logs every exception; the only caller (a MouseUp handler) has
+            ' no handler of its own.
             Try
                 ' Check whether the file is empty; if so remove the old files
                 If DirectCast(owner, FrmValuationNavigation).FilterExpression = CStr(StringTable.ReadTextAt10Len2()) Then
@@ -139,6 +139,7 @@ Partial Public Class FrmValuationNavigation
                 ' svpath has no extension. The plain and encrypted files share this base and
                 ' differ only by suffix.
                 Dim svpath As String = System.AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.ReadTextAt86784Len44()) & DirectCast(owner, FrmValuationNavigation).SaveFileName
+                Dim prevEncrypted As Byte() = Nothing
 
 
                 Try
@@ -149,8 +150,9 @@ Partial Public Class FrmValuationNavigation
                     ' If the encrypted file is present, delete it first
                     If File.Exists(svpath + CStr(StringTable.ReadTextAt62092Len8())) Then
 
-                        ' The old encrypted copy is removed before encrypting, so a failed
-                        ' encryption leaves no older copy behind.
+                        ' The old encrypted copy is removed before encrypting and written back
+                        ' if encryption fails.
+                        prevEncrypted = File.ReadAllBytes(svpath + CStr(StringTable.ReadTextAt62092Len8()))
                         File.Delete(svpath + CStr(StringTable.ReadTextAt62092Len8()))
 
                     End If
@@ -158,6 +160,7 @@ Partial Public Class FrmValuationNavigation
                     ' If the xml file exists, encrypt it
                     If (File.Exists(svpath + CStr(StringTable.ReadTextAt26684Len8()))) Then
                         EncDecFIles.CryptoHelp.EncryptFile(svpath + CStr(StringTable.ReadTextAt26684Len8()), svpath + CStr(StringTable.ReadTextAt62092Len8()), CStr(StringTable.ReadTextAt202Len6()))
+                        prevEncrypted = Nothing
 
                         ' The plain file is deleted only after EncryptFile returns without
                         ' throwing.
@@ -169,6 +172,10 @@ Partial Public Class FrmValuationNavigation
 
 
                 Catch ex As Exception
+                    ' A failed encryption restores the previous encrypted copy.
+                    If prevEncrypted IsNot Nothing Then
+                        File.WriteAllBytes(svpath + CStr(StringTable.ReadTextAt62092Len8()), prevEncrypted)
+                    End If
                     ' Any failure in writing or encrypting removes the plain file.
                     File.Delete(svpath + CStr(StringTable.ReadTextAt26684Len8()))
                     DirectCast(owner, FrmValuationNavigation)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt34960Len98()) & ex.Message)
@@ -176,6 +183,7 @@ Partial Public Class FrmValuationNavigation
 
 
             Catch ex As Exception
+                DirectCast(owner, FrmValuationNavigation)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt34960Len98()) & ex.Message)
             End Try
         End Sub
 
