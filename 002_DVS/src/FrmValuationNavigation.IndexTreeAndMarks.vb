@@ -65,15 +65,16 @@ Partial Public Class FrmValuationNavigation
                         _dataSet.Tables.Add(QuestionsTable.Copy())
                     End If
                     assignmaxmark()
-                    ' QuestionsTable is not cleared after the import above, so the copy added
-                    ' below holds those question rows as well as these template rows.
+                    ' The template rows go into their own table with the template schema and
+                    ' name, so they stay apart from the question rows imported above.
                     Dim templateRows() As DataRow = _dataSet.Tables("templateDetails").Select(CStr(StringTable.ReadTextAt24674Len12()) & strQPID & "'")
+                    Dim templateTable As DataTable = _dataSet.Tables("templateDetails").Clone()
                     For Each row As DataRow In templateRows
-                        QuestionsTable.ImportRow(row)
+                        templateTable.ImportRow(row)
                     Next
                     If _dataSet.Tables.Contains("templateDetails") = True Then
                         _dataSet.Tables.Remove("templateDetails")
-                        _dataSet.Tables.Add(QuestionsTable.Copy())
+                        _dataSet.Tables.Add(templateTable)
                     End If
                 End If
 
@@ -531,7 +532,7 @@ Partial Public Class FrmValuationNavigation
 
                 BottomLayout.Controls.Add(txt2, TotalCount, RetryCount)
 
-                BottomLayout.Controls.Add(P1, 3, ColumnIndex)
+                If LineCount = 0 Then BottomLayout.Controls.Add(P1, 3, RetryCount)
 
                 RetryCount = RetryCount + 1
                 ' Height grows only while the left group is filling, since the right group
