@@ -223,30 +223,35 @@ Partial Public Class FrmValuationNavigation
                         ElseIf CompletedCount = 1 Then
                             stripblocking.ProcessBlackNWhiteImage(bmp, SelectedSection, strcolor, maskrect)
                         End If
+                        bmp.Dispose()
+                        ms.Dispose()
                     Else
                         ' Without masking, the blob is copied byte for byte, in mode 1 or when the
                         ' masking flag holds the second value.
                         If CompletedCount = 1 Or Valuation.strisStripMasking.ToUpper() = StringTable.ReadTextAt10Len2() Then
                             OutputStream = New FileStream(SelectedSection, FileMode.OpenOrCreate, FileAccess.Write)
                             Writer = New BinaryWriter(OutputStream)
-                            Dim retval As Long = 0
-                            Dim startindex As Long = 0
-                            ' Calling GetBytes with a null buffer returns the field's total length
-                            ' in bytes, and that length sizes the copy buffer.
-                            Dim buffersize As Integer = CInt(Reader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue))
-                            Dim outbyte(buffersize) As Byte
-                            retval = Reader.GetBytes(0, startindex, outbyte, 0, buffersize)
-                            ' The loop runs while a read fills the whole requested count. The
-                            ' last, shorter read is written with its exact byte count afterwards.
-                            Do While retval = buffersize
-                                Writer.Write(outbyte)
-                                Writer.Flush()
-                                startindex = startindex + buffersize
+                            Try
+                                Dim retval As Long = 0
+                                Dim startindex As Long = 0
+                                ' Calling GetBytes with a null buffer returns the field's total length
+                                ' in bytes, and that length sizes the copy buffer.
+                                Dim buffersize As Integer = CInt(Reader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue))
+                                Dim outbyte(buffersize - 1) As Byte
                                 retval = Reader.GetBytes(0, startindex, outbyte, 0, buffersize)
-                            Loop
-                            Writer.Write(outbyte, 0, CInt(retval))
-                            Writer.Flush()
-                            Writer.Close()
+                                ' The loop runs while a read fills the whole requested count. The
+                                ' last, shorter read is written with its exact byte count afterwards.
+                                Do While retval = buffersize AndAlso buffersize > 0
+                                    Writer.Write(outbyte)
+                                    Writer.Flush()
+                                    startindex = startindex + buffersize
+                                    retval = Reader.GetBytes(0, startindex, outbyte, 0, buffersize)
+                                Loop
+                                Writer.Write(outbyte, 0, CInt(retval))
+                                Writer.Flush()
+                            Finally
+                                Writer.Close()
+                            End Try
                         End If
                     End If
                     ' This counter is shared, so it counts pages from every instance of the form.
@@ -255,8 +260,8 @@ Partial Public Class FrmValuationNavigation
                 Reader.Close()
                 _valuation.CloseConnection()
             End If
-            ' Failures while writing or encrypting the XML are swallowed here, so they never reach
-            ' the error log below.
+            ' Failures while writing or encrypting the XML are logged here and do not stop the
+            ' method.
             Try
                 Dim xmlFilePath As String
                 xmlFilePath = getfolderpathforvaluation() + StringTable.ReadTextAt5074Len2() + strasid + StringTable.ReadTextAt5074Len2() + pageName + StringTable.DecodeStringAt4982Length8()
@@ -270,6 +275,7 @@ Partial Public Class FrmValuationNavigation
                 ' The generated files are deleted only after encryption has written its output.
                 DeleteGeneratedFiles(getfolderpathforvaluation() + StringTable.ReadTextAt5074Len2() + strasid)
             Catch ex As Exception
+                _logger.Error(Frmlogin.authorid + StringTable.ReadTextAt24760Len26() + ex.Message)
             End Try
 
 
