@@ -73,19 +73,19 @@ Partial Public Class FrmValuationNavigation
             IsDirty = False
             While Reader.Read()
                 IsDirty = True
-                ' Each row reopens the same path from offset 0, and OpenOrCreate does not
-                ' truncate, so bytes past the new end of an existing file stay in place.
-                OutputStream = New FileStream(SelectedSection, FileMode.OpenOrCreate, FileAccess.Write)
+                ' Each row recreates the file at the same path, so any earlier content is
+                ' discarded.
+                OutputStream = New FileStream(SelectedSection, FileMode.Create, FileAccess.Write)
                 Writer = New BinaryWriter(OutputStream)
                 retval = 0
                 startIndex = 0
                 ' Passing Nothing as the buffer makes GetBytes return the column's total length,
                 ' so the first read below asks for the whole blob at once.
                 bufferSize = CInt(Reader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue))
-                ' A VB array bound is the upper index, so this array holds bufferSize + 1 bytes.
-                buffer = New Byte(bufferSize) {}
+                ' A VB array bound is the upper index, so this array holds bufferSize bytes.
+                buffer = New Byte(bufferSize - 1) {}
                 retval = Reader.GetBytes(0, startIndex, buffer, 0, bufferSize)
-                Do While retval = bufferSize
+                Do While retval = bufferSize AndAlso bufferSize > 0
                     Writer.Write(buffer)
                     Writer.Flush()
                     startIndex = startIndex + bufferSize
@@ -110,6 +110,9 @@ Partial Public Class FrmValuationNavigation
         Finally
             ' The normal path has already closed the connection; this only closes it when an
             ' exception left it open.
+            If Writer IsNot Nothing Then Writer.Close()
+            If OutputStream IsNot Nothing Then OutputStream.Close()
+            If Reader IsNot Nothing Then Reader.Close()
             If _valuation.sqlcon.State = ConnectionState.Open Then _valuation.CloseConnection()
         End Try
     End Sub
@@ -238,13 +241,16 @@ Partial Public Class FrmValuationNavigation
                 PBPage.AutoScroll = True
                 PBPage.HorizontalScroll.Enabled = True
                 PBPage.VerticalScroll.Enabled = True
-                Dim Img As New Bitmap(System.Drawing.Bitmap.FromFile(lFileArray1(d)))
+                Dim Src As Image = System.Drawing.Bitmap.FromFile(lFileArray1(d))
+                Dim Img As New Bitmap(Src)
+                Src.Dispose()
 
                 ' Pages are shown at 1.5x only when the scaled width stays within 2600. For
                 ' example, 1700 wide gives 2550 and is shown, while 1800 gives 2700 and is refused
                 ' with a message.
                 If CInt(Img.Width * 1.5) <= 2600 Then
 
+                    If Canvas IsNot Nothing Then Canvas.Dispose()
                     Canvas = New Bitmap(CInt(Img.Width * 1.5), CInt(Img.Height * 1.5))
 
                     Dim Graph As Graphics = Graphics.FromImage(Canvas)
@@ -252,6 +258,7 @@ Partial Public Class FrmValuationNavigation
                     ' The drawing is one pixel larger than the canvas so the scaled image reaches
                     ' the right and bottom edges.
                     Graph.DrawImage(Img, 0, 0, Canvas.Width + 1, Canvas.Height + 1)
+                    Graph.Dispose()
 
                     LeftOffset = Canvas.Width
                     TopOffset = Canvas.Height
@@ -290,6 +297,7 @@ Partial Public Class FrmValuationNavigation
 
                     System.Windows.Forms.MessageBox.Show(StringTable.ReadTextAt59930Len82(), StringTable.ReadTextAt25814Len18(), System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
                 End If
+                Img.Dispose()
             End If
 
         Next
@@ -369,7 +377,7 @@ Partial Public Class FrmValuationNavigation
                         CallByName(Tag, StringTable.ReadTextAt18362Len10(), CallType.Let, CallByName(CallByName(Tag, StringTable.ReadTextAt406Len10(), CallType.Get), StringTable.ReadTextAt18362Len10(), CallType.Get))
 
                         CallByName(Tag, StringTable.ReadTextAt6082Len12(), CallType.Let, CallByName(CallByName(Tag, StringTable.ReadTextAt406Len10(), CallType.Get), StringTable.ReadTextAt6082Len12(), CallType.Get) + 10)
-                        RightLayout.Height = RightLayout.Height - (CallByName(Tag, StringTable.ReadTextAt6082Len12(), CallType.Get) / 3)
+                        RightLayout.Height = RightLayout.Height - (CallByName(Tag, StringTable.ReadTextAt6082Len12(), CallType.Get) / 2)
 
 
                     End If
