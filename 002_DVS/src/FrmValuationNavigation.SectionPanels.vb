@@ -230,8 +230,8 @@ Partial Public Class FrmValuationNavigation
                 TableSectionList1.Controls.Add(note, 0, 0)
                 TableSectionList1.Controls.Add(panelList, 0, 1)
 
-                ' This is set only after the whole layout is built, so a failure part way leaves
-                ' the earlier panel in place.
+                ' This is set only after the whole layout is built, so a failure part way is left
+                ' to the catch below.
                 ButtonLayout = TableSectionList1
             Else
                 Dim note As New RichTextBox
@@ -405,9 +405,10 @@ Partial Public Class FrmValuationNavigation
 
         Catch ex As Exception
             ' Any failure ends here, including an empty result where Rows(0) is read. Only the
-            ' author id and the message are logged, and ButtonLayout keeps the panel built by the
-            ' previous call.
+            ' author id and the message are logged, and ButtonLayout is replaced by an empty
+            ' panel so the previous section's questions are not shown.
             _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt82924Len62() & ex.Message)
+            ButtonLayout = New TableLayoutPanel
         Finally
             ' This covers exceptions thrown between OpenConnection and CloseConnection above, so
             ' the shared connection is not left open.
@@ -459,10 +460,10 @@ Partial Public Class FrmValuationNavigation
             note.Text = JntsectionListContainer & " Note: " & SectionListDataSet.Tables("tblQuestionlist").Rows(0).ItemArray(1).ToString.Trim
             note.BorderStyle = 0
             note.Font = New Font(StringTable.ReadTextAt59916Len14(), 14, FontStyle.Bold, GraphicsUnit.Pixel, 255)
-            If SectionListDataSet.Tables("tblQuestionlist").Rows(0).ItemArray(2).ToString.Trim.Length <= 70 Then
+            If SectionListDataSet.Tables("tblQuestionlist").Rows(0).ItemArray(1).ToString.Trim.Length <= 70 Then
                 note.Height = 50
             Else
-                note.Height = CInt(Math.Round((SectionListDataSet.Tables("tblQuestionlist").Rows(0).ItemArray(2).ToString.Trim.Length / 70), 2) * 60)
+                note.Height = CInt(Math.Round((SectionListDataSet.Tables("tblQuestionlist").Rows(0).ItemArray(1).ToString.Trim.Length / 70), 2) * 60)
             End If
 
             note.Width = 360
@@ -544,8 +545,8 @@ Partial Public Class FrmValuationNavigation
                     ' The columns hold the number, then text or the column 3 image, then marks or
                     ' the column 5 image. Only five mixes are placed: all four present (two rows),
                     ' both images only, text with marks, text with the column 5 image, and the
-                    ' column 3 image with marks. Any other mix adds no controls but still moves
-                    ' the row index on.
+                    ' column 3 image with marks. Any other mix places the number, text and marks
+                    ' on one row and any images on the next.
                     If richtxt1.Text <> "" And SectionListDataSet.Tables("tblQuestionsubquestion").Rows(i).ItemArray(3).ToString.Trim <> "" And lblmarks.Text <> "" And SectionListDataSet.Tables("tblQuestionsubquestion").Rows(i).ItemArray(5).ToString.Trim <> "" Then
                         TableSectionList.Controls.Add(lblid, 0, j)
                         TableSectionList.Controls.Add(richtxt1, 1, j)
@@ -581,6 +582,17 @@ Partial Public Class FrmValuationNavigation
                                         TableSectionList.Controls.Add(pb, 1, j)
                                         TableSectionList.Controls.Add(lblmarks, 2, j)
                                         TableSectionList.Height += pb.Height + lblid.Height
+                                    Else
+                                        TableSectionList.Controls.Add(lblid, 0, j)
+                                        TableSectionList.Controls.Add(richtxt1, 1, j)
+                                        TableSectionList.Controls.Add(lblmarks, 2, j)
+                                        TableSectionList.Height += richtxt1.Height + lblid.Height
+                                        If pb.Image IsNot Nothing Or pb1.Image IsNot Nothing Then
+                                            j += 1
+                                            TableSectionList.Controls.Add(pb, 1, j)
+                                            TableSectionList.Controls.Add(pb1, 2, j)
+                                            TableSectionList.Height += Math.Max(pb.Height, pb1.Height)
+                                        End If
                                     End If
 
                                 End If
@@ -617,6 +629,7 @@ Partial Public Class FrmValuationNavigation
 
         Catch ex As Exception
             _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt78004Len44() & ex.Message)
+            ButtonLayout = New TableLayoutPanel
         Finally
             If _valuation.sqlcon.State = ConnectionState.Open Then
 
