@@ -98,14 +98,17 @@ Partial Public Class FrmValuationScreen
                     Try
                         Dim bmpsize As New Rectangle(Valuation.intStripGraphBarCodeMaskingX, Valuation.intGraphBarCodeMaskingY,
                                                         Valuation.intGraphBarCodeMaskingWidth, Valuation.intGraphBarCodeMaskingHeight)
-                        ' The stream is left open because a Bitmap built from a stream needs that
+                        ' The stream stays open because a Bitmap built from a stream needs that
                         ' stream for as long as the Bitmap lives.
-                        Dim ms As New MemoryStream
-                        Dim mybyte As Byte() = DirectCast(_dataReader.Item(1), Byte())
-                        ms.Write(mybyte, 0, mybyte.Length)
-                        combinedstrip = New Bitmap(ms)
-                        msk = New SignatureMasking.clsStripBlocking()
-                        msk.ProcessImage(combinedstrip, _imagePath, Color.Red, bmpsize)
+                        Using ms As New MemoryStream
+                            Dim mybyte As Byte() = DirectCast(_dataReader.Item(1), Byte())
+                            ms.Write(mybyte, 0, mybyte.Length)
+                            combinedstrip = New Bitmap(ms)
+                            Using combinedstrip
+                                msk = New SignatureMasking.clsStripBlocking()
+                                msk.ProcessImage(combinedstrip, _imagePath, Color.Red, bmpsize)
+                            End Using
+                        End Using
                     Catch ex As Exception
                         _logger.Error(Frmlogin.authorid & "Valuation_LoadGraphStripBuildGraphStripControl() - " & ex.Message)
                     End Try
@@ -182,6 +185,7 @@ Partial Public Class FrmValuationScreen
             objviewer = New frmGraphViewer(scrollpath, "", _fileTable)
             ' Modal, so this handler waits until the viewer is closed.
             objviewer.ShowDialog()
+            objviewer.Dispose()
 
         Catch ex As Exception
             _logger.Error(Frmlogin.authorid & "Valuation_lblgraphb_Click() - " & ex.Message)
@@ -342,9 +346,9 @@ Partial Public Class FrmValuationScreen
                         Else
                             parentsection = _dataSet.Tables("BuildTree").Rows(_treeRowIndex)(0).ToString
                             ' Nodes are added in table order, so a parent row must come before its
-                            ' children. If no node has this key, GetValue(0) throws and the outer
-                            ' handler ends the whole tree build.
-                            pnode = DirectCast(Me.trvIndex.Nodes.Find(parentsection, True).GetValue(0), TreeNode)
+                            ' children. If no node has this key, the row is skipped.
+                            Dim parentMatches As TreeNode() = Me.trvIndex.Nodes.Find(parentsection, True)
+                            pnode = If(parentMatches.Length > 0, parentMatches(0), Nothing)
                             If Not pnode Is Nothing Then
                                 pnode.Nodes.Add(_dataSet.Tables("BuildTree").Rows(_treeRowIndex)("QuestionID").ToString.Trim, _dataSet.Tables("BuildTree").Rows(_treeRowIndex)(5).ToString.Trim)
                             End If
@@ -416,6 +420,8 @@ Partial Public Class FrmValuationScreen
                             End If
                         Else
                             parentname = _dataSet.Tables("BuildTree").Rows(_treeRowIndex)(0).ToString
+                            ' A row skipped above for want of its parent has no node of its own.
+                            If Me.trvIndex.Nodes.Find(_dataSet.Tables("BuildTree").Rows(_treeRowIndex)("QuestionID").ToString.Trim, True).Length = 0 Then Continue For
                             subsecs = _dataSet.Tables("BuildTree").Select("SUBSEC='" & parentname & "'")
                             For _intSubSecLevelCounterOuterLoop = 0 To subsecs.Length - 1
                                 pnode = DirectCast(Me.trvIndex.Nodes.Find(_dataSet.Tables("BuildTree").Rows(_treeRowIndex)("QuestionID").ToString.Trim, True).GetValue(0), TreeNode)
