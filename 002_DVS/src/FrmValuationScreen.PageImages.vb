@@ -23,6 +23,11 @@ Partial Public Class FrmValuationScreen
     Inherits System.Windows.Forms.Form
 
     Private Shared _annotationActive As Boolean
+    Private Shared _hoverCursorHandle As IntPtr
+    Private Shared _hoverCursorHandle1 As IntPtr
+    Private Shared _hoverCursorHandle2 As IntPtr
+    ' True while the last placeholder went into a copy, so row 0 of the shared table is a question.
+    Private _placeholderInCopy As Boolean
 
 
     ''' <summary>
@@ -317,10 +322,11 @@ Partial Public Class FrmValuationScreen
             _annotationState = ""
             _annotationActive = False
             dt = _dataSet.Tables(StringTable.ReadTextAt22224Len30())
-            ' Row 0 is removed and a fresh placeholder is inserted at index 0 below. While dt is
-            ' still this shared table, repeated double-clicks therefore keep a single placeholder
-            ' on top. An empty table throws here, outside the Try.
-            dt.Rows(0).Delete()
+            ' Row 0 is removed unless the last placeholder went into a copy, and a fresh
+            ' placeholder is inserted at index 0 below. While dt is still this shared table,
+            ' repeated double-clicks therefore keep a single placeholder on top. An empty table
+            ' throws here, outside the Try.
+            If Not _placeholderInCopy Then dt.Rows(0).Delete()
             dt.AcceptChanges()
             Try
                 ' CopyToDataTable throws when the query matches no rows, and Field(Of Boolean)
@@ -352,6 +358,7 @@ Partial Public Class FrmValuationScreen
             dr(StringTable.ReadTextAt60174Len18()) = StringTable.ReadTextAt474Len12()
             dr(StringTable.ReadTextAt23318Len6()) = StringTable.ReadTextAt2000Len2()
             dt.Rows.InsertAt(dr, 0)
+            _placeholderInCopy = dt IsNot _dataSet.Tables(StringTable.ReadTextAt22224Len30())
             If dt.Rows.Count > 0 Then
                 ddlQuestionNo.DataSource = dt
                 ddlQuestionNo.DisplayMember = StringTable.ReadTextAt60174Len18()
@@ -365,7 +372,7 @@ Partial Public Class FrmValuationScreen
             txtmarks.Text = ""
             txtmarks.Enabled = False
             lblQuestionMarks.Text = ""
-            location1 = Cursor.Position
+            location1 = GetCursorClientPosition()
             pnlQuestion.Location = location1
             pnlQuestion.Visible = True
         End If
@@ -373,7 +380,7 @@ Partial Public Class FrmValuationScreen
 
     Private Function GetCursorClientPosition() As System.Drawing.Point
         Dim clientPoint As Point
-        clientPoint = PointToClient(Cursor.Position)
+        clientPoint = pnlQuestion.Parent.PointToClient(Cursor.Position)
         GetCursorClientPosition = clientPoint
     End Function
     Private Sub OnImagePaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -443,7 +450,8 @@ Partial Public Class FrmValuationScreen
         Try
             If _annotationState = StringTable.ReadTextAt5626Len6() Then
                 Dim cursor As IntPtr
-                cursor = LoadCursorFromFile(StringTable.ReadTextAt88062Len14()) ''Cursor to be displayed
+                If _hoverCursorHandle = IntPtr.Zero Then _hoverCursorHandle = LoadCursorFromFile(StringTable.ReadTextAt88062Len14()) ''Cursor to be displayed
+                cursor = _hoverCursorHandle
 
                 Dim paramList1 As Object() = New Object(0) {}
                 paramList1(0) = cursor
@@ -453,7 +461,8 @@ Partial Public Class FrmValuationScreen
             End If
             If _annotationState = StringTable.ReadTextAt14360Len8() Then
                 Dim cursor1 As IntPtr
-                cursor1 = LoadCursorFromFile(StringTable.ReadTextAt35406Len16()) ''Cursor to be displayed
+                If _hoverCursorHandle1 = IntPtr.Zero Then _hoverCursorHandle1 = LoadCursorFromFile(StringTable.ReadTextAt35406Len16()) ''Cursor to be displayed
+                cursor1 = _hoverCursorHandle1
 
                 Dim paramList1 As Object() = New Object(0) {}
                 paramList1(0) = cursor1
@@ -464,7 +473,8 @@ Partial Public Class FrmValuationScreen
             If _annotationState = StringTable.ReadTextAt16966Len10() Then
 
                 Dim cursor2 As IntPtr
-                cursor2 = LoadCursorFromFile(StringTable.ReadTextAt87316Len18()) ''Cursor to be displayed
+                If _hoverCursorHandle2 = IntPtr.Zero Then _hoverCursorHandle2 = LoadCursorFromFile(StringTable.ReadTextAt87316Len18()) ''Cursor to be displayed
+                cursor2 = _hoverCursorHandle2
 
                 Dim paramList1 As Object() = New Object(0) {}
                 paramList1(0) = cursor2
@@ -566,14 +576,17 @@ Partial Public Class FrmValuationScreen
                     Dim drImageHardDT As DataRow
                     drImageHardDT = _fileTable.NewRow()
                     drImageHardDT(StringTable.ReadTextAt10366Len12()) = pagetype
-                    ' The row is added first and gets its image bytes only when _annotationIndex
-                    ' is 0.
+                    ' The row is added first and gets its masked image bytes only when
+                    ' _annotationIndex is 0 or 1.
                     _fileTable.Rows.Add(drImageHardDT)
                     Dim sr As New SignatureMasking.clsStripBlocking()
                     If _annotationIndex = 0 Then
                         drImageHardDT(StringTable.ReadTextAt72380Len18()) = sr.ProcessByteArray(bm, _imagePath, backgroundcolor, rect)
                     ElseIf _annotationIndex = 1 Then
+                        drImageHardDT(StringTable.ReadTextAt72380Len18()) = sr.ProcessByteArray(bm, _imagePath, backgroundcolor, rect)
                     End If
+                    bm.Dispose()
+                    mstream.Dispose()
                 Else
                     ' Raw bytes are kept when strip masking is off or _annotationIndex is 1. Any
                     ' other record is skipped.
@@ -581,11 +594,11 @@ Partial Public Class FrmValuationScreen
                         Dim startIndex As Long = 0
                         Dim retval As Long
                         ' Passing Nothing as the buffer returns the column's total length. Arrays
-                        ' are declared by upper bound, so arrImage holds bufferSize + 1 bytes and
-                        ' the last one stays 0. For example, a 5000-byte column gives a 5001-byte
-                        ' array.
+                        ' are declared by upper bound, so arrImage is declared to bufferSize - 1
+                        ' and holds exactly bufferSize bytes. For example, a 5000-byte column gives
+                        ' a 5000-byte array.
                         Dim bufferSize As Integer = _dataReader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue)
-                        Dim arrImage(bufferSize) As Byte
+                        Dim arrImage(bufferSize - 1) As Byte
                         retval = _dataReader.GetBytes(0, startIndex, arrImage, 0, bufferSize)
                         Dim drImageHardDT As DataRow
                         drImageHardDT = _fileTable.NewRow()
