@@ -104,7 +104,7 @@ Partial Public Class FrmValuationScreen
                 ' Comparing the String entry with the Integer converts the entry to a number, so "
                 ' 7" matches page 7. A non-numeric entry throws, and the error is logged without
                 ' showing either dialog.
-                If arr1(i) = CInt(CallByName(_lastClickedSender, CStr(StringTable.ReadTextAt10Len8()), CallType.Get)) Then
+                If arr1(i) <> "" AndAlso arr1(i) = CInt(CallByName(_lastClickedSender, CStr(StringTable.ReadTextAt10Len8()), CallType.Get)) Then
                     flag = True
                 End If
             Next
@@ -137,7 +137,10 @@ Partial Public Class FrmValuationScreen
             Me.PBPage.VerticalScroll.Enabled = True
             Dim img As Byte() = DirectCast(_fileTable.Rows(pageaid).Item(CStr(StringTable.ReadTextAt72380Len18())), Byte())
             Dim ms As New MemoryStream(img)
-            Dim bmp As New Bitmap(Image.FromStream(ms))
+            Dim srcImage As Image = Image.FromStream(ms)
+            Dim bmp As New Bitmap(srcImage)
+            srcImage.Dispose()
+            ms.Dispose()
             '*************************************************************
             If CInt(bmp.Width * 1.5) <= 2600 Then
                 _annotationBitmap = New Bitmap(CInt(bmp.Width * 1.5), CInt(bmp.Height * 1.5))
@@ -147,16 +150,16 @@ Partial Public Class FrmValuationScreen
                 grPhoto.DrawImage(bmp, 0, 0,
                                   _annotationBitmap.Width + 1,
                                   _annotationBitmap.Height + 1)
+                grPhoto.Dispose()
                 ' Holds the width of the most recently enlarged bitmap.
                 _marksObtained = _annotationBitmap.Width
                 picheight = _annotationBitmap.Height
-                ' Failures in this block are swallowed without logging, and the loop moves on to
-                ' the next row.
+                ' Failures in this block are logged, and the loop moves on to the next row.
                 Try
                     ' The control is found by name, one more than the row index, so row 0 maps to
                     ' control "1".
                     Dim searchctrl = Me.Controls.Find(l + 1, True)
-                    _lastClickedSender = searchctrl
+                    _lastClickedSender = searchctrl(0)
                     CallByName(_lastClickedSender, CStr(StringTable.ReadTextAt406Len10()), CallType.Set, _annotationBitmap)
                     CallByName(_lastClickedSender, CStr(StringTable.ReadTextAt18362Len10()), CallType.Set, _annotationBitmap.Width)
                     CallByName(_lastClickedSender, CStr(StringTable.ReadTextAt6082Len12()), CallType.Set, _annotationBitmap.Height)
@@ -181,10 +184,12 @@ Partial Public Class FrmValuationScreen
                     PBPage.VerticalScroll.Enabled = True
                     PBPage.HorizontalScroll.Enabled = True
                 Catch ex As Exception
+                    _logger.Error(Frmlogin.authorid & ex.Message)
                 End Try
             Else
                 MessageBox.Show(CStr(StringTable.ReadTextAt59930Len82()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
+            bmp.Dispose()
         Next
     End Sub
     ' ''' <summary>
@@ -229,7 +234,9 @@ Partial Public Class FrmValuationScreen
                     Me.PBPage.AutoScroll = True
                     Me.PBPage.HorizontalScroll.Enabled = True
                     Me.PBPage.VerticalScroll.Enabled = True
-                    Dim objBMP As New Bitmap(System.Drawing.Image.FromFile(arlFiles(intPageCount)))
+                    Dim srcFileImage As Image = System.Drawing.Image.FromFile(arlFiles(intPageCount))
+                    Dim objBMP As New Bitmap(srcFileImage)
+                    srcFileImage.Dispose()
                     If CInt(objBMP.Width * 1.5) <= 2600 Then
                         _annotationBitmap = New Bitmap(CInt(objBMP.Width * 1.5), CInt(objBMP.Height * 1.5))
                         Dim grPhoto = Graphics.FromImage(_annotationBitmap)
