@@ -315,12 +315,12 @@ Partial Public Class FrmValuationScreen
             rtbSection.Text = sectionNo & CStr(StringTable.ReadTextAt8Len2()) & dsSection.Tables(CStr(StringTable.ReadTextAt1492Len16())).Rows(0).ItemArray(1).ToString().Trim()
             rtbSection.BorderStyle = BorderStyle.None
             rtbSection.Font = New Font(CStr(StringTable.ReadTextAt59916Len14()), 14.0F, FontStyle.Bold, GraphicsUnit.Pixel, CByte(255))
-            If dsSection.Tables(CStr(StringTable.ReadTextAt1492Len16())).Rows(0).ItemArray(2).ToString().Trim().Length <= 70 Then
+            If dsSection.Tables(CStr(StringTable.ReadTextAt1492Len16())).Rows(0).ItemArray(1).ToString().Trim().Length <= 70 Then
                 rtbSection.Height = 50
             Else
                 ' Same sizing as the question text: per 70 characters, 60 high. For example, 210
                 ' characters gives 3.00 * 60 = 180.
-                rtbSection.Height = CInt(Math.Round(dsSection.Tables(CStr(StringTable.ReadTextAt1492Len16())).Rows(0).ItemArray(2).ToString().Trim().Length / 70, 2) * 60)
+                rtbSection.Height = CInt(Math.Round(dsSection.Tables(CStr(StringTable.ReadTextAt1492Len16())).Rows(0).ItemArray(1).ToString().Trim().Length / 70, 2) * 60)
             End If
             rtbSection.Width = 360
             rtbSection.ReadOnly = True
