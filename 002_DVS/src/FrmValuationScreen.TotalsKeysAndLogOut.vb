@@ -371,6 +371,7 @@ Partial Public Class FrmValuationScreen
                         EncDecFIles.CryptoHelp.EncryptFile(savefilepath & CStr(StringTable.ReadTextAt26684Len8()), savefilepath & CStr(StringTable.ReadTextAt62092Len8()), CStr(StringTable.ReadTextAt202Len6()))
                         IO.File.Delete(savefilepath & CStr(StringTable.ReadTextAt26684Len8()))
                     Catch ex1 As Exception
+                        _logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt27348Len98()) & ex1.Message)
                         Try
 
                             IO.File.Delete(savefilepath & CStr(StringTable.ReadTextAt26684Len8()))
