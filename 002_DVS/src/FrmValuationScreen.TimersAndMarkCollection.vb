@@ -123,10 +123,11 @@ Partial Public Class FrmValuationScreen
             Me._command.Connection = _valuation2.sqlcon
             ' ExecuteScalar returns the first column of the first result row.
             Frmlogin.intAnswerscriptDownloadId = Me._command.ExecuteScalar
-            _valuation2.CloseConnection()
         Catch ex As Exception
             _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt70470Len68() & ex.Message)
 
+        Finally
+            _valuation2.CloseConnection()
         End Try
     End Sub
 #End Region
@@ -149,7 +150,7 @@ Partial Public Class FrmValuationScreen
             Dim j As Integer
             Dim IsMasked As Boolean = False
             For j = 0 To arrPages.Length - 1
-                If arrPages(j) = _currentPage + 1.ToString Then
+                If arrPages(j) <> "" AndAlso arrPages(j) = _currentPage + 1.ToString Then
                     IsMasked = True
                 End If
             Next
