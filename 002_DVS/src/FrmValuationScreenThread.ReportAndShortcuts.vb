@@ -6,8 +6,8 @@ Partial Public Class FrmValuationScreenThread
     Inherits Form
     Implements IMessageFilter
     ''' <summary>
-    ''' Shared across every instance of the form. LoadReport adds to it but never resets it, so
-    ''' repeated calls accumulate.
+    ''' Shared across every instance of the form. LoadReport resets it at the start of each call
+    ''' and then adds to it.
     ''' </summary>
     Public Shared Total As Double
     Protected Sub BuildDetailRows()
@@ -49,11 +49,11 @@ Partial Public Class FrmValuationScreenThread
                     Else
                         If arcc(0)(9).ToString.Trim = StringTable.ReadTextAt13946Len2() Then
                             Dim Cshcnt As Integer = 0
-                            Dim CashCount As Integer = 0
+                            Dim CashCount As Decimal = 0
                             For Cshcnt = 0 To arcc.Length - 1
                                 _currentRow = _resultTable.NewRow()
-                                ' Adding the cell text to an Integer converts it implicitly, so
-                                ' fractions are rounded and non-numeric text throws. The Catch
+                                ' Adding the cell text to a Decimal converts it implicitly, so
+                                ' fractions are kept and non-numeric text throws. The Catch
                                 ' then logs it and the remaining rows are not built.
                                 CashCount = CashCount + arcc(Cshcnt)(7).ToString.Trim
                                 _currentRow(StringTable.ReadTextAt27176Len8()) = arcc(Cshcnt)(0).ToString.Trim
@@ -166,6 +166,7 @@ Partial Public Class FrmValuationScreenThread
     End Sub
     Protected Sub LoadReport()
         _amounts.Clear()
+        Total = 0
         TotalRecordsToBeFiltered1 = 0
         BuildDetailRows()
         _displayedMark = 0.0
