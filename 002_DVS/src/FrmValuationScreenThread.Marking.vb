@@ -58,6 +58,7 @@ Partial Public Class FrmValuationScreenThread
                         EncDecFIles.CryptoHelp.EncryptFile(p & StringTable.ReadTextAt26684Len8(), p & StringTable.ReadTextAt62092Len8(), StringTable.ReadTextAt202Len6())
                         File.Delete(p & StringTable.ReadTextAt26684Len8())
                     Catch ex As Exception
+                        _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt27348Len98() & ex.Message)
                         Try
                             File.Delete(p & StringTable.ReadTextAt26684Len8())
                         Catch ex1 As Exception
@@ -270,12 +271,12 @@ Partial Public Class FrmValuationScreenThread
                     lblhours.Text = i.ToString()
                 End If
                 lblminutes.Text = StringTable.ReadTextAt2000Len2()
-                lblminutes.Text = (CInt(lblminutes.Text.Trim()) + 1).ToString()
+                lblminutes.Text = CInt(lblminutes.Text.Trim()).ToString("00")
             Else
                 lblminutes.Text = (CInt(lblminutes.Text.Trim()) + 1).ToString()
             End If
             lblseconds.Text = StringTable.ReadTextAt2000Len2()
-            lblseconds.Text = (CInt(lblseconds.Text.Trim()) + 1).ToString()
+            lblseconds.Text = CInt(lblseconds.Text.Trim()).ToString("00")
 
         Else
             lblseconds.Text = (CInt(lblseconds.Text.Trim()) + 1).ToString
