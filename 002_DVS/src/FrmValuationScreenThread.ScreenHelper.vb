@@ -85,6 +85,13 @@ Partial Public Class FrmValuationScreenThread
                     End If
                 Next
 
+                If markTextBox.Text.Trim <> "" AndAlso Not IsNumeric(markTextBox.Text.Trim) Then
+                    MessageBox.Show(CStr(StringTable.ReadTextAt64044Len46()) + fieldName.Trim + CStr(StringTable.ReadTextAt9540Len20()), CStr(StringTable.ReadTextAt25814Len18()))
+                    markTextBox.Text = ""
+                    markTextBox.Focus()
+                    Exit Sub
+                End If
+
                 ' The limit test is strict. With Name "10", a mark of "10" is kept and "10.5" is
                 ' cleared.
                 If CDbl(markTextBox.Text.Trim) > CDbl(markTextBox.Name.Trim) Then
@@ -166,6 +173,7 @@ Partial Public Class FrmValuationScreenThread
                     CType(owner, FrmValuationScreenThread)._command.Connection = CType(owner, FrmValuationScreenThread).Database.sqlcon
                     CType(owner, FrmValuationScreenThread).Reader = CType(owner, FrmValuationScreenThread)._command.ExecuteReader
 
+                    CType(owner, FrmValuationScreenThread).AnswerFile = Nothing
                     While CType(owner, FrmValuationScreenThread).Reader.Read
 
                         CType(owner, FrmValuationScreenThread).AnswerFile = CType(owner, FrmValuationScreenThread)._courseFolder + CStr(StringTable.ReadTextAt5074Len2()) + CType(owner, FrmValuationScreenThread).strQPID + CStr(StringTable.ReadTextAt79560Len8())
@@ -182,11 +190,11 @@ Partial Public Class FrmValuationScreenThread
                             ' GetBytes with a Nothing buffer returns the total length of column 0,
                             ' so chunkSize is the size of the whole stored file.
                             chunkSize = CType(owner, FrmValuationScreenThread).Reader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue)
-                            buffer = New [Byte](chunkSize) {}
+                            buffer = New [Byte](chunkSize - 1) {}
                             bytesRead = CType(owner, FrmValuationScreenThread).Reader.GetBytes(0, readOffset, buffer, 0, chunkSize)
                             ' Reading continues only while a read fills a whole chunk. The final
                             ' partial read is written after the loop.
-                            While (bytesRead = chunkSize)
+                            While (bytesRead = chunkSize AndAlso chunkSize > 0)
 
                                 CType(owner, FrmValuationScreenThread).Writer.Write(buffer)
                                 CType(owner, FrmValuationScreenThread).Writer.Flush()
@@ -201,6 +209,7 @@ Partial Public Class FrmValuationScreenThread
                         Catch ex As Exception
                             CType(owner, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid + CStr(StringTable.ReadTextAt66220Len34()) + ex.Message)
                             CType(owner, FrmValuationScreenThread).Writer.Close()
+                            File.Delete(CType(owner, FrmValuationScreenThread).AnswerFile)
                             ' Setting AnswerFile to Nothing here makes the function return
                             ' Nothing, so callers can tell that the download did not finish.
                             CType(owner, FrmValuationScreenThread).AnswerFile = Nothing
@@ -257,6 +266,7 @@ Partial Public Class FrmValuationScreenThread
                     While CType(owner, FrmValuationScreenThread).Reader.Read
                         CType(owner, FrmValuationScreenThread).OutputStream = New FileStream(CType(owner, FrmValuationScreenThread).GraphPath, FileMode.OpenOrCreate, FileAccess.Write)
                         CType(owner, FrmValuationScreenThread).Writer = New BinaryWriter(CType(owner, FrmValuationScreenThread).OutputStream)
+                        Try
                         Dim bytesRead As Long = 0
                         Dim readOffset As Long = 0
                         Dim chunkSize As Integer
@@ -265,9 +275,9 @@ Partial Public Class FrmValuationScreenThread
                         ' column 0, and the loop writes full chunks with the remainder written
                         ' last.
                         chunkSize = CType(owner, FrmValuationScreenThread).Reader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue)
-                        buffer = New [Byte](chunkSize) {}
+                        buffer = New [Byte](chunkSize - 1) {}
                         bytesRead = CType(owner, FrmValuationScreenThread).Reader.GetBytes(0, readOffset, buffer, 0, chunkSize)
-                        While (bytesRead = chunkSize)
+                        While (bytesRead = chunkSize AndAlso chunkSize > 0)
 
                             CType(owner, FrmValuationScreenThread).Writer.Write(buffer)
                             CType(owner, FrmValuationScreenThread).Writer.Flush()
@@ -278,6 +288,11 @@ Partial Public Class FrmValuationScreenThread
                         CType(owner, FrmValuationScreenThread).Writer.Write(buffer, 0, CInt(bytesRead))
                         CType(owner, FrmValuationScreenThread).Writer.Flush()
                         CType(owner, FrmValuationScreenThread).Writer.Close()
+                        Catch ex As Exception
+                            CType(owner, FrmValuationScreenThread).Writer.Close()
+                            File.Delete(CType(owner, FrmValuationScreenThread).GraphPath)
+                            Throw
+                        End Try
                     End While
                     CType(owner, FrmValuationScreenThread).Reader.Close()
 
@@ -414,6 +429,7 @@ Partial Public Class FrmValuationScreenThread
                 ' this screen.
                 CType(owner, FrmValuationScreenThread).TValuationtime.Enabled = True
             End If
+            statusForm.Dispose()
         End Sub
 
         ''' <summary>
