@@ -419,6 +419,7 @@ Partial Public Class FrmValuationScreenThread
                     'Check if the existing marks feedback file is of the current ASID, else delete it
                     If (strasid <> ImportedTable.Rows(0).Item(StringTable.ReadTextAt27176Len8()).ToString) Then
                         ImportedTable.Clear()
+                        ds.Clear()
                         If (File.Exists(String.Concat(strFoldername, StringTable.ReadTextAt62092Len8()))) Then
                             File.Delete(String.Concat(strFoldername, StringTable.ReadTextAt62092Len8()))
 
@@ -542,7 +543,7 @@ Partial Public Class FrmValuationScreenThread
                 _marksGrid.Controls.Add(objLinkLbl, _labelColumn, _gridRow)
                 _marksGrid.Controls.Add(objTxtBox, _textBoxColumn, _gridRow)
                 _marksGrid.Controls.Add(objLbl, _maxMarksColumn, _gridRow)
-                _marksGrid.Controls.Add(objQuestionLineSeperator, 3, _rowIndex2)
+                If (_labelColumn = 0) Then _marksGrid.Controls.Add(objQuestionLineSeperator, 3, _gridRow)
 
                 _gridRow = _gridRow + 1
 
