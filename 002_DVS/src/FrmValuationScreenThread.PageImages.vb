@@ -15,6 +15,8 @@ Partial Public Class FrmValuationScreenThread
     ''' </summary>
     Private Shared _annotationPending As Boolean
 
+    Private _captionCursorHandle, _tickCursorHandle, _crossCursorHandle As IntPtr
+
     Protected Sub PopulateQuestionList(ByVal sender As Object, ByVal e As System.EventArgs)
 
         Try
@@ -47,7 +49,7 @@ Partial Public Class FrmValuationScreenThread
                 ' QuestionId must be at least 22 characters, because its two characters from index
                 ' 20 are matched against the comma list of edit levels. A shorter id throws, and
                 ' the full list stays in place.
-                If UCase(Valuation.strEnableRecheckingQuestions = CStr(StringTable.ReadTextAt1378Len2())) And Array.IndexOf(Valuation.strEditLevelofRecheckingQuestionMarks.Split(","c), QuestionId.Substring(20, 2)) >= 0 Then
+                If UCase(Valuation.strEnableRecheckingQuestions) = CStr(StringTable.ReadTextAt1378Len2()) And Array.IndexOf(Valuation.strEditLevelofRecheckingQuestionMarks.Split(","c), QuestionId.Substring(20, 2)) >= 0 Then
 
                     If _dataSet.Tables(CStr(StringTable.ReadTextAt8400Len50())).Rows.Count > 0 Then
                         Dim dtrechekcedquestion As DataTable
@@ -95,13 +97,13 @@ Partial Public Class FrmValuationScreenThread
             txtmarks.Text = ""
             txtmarks.Enabled = False
             lblQuestionMarks.Text = ""
-            pnlQuestion.Location = Cursor.Position
+            pnlQuestion.Location = GetCursorClientPoint()
 
             pnlQuestion.Visible = True
         End If
     End Sub
     Private Function GetCursorClientPoint() As Point
-        Dim clientPoint As Point = Me.PointToClient(Cursor.Position)
+        Dim clientPoint As Point = pnlQuestion.Parent.PointToClient(Cursor.Position)
         clientPoint = clientPoint
         Return clientPoint
     End Function
@@ -203,7 +205,10 @@ Partial Public Class FrmValuationScreenThread
             Dim captionHandle, tickHandle, crossHandle As IntPtr
 
             If _annotationState = StringTable.ReadTextAt5626Len6() Then
-                captionHandle = LoadCursorFromFile(CStr(StringTable.ReadTextAt88062Len14()))
+                If _captionCursorHandle = IntPtr.Zero Then
+                    _captionCursorHandle = LoadCursorFromFile(CStr(StringTable.ReadTextAt88062Len14()))
+                End If
+                captionHandle = _captionCursorHandle
                 ' Points the single shared Cursor object at a handle loaded from a .cur file by
                 ' setting its non-public "handle" field through reflection. A missing field throws
                 ' here, and the catch below logs it.
@@ -213,13 +218,19 @@ Partial Public Class FrmValuationScreenThread
             End If
 
             If _annotationState = "Tick" Then
-                tickHandle = LoadCursorFromFile("Tick.Cur")
+                If _tickCursorHandle = IntPtr.Zero Then
+                    _tickCursorHandle = LoadCursorFromFile("Tick.Cur")
+                End If
+                tickHandle = _tickCursorHandle
                 _annotationCursor.GetType().InvokeMember("handle", BindingFlags.SetField Or BindingFlags.NonPublic _
                  Or BindingFlags.Public Or BindingFlags.Instance, Nothing, _annotationCursor, New Object() {tickHandle})
                 Me.Cursor = _annotationCursor
             End If
             If _annotationState = "Cross" Then
-                crossHandle = LoadCursorFromFile(CStr(StringTable.ReadTextAt87316Len18()))
+                If _crossCursorHandle = IntPtr.Zero Then
+                    _crossCursorHandle = LoadCursorFromFile(CStr(StringTable.ReadTextAt87316Len18()))
+                End If
+                crossHandle = _crossCursorHandle
                 _annotationCursor.GetType().InvokeMember("handle", BindingFlags.SetField Or BindingFlags.NonPublic _
                   Or BindingFlags.Public Or BindingFlags.Instance, Nothing, _annotationCursor, New Object() {crossHandle})
                 Me.Cursor = _annotationCursor
@@ -341,8 +352,10 @@ Partial Public Class FrmValuationScreenThread
                     If _maskMode = 0 Then
                         pageRow(CStr(StringTable.ReadTextAt72380Len18())) = (stripBlocking.ProcessByteArray(pageBitmap, GraphPath, maskColor, maskArea))
                     ElseIf _maskMode = 1 Then
-
+                        pageRow(CStr(StringTable.ReadTextAt72380Len18())) = bytGetValue
                     End If
+                    pageBitmap.Dispose()
+                    imageStream.Dispose()
                 ElseIf (_maskMode = 1 Or Valuation.strisStripMasking.ToUpper = CStr(StringTable.ReadTextAt10Len2())) Then
 
                     Dim bytesRead As Long = 0
@@ -350,7 +363,7 @@ Partial Public Class FrmValuationScreenThread
                     ' GetBytes with a Nothing buffer returns the total length of column 0 without
                     ' copying anything, so the buffer can be sized before the real read.
                     Dim imageLength As Integer = _imageReader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue)
-                    Dim imageBytes(imageLength) As Byte
+                    Dim imageBytes(imageLength - 1) As Byte
                     bytesRead = _imageReader.GetBytes(0, readOffset, imageBytes, 0, imageLength)
                     pageRow = GraphDetailsTable.NewRow()
                     pageRow("pageno") = filename
@@ -519,7 +532,10 @@ Partial Public Class FrmValuationScreenThread
 
             bytGetValue = GraphDetailsTable.Rows.Item(pageKey).Item(CStr(StringTable.ReadTextAt72380Len18()))
             imageStream = New System.IO.MemoryStream(bytGetValue)
-            pageBitmap = New Bitmap(Image.FromStream(imageStream))
+            Dim decodedImage As Image = Image.FromStream(imageStream)
+            pageBitmap = New Bitmap(decodedImage)
+            decodedImage.Dispose()
+            imageStream.Dispose()
 
             ' Pages are shown at 1.5 times their size only while the scaled width stays within
             ' 2600. A 1700 pixel wide page becomes 2550 and is shown; an 1800 pixel page would be
@@ -531,6 +547,7 @@ Partial Public Class FrmValuationScreenThread
                 Dim pageGraphics As Graphics = Graphics.FromImage(ScaledBitmap)
 
                 pageGraphics.DrawImage(pageBitmap, 0, 0, ScaledBitmap.Width + 1, ScaledBitmap.Height + 1)
+                pageGraphics.Dispose()
 
                 PageWidth = ScaledBitmap.Width
                 PageHeight = ScaledBitmap.Height
@@ -579,6 +596,7 @@ Partial Public Class FrmValuationScreenThread
 
                 MessageBox.Show(CStr(StringTable.ReadTextAt59930Len82()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
+            pageBitmap.Dispose()
 
         Next
 
