@@ -64,7 +64,9 @@ Partial Public Class FrmValuationScreenThread
                     PBPage.AutoScroll = True
                     PBPage.HorizontalScroll.Enabled = True
                     PBPage.VerticalScroll.Enabled = True
-                    Dim sourceImage As New Bitmap(Image.FromFile(fileList.Item(fileIndex)))
+                    Dim loadedImage As Image = Image.FromFile(fileList.Item(fileIndex))
+                    Dim sourceImage As New Bitmap(loadedImage)
+                    loadedImage.Dispose()
                     ' Pages are shown at 1.5 times their scanned size only while the result stays
                     ' within 2600 px wide, so sources up to 1733 px wide are enlarged. Wider pages
                     ' only get the message below.
@@ -72,6 +74,7 @@ Partial Public Class FrmValuationScreenThread
                         ScaledBitmap = New Bitmap(CInt(sourceImage.Width * 1.5), CInt(sourceImage.Height * 1.5))
                         Dim canvas As Graphics = Graphics.FromImage(ScaledBitmap)
                         canvas.DrawImage(sourceImage, 0, 0, ScaledBitmap.Width + 1, ScaledBitmap.Height + 1)
+                        canvas.Dispose()
 
                         PageWidth = ScaledBitmap.Width
                         PageHeight = ScaledBitmap.Height
@@ -110,6 +113,7 @@ Partial Public Class FrmValuationScreenThread
                     Else
                         MessageBox.Show(CStr(StringTable.ReadTextAt59930Len82()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
+                    sourceImage.Dispose()
                 End If
             Next
         End If
@@ -174,8 +178,11 @@ Partial Public Class FrmValuationScreenThread
                         If CInt(suffix) > 25 Then
                             CallByName(PageViewer, CStr(StringTable.ReadTextAt18362Len10()), CallType.Let, CallByName(CallByName(PageViewer, CStr(StringTable.ReadTextAt406Len10()), CallType.Get), CStr(StringTable.ReadTextAt18362Len10()), CallType.Get))
                             CallByName(PageViewer, CStr(StringTable.ReadTextAt6082Len12()), CallType.Let, CallByName(CallByName(PageViewer, CStr(StringTable.ReadTextAt406Len10()), CallType.Get), CStr(StringTable.ReadTextAt6082Len12()), CallType.Get) + 10)
-                            ' The right column shrinks by a third of the restored viewer height.
-                            RightColumnPanel.Height -= CallByName(PageViewer, CStr(StringTable.ReadTextAt6082Len12()), CallType.Get) / 3
+                            ' The right column shrinks by half of the restored viewer height.
+                            RightColumnPanel.Height -= CallByName(PageViewer, CStr(StringTable.ReadTextAt6082Len12()), CallType.Get) / 2
+                            If strcourseid <> CStr(StringTable.ReadTextAt56372Len18()) Then
+                                RightColumnPanel.Width -= Convert.ToInt16(CallByName(PageViewer, CStr(StringTable.ReadTextAt18362Len10()), CallType.Get) / 2.75)
+                            End If
                         End If
                     End If
 
@@ -339,7 +346,7 @@ Partial Public Class FrmValuationScreenThread
                 Else
                     ' Longer text gets about 35 px per 50 characters, less 100. For example, 500
                     ' characters give 10 * 35 - 100 = 250 px.
-                    questionTextBox.Height = Math.Round(questionText.Trim.Length / 50, 2) * 35 - 100
+                    questionTextBox.Height = Math.Max(40, Math.Round(questionText.Trim.Length / 50, 2) * 35 - 100)
                 End If
                 questionTextBox.Width = 360
                 questionTextBox.ReadOnly = True
@@ -368,7 +375,7 @@ Partial Public Class FrmValuationScreenThread
             _dataAdapter.SelectCommand = _command
             _command.Connection = Database.sqlcon
             subQuestions = New DataSet
-            If _dataSet.Tables.Contains(CStr(StringTable.ReadTextAt6000Len18())) Then
+            If subQuestions.Tables.Contains(CStr(StringTable.ReadTextAt6000Len18())) Then
                 subQuestions.Tables(CStr(StringTable.ReadTextAt6000Len18())).Clear()
             End If
             _dataAdapter.Fill(subQuestions, CStr(StringTable.ReadTextAt6000Len18()))
@@ -430,6 +437,7 @@ Partial Public Class FrmValuationScreenThread
             RotatePage()
 
         Catch ex As Exception
+            Me.Cursor = Cursors.Arrow
             _logger.Error(Frmlogin.authorid + CStr(StringTable.ReadTextAt55398Len44()) + ex.Message)
         End Try
     End Sub
