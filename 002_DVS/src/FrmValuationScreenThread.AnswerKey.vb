@@ -203,7 +203,7 @@ Partial Public Class FrmValuationScreenThread
                 Dim ans As New PictureBox
                 ' In this branch the main image is read before the sub-parts are fetched. If
                 ' reading it throws, no sub-parts are loaded and ItemPanel stays unchanged.
-                Dim bmp As Image = Drawing.Bitmap.FromFile(getQuestionImage(dsstoremodule.Tables("CheckAnskeyImage").Rows(0).ItemArray(0).ToString.Trim))
+                Dim bmp As Image = Drawing.Bitmap.FromFile(getQuestionImage(dsstoremodule.Tables(1).Rows(0).ItemArray(0).ToString.Trim))
                 ans.Width = bmp.Width
                 ans.Height = bmp.Height
                 ans.Image = bmp
@@ -374,10 +374,10 @@ Partial Public Class FrmValuationScreenThread
             rtxt.Text = marks & "   " & dsstoremodule.Tables("CheckAnskey").Rows(0).ItemArray(1).ToString.Trim
             rtxt.BorderStyle = BorderStyle.None
             rtxt.Font = New Drawing.Font("Microsoft Sans Serif", 14, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Pixel, CType(255, Byte))
-            If dsstoremodule.Tables("CheckAnskey").Rows(0).ItemArray(2).ToString.Trim.Length <= 70 Then
+            If dsstoremodule.Tables("CheckAnskey").Rows(0).ItemArray(1).ToString.Trim.Length <= 70 Then
                 rtxt.Height = 50
             Else
-                rtxt.Height = Math.Round((dsstoremodule.Tables("CheckAnskey").Rows(0).ItemArray(2).ToString.Trim.Length / 70), 2) * 60
+                rtxt.Height = Math.Round((dsstoremodule.Tables("CheckAnskey").Rows(0).ItemArray(1).ToString.Trim.Length / 70), 2) * 60
             End If
 
             rtxt.Width = 360
