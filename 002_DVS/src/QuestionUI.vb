@@ -277,7 +277,7 @@ Public Class QuestionUI
                 Else
                     ' Height grows with text length. Example: 300 characters give 300 / 50 = 6,
                     ' and 6 × 35 − 100 = 110 px.
-                    rtbText.Height = CInt(Math.Round(questionText.Trim.Length / 50, 2) * 35 - 100)
+                    rtbText.Height = Math.Max(40, CInt(Math.Round(questionText.Trim.Length / 50, 2) * 35 - 100))
                 End If
                 rtbText.Width = 360
                 rtbText.ReadOnly = True
@@ -345,10 +345,10 @@ Public Class QuestionUI
                     ElseIf strQflag = CStr(StringTable.ReadTextAt3320Len2()) Then
                         BuildThreeColumnGrid(ds.Tables(CStr(StringTable.ReadTextAt6000Len18())).Rows(rowIndex).ItemArray(0).ToString().Trim, "")
                     End If
-                    ' subPanel grows by each child panel's size, so the outer height below covers
+                    ' subPanel grows by each child panel's height, so the outer height below covers
                     ' all sub-questions.
                     subPanel.Height = subPanel.Height + questionPanel.Height
-                    subPanel.Width = subPanel.Width + questionPanel.Width
+                    subPanel.Width = Math.Max(subPanel.Width, lblNumber.Width + questionPanel.Width)
                     subPanel.Controls.Add(lblNumber, 0, rowIndex)
                     ' The next Build call replaces Me.questionPanel, so it has to be placed in
                     ' subPanel within the same iteration.
@@ -669,8 +669,8 @@ Public Class QuestionUI
                     lengthRead = imageReader.GetBytes(0, startPosition, qBuffer, 0, bufferSize)
                     ' Keeps reading full-size chunks while a read fills the buffer. The last,
                     ' shorter read is written below with its own length.
-                    While lengthRead = bufferSize
-                        imageWriter.Write(qBuffer)
+                    While lengthRead = bufferSize AndAlso bufferSize > 0
+                        imageWriter.Write(qBuffer, 0, bufferSize)
                         imageWriter.Flush()
                         startPosition += bufferSize
                         lengthRead = imageReader.GetBytes(0, startPosition, qBuffer, 0, bufferSize)
