@@ -98,7 +98,7 @@ Public Class frmAccessPointRegistration
 #End Region
 
     ''' <summary>
-    ''' Processor data is read through late-bound WMI calls. Any failure is swallowed and leaves the
+    ''' Processor data is read through late-bound WMI calls. Any failure is logged and leaves the
     ''' labels with their designer text. Load ignores the return value.
     ''' </summary>
     Private Function prtProcessorID() As String
@@ -127,7 +127,7 @@ Public Class frmAccessPointRegistration
             lblProcessorsID.Text = sProcessors
             lblProcessorsName.Text = sProcessorName
         Catch ex As Exception
-
+            Log.Error(Frmlogin.authorid & " prtProcessorID: " & ex.Message)
         End Try
 
         Return sProcessors
@@ -176,6 +176,10 @@ Public Class frmAccessPointRegistration
     Private Sub btnexit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnexit.Click
         Me.Dispose()
 
+    End Sub
+
+    Private Sub frmAccessPointRegistration_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
+        Application.RemoveMessageFilter(Me)
     End Sub
 
 #Region " Heading Click "
