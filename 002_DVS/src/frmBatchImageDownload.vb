@@ -128,7 +128,7 @@ Public Class frmBatchImageDownload
                 lblMessage.Text = My.Resources.Resource.frmBatchImageDownVal7
             Else
             End If
-            btnDownload.Enabled = True
+            btnDownload.Enabled = Not bgwDownloadImages.IsBusy
         End If
         lblTotalDownload.Text = My.Resources.Resource.frmBatchImageDownVal5
         lblApproxSize.Text = My.Resources.Resource.frmBatchImageDownVal4
