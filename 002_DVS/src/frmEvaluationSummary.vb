@@ -48,7 +48,9 @@ Public Class frmEvaluationSummary
         Application.AddMessageFilter(Me)
         Try
             FillExam()
-            cbExams.Items.Add(ValidationSpecial.StrSelect)
+            If cbExams.Items.Count = 0 Then
+                cbExams.Items.Add(ValidationSpecial.StrSelect)
+            End If
             cbExams.SelectedIndex = 0
             cbExams.SelectedIndex = 0
 
@@ -56,6 +58,10 @@ Public Class frmEvaluationSummary
             Log.Error(Frmlogin.authorid & ":AutoEvaluation:frmAutoEvaluation_Load:" & ex.Message)
         End Try
 
+    End Sub
+
+    Private Sub frmEvaluationSummary_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        Application.RemoveMessageFilter(Me)
     End Sub
 
     Public Sub FillExam()
@@ -76,6 +82,9 @@ Public Class frmEvaluationSummary
             End If
             sqladp.Fill(sqldtset, "ExamNames")
             If sqldtset.Tables("ExamNames").Rows.Count <> 0 Then
+                Dim examSelectRow As DataRow = sqldtset.Tables("ExamNames").NewRow()
+                examSelectRow("SetExam_Name") = ValidationSpecial.StrSelect
+                sqldtset.Tables("ExamNames").Rows.InsertAt(examSelectRow, 0)
 
                 cbExams.DataSource = sqldtset.Tables("ExamNames")
                 cbExams.DisplayMember = "SetExam_Name"
@@ -135,6 +144,9 @@ Public Class frmEvaluationSummary
             End If
             sqladp.Fill(sqldtset, "Coursedateslots")
             If sqldtset.Tables("Coursedateslots").Rows.Count <> 0 Then
+                Dim courseSelectRow As DataRow = sqldtset.Tables("Coursedateslots").NewRow()
+                courseSelectRow("Courses_Name") = ValidationSpecial.StrSelect
+                sqldtset.Tables("Coursedateslots").Rows.InsertAt(courseSelectRow, 0)
 
                 ddlCourses.DataSource = sqldtset.Tables("Coursedateslots")
                 ddlCourses.DisplayMember = "Courses_Name"
@@ -221,11 +233,11 @@ Public Class frmEvaluationSummary
             My.Forms.frmConnectionFailure.ShowDialog()
         End If
         If Frmlogin.isOffline = False Then
-            ' Exam, course and date must each be past index 0; the first one missing is the only
-            ' one reported.
+            ' Exam and course must each be past index 0 and a date must come from the loaded
+            ' list; the first one missing is the only one reported.
             If cbExams.SelectedIndex > 0 Then
                 If ddlCourses.SelectedIndex > 0 Then
-                    If ddlDates.SelectedIndex > 0 Then
+                    If ddlDates.DataSource IsNot Nothing AndAlso ddlDates.SelectedIndex >= 0 Then
                         Try
                             Dim Dtsetevaldetails As New DataSet
                             vData.OpenWriterConnection()
