@@ -96,6 +96,9 @@ Public Class frmEvaluatorRemarkEntry
             End If
         Catch ex As Exception
             log.Error(Frmlogin.authorid & " Error While Submitting Reviewer Remarks." & ex.Message)
+            If Not boolStatus Then
+                MessageBox.Show("Remark could not be saved. Please try again.", "DVS")
+            End If
         Finally
             If oValuationData.sqlcon.State = ConnectionState.Open Then
                 oValuationData.CloseConnection()
