@@ -128,6 +128,8 @@ Public Class frmOTP
         Catch ex As Exception
             MsgBox("SMS Send failed", vbOKOnly, "DVS")
             Log.Error(Frmlogin.authorid & "Error in sending SMS sendOTPsms() " & ex.Message)
+        Finally
+            myWebClient.Dispose()
         End Try
     End Sub
 
