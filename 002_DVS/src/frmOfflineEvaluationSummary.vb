@@ -199,6 +199,7 @@ Public Class frmOfflineEvaluationSummary
                 End If
             End If
         Catch ex As Exception
+            Log.Error(Frmlogin.authorid + "Exception in frmOfflineEvaluationSummary --> dgvEvaluationSummary_CellContentClick() --" + ex.Message)
         End Try
     End Sub
 
