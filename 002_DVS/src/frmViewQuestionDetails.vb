@@ -266,7 +266,7 @@ Public Class frmViewQuestionDetails
                         values(2) = foundRows(0).ItemArray(2)
                         values(3) = foundRows(0).ItemArray(3)
                         values(4) = foundRows(0).ItemArray(4)
-                        values(5) = foundRows(0).ItemArray(7)
+                        values(5) = foundRows(0).ItemArray(5)
                         values(6) = foundRows(0).ItemArray(6)
                         values(7) = foundRows(0).ItemArray(7)
                         dtgetmarks.LoadDataRow(values, True)
@@ -441,7 +441,7 @@ Public Class frmViewQuestionDetails
                 ReadOnlyCommand.Connection = objValuation.sqlcon
                 Log4Net.Info(Frmlogin.authorid & " Executing SP to get valmax marks.")
                 ' No row gives Nothing, which converts to 0; a DBNull value throws, and the
-                ' function then returns Nothing.
+                ' function then returns 0.
                 intmaxmarks = ReadOnlyCommand.ExecuteScalar()
                 Log4Net.Info(Frmlogin.authorid & " SP to get valmax marks executed successfully.")
 
@@ -464,6 +464,7 @@ Public Class frmViewQuestionDetails
             Return intmaxmarks
         Catch ex As Exception
             Log4Net.Error(Frmlogin.authorid & " Exception while fetching marks : " & ex.Message)
+            Return intmaxmarks
         Finally
             If objValuation.sqlcon.State = ConnectionState.Open Then
                 objValuation.CloseConnection()
@@ -582,7 +583,7 @@ Public Class frmViewQuestionDetails
                 rtbQuestion.IsAccessible = False
                 rtbQuestion.BackColor = Color.White
                 pbAnswer = New System.Windows.Forms.PictureBox
-                Img = Image.FromFile(getQuestionImage(dsQuestion.Tables("getanswerdet").Rows(0).ItemArray(0).ToString.Trim))
+                Img = Image.FromFile(getQuestionImage(dsQuestion.Tables("Question1").Rows(0).ItemArray(0).ToString.Trim))
                 pbAnswer.Width = Img.Width
                 pbAnswer.Height = Img.Height
 
@@ -644,8 +645,8 @@ Public Class frmViewQuestionDetails
                     buffersize = CInt(objdatareader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue))
                     ReDim buffer(buffersize)
                     retval = objdatareader.GetBytes(0, startIndex, buffer, 0, buffersize)
-                    While retval = buffersize
-                        objwriter.Write(buffer)
+                    While retval = buffersize AndAlso buffersize > 0
+                        objwriter.Write(buffer, 0, buffersize)
                         objwriter.Flush()
                         startIndex += buffersize
                         retval = objdatareader.GetBytes(0, startIndex, buffer, 0, buffersize)
@@ -713,8 +714,8 @@ Public Class frmViewQuestionDetails
                         buffersize = CInt(objdatareader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue))
                         ReDim buffer(buffersize)
                         retval = objdatareader.GetBytes(0, startIndex, buffer, 0, buffersize)
-                        While retval = buffersize
-                            objwriter.Write(buffer)
+                        While retval = buffersize AndAlso buffersize > 0
+                            objwriter.Write(buffer, 0, buffersize)
                             objwriter.Flush()
                             startIndex = startIndex + buffersize
                             retval = objdatareader.GetBytes(0, startIndex, buffer, 0, buffersize)
@@ -773,8 +774,8 @@ Public Class frmViewQuestionDetails
                         buffersize = CInt(objdatareader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue))
                         ReDim buffer(buffersize)
                         retval = objdatareader.GetBytes(0, startIndex, buffer, 0, buffersize)
-                        While retval = buffersize
-                            objwriter.Write(buffer)
+                        While retval = buffersize AndAlso buffersize > 0
+                            objwriter.Write(buffer, 0, buffersize)
                             objwriter.Flush()
                             startIndex = startIndex + buffersize
                             retval = objdatareader.GetBytes(0, startIndex, buffer, 0, buffersize)
