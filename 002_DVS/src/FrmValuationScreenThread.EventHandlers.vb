@@ -369,20 +369,17 @@ Partial Public Class FrmValuationScreenThread
 
     Private Sub OnGoToPageClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim strGoTo As Integer
-        If IsNumeric(txtGoTo.Text.ToString()) Then
-            ' The box takes a one-based page number. After the checks below, 1 is subtracted, so
-            ' typing 3 with five pages gives _pageIndex 2. Empty or non-numeric text leaves
-            ' _pageIndex unchanged here.
-            _pageIndex = Convert.ToInt32(txtGoTo.Text.ToString())
-        End If
+        ' The box takes a one-based page number. After the checks below, 1 is subtracted, so
+        ' typing 3 with five pages gives _pageIndex 2. Refused text leaves _pageIndex unchanged.
+        Dim pageNo As Integer
 
-        If txtGoTo.Text.ToString = "" Then
+        If txtGoTo.Text.ToString = "" OrElse Not Integer.TryParse(txtGoTo.Text.ToString(), pageNo) Then
             MessageBox.Show(CStr(StringTable.ReadTextAt8642Len50()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OK, MessageBoxIcon.Stop)
             strGoTo = 1
-        ElseIf _pageIndex = 0 Then
+        ElseIf pageNo = 0 Then
             MessageBox.Show(CStr(StringTable.ReadTextAt37140Len62()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OK, MessageBoxIcon.Information)
             strGoTo = 1
-        ElseIf _pageIndex > _pageList.Count Then
+        ElseIf pageNo > _pageList.Count Then
             picBoxScroll.Enabled = False
             MessageBox.Show(CStr(StringTable.ReadTextAt42018Len46()), CStr(StringTable.ReadTextAt25814Len18()), MessageBoxButtons.OK, MessageBoxIcon.Information)
             strGoTo = 1
@@ -391,7 +388,7 @@ Partial Public Class FrmValuationScreenThread
             Exit Sub
         End If
 
-        _pageIndex = _pageIndex - 1
+        _pageIndex = pageNo - 1
         picBoxScroll.Enabled = True
 
     End Sub
