@@ -446,8 +446,10 @@ Partial Public Class FrmValuationScreenThread
         Dim blnwritten As Boolean
         Try
             DocumentPath = System.AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt19026Len24() & QuestionId & StringTable.ReadTextAt26684Len8()
-            ' An existing XML file is reused, not rewritten. The same applies to the zip below, so
-            ' a repeated submit uploads the archive built the first time.
+            ' Files left from an earlier attempt are removed first, so the XML and the zip are
+            ' written again from the current annotations.
+            If File.Exists(DocumentPath) Then File.Delete(DocumentPath)
+            If File.Exists(System.AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt19026Len24() & QuestionId & StringTable.ReadTextAt18284Len8()) Then File.Delete(System.AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt19026Len24() & QuestionId & StringTable.ReadTextAt18284Len8())
             If Not File.Exists(DocumentPath) Then
                 blnwritten = AnnotationView.Graphics_WriteXML(DocumentPath)
 
