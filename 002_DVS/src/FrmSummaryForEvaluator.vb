@@ -295,4 +295,9 @@ Public Class FrmSummaryForEvaluator
         ' Returning False lets every message continue to its control. The filter only observes.
         Return False
     End Function
+
+    Private Sub FrmSummaryForEvaluator_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        Application.RemoveMessageFilter(Me)
+    End Sub
+
 End Class

@@ -858,4 +858,8 @@ Public Class FrmValuation
 
     End Sub
 
+    Private Sub FrmValuation_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        Application.RemoveMessageFilter(Me)
+    End Sub
+
 End Class

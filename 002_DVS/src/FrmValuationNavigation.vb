@@ -530,4 +530,8 @@ Partial Public Class FrmValuationNavigation
     Public Shared Function LoadCursorFromFile(ByVal filename As String) As IntPtr
     End Function
 
+    Private Sub FrmValuationNavigation_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        Application.RemoveMessageFilter(Me)
+    End Sub
+
 End Class

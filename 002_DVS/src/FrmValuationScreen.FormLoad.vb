@@ -569,4 +569,8 @@ Partial Public Class FrmValuationScreen
 	End Sub
 #End Region
 
+	Private Sub FrmValuationScreen_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+		Application.RemoveMessageFilter(Me)
+	End Sub
+
 End Class

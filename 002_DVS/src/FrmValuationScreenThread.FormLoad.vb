@@ -560,4 +560,8 @@ Partial Public Class FrmValuationScreenThread
         End Try
     End Sub
 
+    Private Sub FrmValuationScreenThread_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        Application.RemoveMessageFilter(Me)
+    End Sub
+
 End Class
