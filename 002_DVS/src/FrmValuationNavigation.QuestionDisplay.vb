@@ -141,7 +141,7 @@ Partial Public Class FrmValuationNavigation
                 Else
                     ' For example, a 300-character text gives 300 / 50 = 6, and 6 * 35 - 100 = 110
                     ' pixels. The Double result is converted to the Integer Height implicitly.
-                    resultQstn.Height = ((Math.Round((strQID.Trim.Length) / 50, 2) * 35) - 100)
+                    resultQstn.Height = Math.Max(40, ((Math.Round((strQID.Trim.Length) / 50, 2) * 35) - 100))
                 End If
                 resultQstn.Width = 360
                 resultQstn.ReadOnly = True
@@ -208,7 +208,7 @@ Partial Public Class FrmValuationNavigation
                     ' The table grows by the size of the layout the builder just produced for this
                     ' option.
                     tblControlforoption.Height = tblControlforoption.Height + ButtonLayout.Height
-                    tblControlforoption.Width = tblControlforoption.Width + ButtonLayout.Width
+                    tblControlforoption.Width = Math.Max(tblControlforoption.Width, lbloption.Width + ButtonLayout.Width)
                     tblControlforoption.Controls.Add(lbloption, 0, ColumnSpan)
                     ' This is whatever the builder last assigned to ButtonLayout. If a builder
                     ' found no row, that is the layout from an earlier call.

@@ -130,7 +130,7 @@ Partial Public Class FrmValuationScreen
                 Else
                     ' Lines are estimated at 50 characters. For example, 300 characters give 6 *
                     ' 35 - 100 = 110.
-                    richtxtquestion.Height = (Math.Round((CDbl(imageflagval.Trim().Length) / 50), 2) * 35) - 100
+                    richtxtquestion.Height = Math.Max(40, (Math.Round((CDbl(imageflagval.Trim().Length) / 50), 2) * 35) - 100)
                 End If
 
                 richtxtquestion.Width = 360
@@ -211,7 +211,7 @@ Partial Public Class FrmValuationScreen
                     ' Each remark adds its panel's size to the container, so the container grows
                     ' with the number of rows.
                     tblpnlRemarks.Height = tblpnlRemarks.Height + _gridLayoutPanel.Height
-                    tblpnlRemarks.Width = tblpnlRemarks.Width + _gridLayoutPanel.Width
+                    tblpnlRemarks.Width = Math.Max(tblpnlRemarks.Width, labelCnt.Width + _gridLayoutPanel.Width)
                     tblpnlRemarks.Controls.Add(labelCnt, 0, _rowIndex)
                     tblpnlRemarks.Controls.Add(_gridLayoutPanel, 1, _rowIndex)
                 Next
