@@ -218,11 +218,11 @@ Partial Public Class FrmValuationNavigation
                         ' Passing Nothing as the buffer makes GetBytes return the total length of
                         ' column 0, which sizes the buffer.
                         bufferSize = CInt(Reader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue))
-                        buffer = New Byte(bufferSize) {}
+                        buffer = New Byte(bufferSize - 1) {}
                         bytesRead = Reader.GetBytes(0, startIndex, buffer, 0, bufferSize)
                         ' Full chunks are written in the loop; the remaining partial chunk is
                         ' written after it.
-                        Do While bytesRead = bufferSize
+                        Do While bytesRead = bufferSize AndAlso bufferSize > 0
                             Writer.Write(buffer)
                             Writer.Flush()
                             startIndex = startIndex + bufferSize
@@ -233,6 +233,7 @@ Partial Public Class FrmValuationNavigation
                         Writer.Close()
                     Catch ex As Exception
                         Writer.Close()
+                        File.Delete(OutputName)
                         EncryptedText = Nothing
                         Exit Do
                     End Try

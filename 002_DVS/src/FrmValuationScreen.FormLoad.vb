@@ -407,7 +407,7 @@ Partial Public Class FrmValuationScreen
 					' The buffer holds the whole field, so the first read normally returns
 					' everything. For a 5000-byte field: read 5000, write, the next read returns
 					' 0, and the final write adds 0 bytes.
-					While retval = bandSize
+					While retval = bandSize AndAlso bandSize > 0
 						_binaryWriter.Write(bandBuff, 0, bandSize)
 						_binaryWriter.Flush()
 

@@ -232,9 +232,10 @@ Partial Public Class FrmValuationScreen
                             DirectCast(screen, FrmValuationScreen)._binaryWriter.Close()
                         Catch ex As Exception
                             ' A write failure sets the path to Nothing and stops reading, so the
-                            ' caller gets Nothing. The partly written file stays on disk.
+                            ' caller gets Nothing. The partly written file is deleted.
                             DirectCast(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid + StringTable.ReadTextAt66220Len34() + ex.Message)
                             DirectCast(screen, FrmValuationScreen)._binaryWriter.Close()
+                            File.Delete(DirectCast(screen, FrmValuationScreen)._answerFilePath)
                             DirectCast(screen, FrmValuationScreen)._answerFilePath = Nothing
                             Exit While
                         End Try

@@ -157,10 +157,10 @@ Partial Public Class FrmValuationScreen
                             ' total length, so Buffer2 is the size of the whole file and the first
                             ' read asks for all of it.
                             Dim Buffer2 As Integer = CInt(CType(screen, FrmValuationScreen)._dataReader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue))
-                            Dim File2 As Byte() = New Byte(Buffer2) {}
+                            Dim File2 As Byte() = New Byte(Buffer2 - 1) {}
                             Bytesread2 = CType(screen, FrmValuationScreen)._dataReader.GetBytes(0, Startindex2, File2, 0, Buffer2)
 
-                            Do While (Bytesread2 = Buffer2)
+                            Do While (Bytesread2 = Buffer2) AndAlso Buffer2 > 0
 
                                 CType(screen, FrmValuationScreen)._binaryWriter.Write(File2)
                                 CType(screen, FrmValuationScreen)._binaryWriter.Flush()

@@ -103,10 +103,10 @@ Partial Public Class FrmValuationScreenThread
                         Dim lngReturnedBytes As Long = 0, lngStartIndex As Long = 0, lngBufferSize As Integer
                         Try
                             lngBufferSize = CType(form, FrmValuationScreenThread).Reader.GetBytes(0, 0, Nothing, 0, Integer.MaxValue)
-                            Dim arrOutput(lngBufferSize) As Byte
+                            Dim arrOutput(lngBufferSize - 1) As Byte
 
                             lngReturnedBytes = CType(form, FrmValuationScreenThread).Reader.GetBytes(0, lngStartIndex, arrOutput, 0, lngBufferSize)
-                            Do While lngReturnedBytes = lngBufferSize
+                            Do While lngReturnedBytes = lngBufferSize AndAlso lngBufferSize > 0
                                 CType(form, FrmValuationScreenThread).Writer.Write(arrOutput)
                                 CType(form, FrmValuationScreenThread).Writer.Flush()
                                 lngStartIndex = lngStartIndex + lngBufferSize
@@ -120,6 +120,7 @@ Partial Public Class FrmValuationScreenThread
                         Catch excp As Exception
                             CType(form, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt67320Length40() & excp.Message)
                             CType(form, FrmValuationScreenThread).Writer.Close()
+                            File.Delete(CType(form, FrmValuationScreenThread)._questionFilePath)
                             CType(form, FrmValuationScreenThread).AnswerFile = Nothing
                             Exit Do
                         End Try
