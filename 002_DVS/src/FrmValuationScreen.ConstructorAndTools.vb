@@ -361,7 +361,7 @@ Partial Public Class FrmValuationScreen
                 marksGrid.Controls.Add(questionLink, gridColumn, gridRow)
                 marksGrid.Controls.Add(markBox, gridColumn + 1, gridRow)
                 marksGrid.Controls.Add(maxMarkLabel, gridColumn + 2, gridRow)
-                marksGrid.Controls.Add(separator, 3, rowIndex)
+                If gridColumn = 0 Then marksGrid.Controls.Add(separator, 3, gridRow)
                 gridRow += 1
                 If gridColumn = 0 Then marksGrid.Height += markBox.Height
             Next
