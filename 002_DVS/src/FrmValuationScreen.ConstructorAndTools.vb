@@ -30,6 +30,7 @@ Partial Public Class FrmValuationScreen
         ''' </summary>
         Friend Shared Sub ExportEncryptedXml(ByVal screen As Object)
             Dim absolutepath As String
+            Dim prevEncrypted As Byte() = Nothing
             Try
                 ' When the selected key matches this value, DeleteEarlierPageFiles runs and the key is replaced
                 ' before the path is built.
@@ -42,18 +43,25 @@ Partial Public Class FrmValuationScreen
 
                 Try
                     CType(screen, FrmValuationScreen).AnnotationControl.Graphics_WriteXML(absolutepath & DirectCast(StringTable.ReadTextAt26684Len8(), String))
-                    ' Any earlier encrypted copy is deleted first so the new output replaces it.
+                    ' Any earlier encrypted copy is deleted first so the new output replaces it, and
+                    ' written back if encryption fails.
                     If System.IO.File.Exists(absolutepath & DirectCast(StringTable.ReadTextAt62092Len8(), String)) Then
+                        prevEncrypted = System.IO.File.ReadAllBytes(absolutepath & DirectCast(StringTable.ReadTextAt62092Len8(), String))
                         System.IO.File.Delete(absolutepath & DirectCast(StringTable.ReadTextAt62092Len8(), String))
                     End If
                     ' Encryption runs only if the write produced the plain file.
                     If System.IO.File.Exists(absolutepath & DirectCast(StringTable.ReadTextAt26684Len8(), String)) Then
                         EncDecFIles.CryptoHelp.EncryptFile(absolutepath & DirectCast(StringTable.ReadTextAt26684Len8(), String), absolutepath & DirectCast(StringTable.ReadTextAt62092Len8(), String), DirectCast(StringTable.ReadTextAt202Len6(), String))
+                        prevEncrypted = Nothing
                         If System.IO.File.Exists(absolutepath & DirectCast(StringTable.ReadTextAt26684Len8(), String)) Then
                             System.IO.File.Delete(absolutepath & DirectCast(StringTable.ReadTextAt26684Len8(), String))
                         End If
                     End If
                 Catch ex As Exception
+                    ' A failed encryption restores the previous encrypted copy.
+                    If prevEncrypted IsNot Nothing Then
+                        System.IO.File.WriteAllBytes(absolutepath & DirectCast(StringTable.ReadTextAt62092Len8(), String), prevEncrypted)
+                    End If
                     ' A failed export removes the plain file. If that delete throws, the outer
                     ' handler logs the error instead.
                     Dim href As String = absolutepath & DirectCast(StringTable.ReadTextAt26684Len8(), String)

@@ -151,12 +151,14 @@ Partial Public Class FrmValuationScreenThread
                     CType(owner, FrmValuationScreenThread).CalibrationMode = CStr(StringTable.ReadTextAt1378Len2())
                 End If
                 Dim annotationpath As String = AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.ReadTextAt86784Len44()) & CType(owner, FrmValuationScreenThread).QuestionId
+                Dim prevEncrypted As Byte() = Nothing
                 Try
                     CType(owner, FrmValuationScreenThread).AnnotationView.Graphics_WriteXML(annotationpath & CStr(StringTable.ReadTextAt26684Len8()))
 
-                    ' The old encrypted file is removed first, so a failed encryption leaves no
-                    ' encrypted file rather than the previous one.
+                    ' The old encrypted file is removed first and written back if encryption
+                    ' fails.
                     If File.Exists(annotationpath & CStr(StringTable.ReadTextAt62092Len8())) Then
+                        prevEncrypted = File.ReadAllBytes(annotationpath & CStr(StringTable.ReadTextAt62092Len8()))
                         File.Delete(annotationpath & CStr(StringTable.ReadTextAt62092Len8()))
                     End If
 
@@ -164,6 +166,7 @@ Partial Public Class FrmValuationScreenThread
 
 
                         EncDecFIles.CryptoHelp.EncryptFile(annotationpath & CStr(StringTable.ReadTextAt26684Len8()), annotationpath & CStr(StringTable.ReadTextAt62092Len8()), CStr(StringTable.ReadTextAt202Len6()))
+                        prevEncrypted = Nothing
 
 
                         ' Deleting the plain XML leaves only the encrypted copy. The catch below
@@ -174,6 +177,10 @@ Partial Public Class FrmValuationScreenThread
                     End If
 
                 Catch ex As Exception
+                    ' A failed encryption restores the previous encrypted copy.
+                    If prevEncrypted IsNot Nothing Then
+                        File.WriteAllBytes(annotationpath & CStr(StringTable.ReadTextAt62092Len8()), prevEncrypted)
+                    End If
                     File.Delete(annotationpath & CStr(StringTable.ReadTextAt26684Len8()))
                     CType(owner, FrmValuationScreenThread)._logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt34960Len98()) & ex.Message)
                 End Try
