@@ -185,7 +185,7 @@ Partial Public Class FrmValuationScreen
 
 				CollectMarks()
 
-			ElseIf UCase(Valuation.strEnableRecheckingQuestions = CStr(StringTable.ReadTextAt1378Len2())) And _
+			ElseIf UCase(Valuation.strEnableRecheckingQuestions) = CStr(StringTable.ReadTextAt1378Len2()) And _
 			Array.IndexOf(Valuation.strEditLevelofRecheckingQuestionMarks.Split(","c), ValuationKey.Substring(20, 2)) >= 0 Then
 				Dim dsA As New DataSet
 				Dim strpath As String

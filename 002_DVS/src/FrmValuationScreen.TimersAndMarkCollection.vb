@@ -474,7 +474,7 @@ Partial Public Class FrmValuationScreen
                         ' This runs after the moderation check and overrides its Enabled state.
                         ' Substring(20, 2) requires ValuationKey to be at least 22 characters
                         ' long.
-                        If (CBool(UCase(If(Valuation.strEnableRecheckingQuestions = StringTable.ReadTextAt1378Len2(), True, False))) And Array.IndexOf(Valuation.strEditLevelofRecheckingQuestionMarks.Split(","c), Me.ValuationKey.Substring(20, 2)) >= 0) Then
+                        If (CBool(UCase(If(UCase(Valuation.strEnableRecheckingQuestions) = StringTable.ReadTextAt1378Len2(), True, False))) And Array.IndexOf(Valuation.strEditLevelofRecheckingQuestionMarks.Split(","c), Me.ValuationKey.Substring(20, 2)) >= 0) Then
                             Dim rowSelect As DataRow() = Me._dataSet.Tables(StringTable.ReadTextAt8400Len50()).Select((((StringTable.ReadTextAt78102Len16() & Me.ValuationKey) & StringTable.ReadTextAt89080Len22()) + tblMark.Tag + StringTable.ReadTextAt784Len2()))
                             If rowSelect.Length > 0 Then
                                 tblMark.Enabled = True

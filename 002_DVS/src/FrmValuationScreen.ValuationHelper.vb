@@ -84,7 +84,7 @@ Partial Public Class FrmValuationScreen
 
                             End If
                             ' get editing rights for recheking questions at moderation 
-                            If UCase(Valuation.strEnableRecheckingQuestions = StringTable.ReadTextAt1378Len2()) And Valuation.strEditLevelofRecheckingQuestionMarks.Split(",").Contains(CType(screen, FrmValuationScreen).ValuationKey.Substring(20, 2)) Then
+                            If UCase(Valuation.strEnableRecheckingQuestions) = StringTable.ReadTextAt1378Len2() And Valuation.strEditLevelofRecheckingQuestionMarks.Split(",").Contains(CType(screen, FrmValuationScreen).ValuationKey.Substring(20, 2)) Then
                                 Dim drlevelsecAttempted() As DataRow
 
                                 ' ValuationKey and txtmrk.Tag are placed into the filter text as

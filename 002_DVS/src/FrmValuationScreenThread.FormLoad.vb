@@ -208,7 +208,7 @@ Partial Public Class FrmValuationScreenThread
                 End If
 
                 BuildValuationRows()
-            ElseIf UCase(Valuation.strEnableRecheckingQuestions = StringTable.ReadTextAt1378Len2()) And Array.IndexOf(Valuation.strEditLevelofRecheckingQuestionMarks.Split(","), QuestionId.Substring(20, 2)) >= 0 Then
+            ElseIf UCase(Valuation.strEnableRecheckingQuestions) = StringTable.ReadTextAt1378Len2() And Array.IndexOf(Valuation.strEditLevelofRecheckingQuestionMarks.Split(","), QuestionId.Substring(20, 2)) >= 0 Then
                 ds2 = New DataSet
 
                 strxmldocpath = AppDomain.CurrentDomain.BaseDirectory + StringTable.ReadTextAt52556Len36() + Frmlogin.authorid + StringTable.ReadTextAt1512Len2() + strcourseid
@@ -313,7 +313,7 @@ Partial Public Class FrmValuationScreenThread
                 ExtractAnnotations(sSAID)
                 LoadGraphics(sSAID)
                 LoadPictureBoxPartialAnnotation()
-            ElseIf (Array.IndexOf(Valuation.strEditLevelofRecheckingQuestionMarks.Split(","), QuestionId.Substring(20, 2)) >= 0 And Valuation.strEnableRecheckingQuestions = StringTable.ReadTextAt1378Len2()) Then
+            ElseIf (Array.IndexOf(Valuation.strEditLevelofRecheckingQuestionMarks.Split(","), QuestionId.Substring(20, 2)) >= 0 And UCase(Valuation.strEnableRecheckingQuestions) = StringTable.ReadTextAt1378Len2()) Then
                 Database.OpenWriterConnection()
                 _command.Parameters.Clear()
                 _command.CommandTimeout = 300

@@ -514,7 +514,7 @@ Partial Public Class FrmValuationScreenThread
                         _answerRow.Item(StringTable.ReadTextAt43668Len22()) = txtbox.Tag
                         _answerRow.Item(StringTable.ReadTextAt36396Len12()) = QuestionId
                         ImportedTable.Rows.Add(_answerRow)
-                        Dim blnrcontainsTAGS1 As Boolean = UCase(Valuation.strEnableRecheckingQuestions = StringTable.ReadTextAt1378Len2())
+                        Dim blnrcontainsTAGS1 As Boolean = UCase(Valuation.strEnableRecheckingQuestions) = StringTable.ReadTextAt1378Len2()
                         ' QuestionId.Substring(20, 2) needs QuestionId to be at least 22
                         ' characters long, otherwise it throws.
                         If (blnrcontainsTAGS1 And Array.IndexOf(Valuation.strEditLevelofRecheckingQuestionMarks.Split(","c), QuestionId.Substring(20, 2)) >= 0) Then

@@ -46,7 +46,7 @@ Partial Public Class FrmValuationScreenThread
                             End If
                         End If
 
-                        If UCase(DVS.Valuation.strEnableRecheckingQuestions = StringTable.ReadTextAt1378Len2()) And Array.IndexOf(DVS.Valuation.strEditLevelofRecheckingQuestionMarks.Split(CChar(",")), CType(form, FrmValuationScreenThread).QuestionId.Substring(20, 2)) >= 0 Then
+                        If UCase(DVS.Valuation.strEnableRecheckingQuestions) = StringTable.ReadTextAt1378Len2() And Array.IndexOf(DVS.Valuation.strEditLevelofRecheckingQuestionMarks.Split(CChar(",")), CType(form, FrmValuationScreenThread).QuestionId.Substring(20, 2)) >= 0 Then
                             Dim rows As DataRow() = CType(form, FrmValuationScreenThread)._dataSet.Tables(StringTable.ReadTextAt8400Len50()).Select((StringTable.ReadTextAt78102Len16() & CType(form, FrmValuationScreenThread).QuestionId & StringTable.ReadTextAt89080Len22()) + txtob1.Tag + StringTable.ReadTextAt784Len2())
                             If rows.Length > 0 Then
                                 txtob1.Enabled = True
