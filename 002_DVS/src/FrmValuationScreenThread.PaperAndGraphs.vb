@@ -202,14 +202,16 @@ Partial Public Class FrmValuationScreenThread
                     ' added.
                     Try
                         rctSource = New Rectangle(Valuation.intStripGraphBarCodeMaskingX, Valuation.intGraphBarCodeMaskingY, Valuation.intGraphBarCodeMaskingWidth, Valuation.intGraphBarCodeMaskingHeight)
-                        ' The stream is never disposed because a GDI+ Bitmap built from a stream
-                        ' needs that stream to stay open for the bitmap's whole life.
+                        ' The stream is disposed after the bitmap, because a GDI+ Bitmap built
+                        ' from a stream needs that stream to stay open for the bitmap's whole life.
                         Dim dataStream As New MemoryStream()
                         Dim tmpImage As Byte() = Reader(1)
                         dataStream.Write(tmpImage, 0, tmpImage.Length)
                         bmpImage = New Bitmap(dataStream)
                         Dim cls As New clsStripBlocking()
                         cls.ProcessImage(bmpImage, GraphPath, Color.Red, rctSource)
+                        bmpImage.Dispose()
+                        dataStream.Dispose()
                     Catch ex As Exception
                         _logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt834Length40() & ex.Message)
                     End Try
@@ -285,6 +287,7 @@ Partial Public Class FrmValuationScreenThread
             Dim graphViewer As New frmGraphViewer(Img_path, "", Me.GraphDetailsTable)
             ' The viewer is modal, so this form waits until it is closed.
             graphViewer.ShowDialog()
+            graphViewer.Dispose()
         Catch ex As Exception
             _logger.Error(Frmlogin.authorid & StringTable.DecodeStringAt87396Length38() & ex.Message)
         End Try
