@@ -539,7 +539,7 @@ Partial Public Class FrmValuationScreenThread
             Dim j As Integer
             Dim blnFound As Boolean
             For j = 0 To arrPages.Length - 1
-                If CDbl(arrPages(j)) = _currentIndex + 1 Then
+                If arrPages(j) <> "" AndAlso CDbl(arrPages(j)) = _currentIndex + 1 Then
                     blnFound = True
                 End If
             Next

@@ -315,8 +315,8 @@ Partial Public Class FrmValuationScreenThread
                 For m = 0 To SSplit.Length - 1
                     ' The masked list holds 1-based page numbers, so the 0-based _currentIndex is
                     ' compared as _currentIndex + 1. Splitting an empty list gives one empty
-                    ' entry, which matches no page.
-                    If SSplit(m) = (_currentIndex) + 1.ToString() Then
+                    ' entry, which is skipped.
+                    If SSplit(m) <> "" AndAlso SSplit(m) = (_currentIndex) + 1.ToString() Then
                         blnlistcontains = True
                     End If
                 Next
