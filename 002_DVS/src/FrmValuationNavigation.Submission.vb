@@ -137,6 +137,9 @@ Partial Public Class FrmValuationNavigation
 
                                 Dim frmstatus As New FrmStatusIndication(SectionTable, strasid, grandfilteredmarks, TxtFeedback.Text.Trim, LastSaved, strcourseid, bundletype, strTemplateID)
                                 frmstatus.ShowDialog()
+                                ' Only its result field is read after the dialog closes, so it is
+                                ' disposed here, before the branch below may jump away.
+                                frmstatus.Dispose()
                                 If frmstatus.strserverupdation = CStr(StringTable.ReadTextAt1378Len2()) Or Frmlogin.isOffline = True Then
 
                                 Else

@@ -153,6 +153,7 @@ Partial Public Class FrmValuationScreen
                         MessageBox.Show("Server down, Please Click End Valuation Again", "IEValuation", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         TValuationtime.Enabled = True
                     End If
+                    statusindication.Dispose()
 
                 End If
             Else
