@@ -118,6 +118,13 @@ Partial Public Class FrmValuationScreen
 
                 Next
 
+                If markBox.Text.Trim() <> "" AndAlso Not IsNumeric(markBox.Text.Trim()) Then
+                    MessageBox.Show(StringTable.ReadTextAt64044Len46() + description.Trim() + StringTable.ReadTextAt9540Len20(), StringTable.ReadTextAt25814Len18())
+                    markBox.Text = ""
+                    markBox.Focus()
+                    Return
+                End If
+
                 ' The box Name carries the maximum mark as a number. Example: Name "10" accepts
                 ' "10" and "9.5" but rejects "10.5". Empty text skips the loop and makes CDbl
                 ' throw, which is logged with no message to the user. CDbl parses with the current
