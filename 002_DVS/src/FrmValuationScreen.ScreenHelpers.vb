@@ -209,6 +209,7 @@ Partial Public Class FrmValuationScreen
                     DirectCast(screen, FrmValuationScreen)._dataAdapter.SelectCommand = DirectCast(screen, FrmValuationScreen)._command
                     DirectCast(screen, FrmValuationScreen)._command.Connection = DirectCast(screen, FrmValuationScreen)._valuation2.sqlcon
                     DirectCast(screen, FrmValuationScreen)._dataReader = DirectCast(screen, FrmValuationScreen)._command.ExecuteReader()
+                    DirectCast(screen, FrmValuationScreen)._answerFilePath = Nothing
                     While (DirectCast(screen, FrmValuationScreen)._dataReader.Read)
                         DirectCast(screen, FrmValuationScreen)._answerFilePath = DirectCast(screen, FrmValuationScreen)._answerFolder + StringTable.ReadTextAt5074Len2() + DirectCast(screen, FrmValuationScreen).strQPID + StringTable.ReadTextAt79560Len8()
                         ' Each row read reopens the same path and writes from its start. Closing
@@ -303,6 +304,7 @@ Partial Public Class FrmValuationScreen
                     While (DirectCast(screen, FrmValuationScreen)._dataReader.Read)
                         DirectCast(screen, FrmValuationScreen)._fileStream = New FileStream(DirectCast(screen, FrmValuationScreen)._imagePath, FileMode.OpenOrCreate, FileAccess.Write)
                         DirectCast(screen, FrmValuationScreen)._binaryWriter = New BinaryWriter(DirectCast(screen, FrmValuationScreen)._fileStream)
+                        Try
                         bytesRead = 0
                         offset = 0
 
@@ -318,6 +320,11 @@ Partial Public Class FrmValuationScreen
                         DirectCast(screen, FrmValuationScreen)._binaryWriter.Write(buffer, 0, CInt(bytesRead))
                         DirectCast(screen, FrmValuationScreen)._binaryWriter.Flush()
                         DirectCast(screen, FrmValuationScreen)._binaryWriter.Close()
+                        Catch exWrite As Exception
+                            DirectCast(screen, FrmValuationScreen)._binaryWriter.Close()
+                            File.Delete(DirectCast(screen, FrmValuationScreen)._imagePath)
+                            Throw
+                        End Try
                     End While
                     DirectCast(screen, FrmValuationScreen)._dataReader.Close()
                 End If
