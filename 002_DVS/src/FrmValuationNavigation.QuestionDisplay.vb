@@ -172,7 +172,7 @@ Partial Public Class FrmValuationNavigation
             _adapter.SelectCommand = _command
             _command.Connection = _valuation.sqlcon
             ds = New DataSet
-            If _dataSet.Tables.Contains(StringTable.ReadTextAt6000Len18()) Then
+            If ds.Tables.Contains(StringTable.ReadTextAt6000Len18()) Then
                 ds.Tables.Item(StringTable.ReadTextAt6000Len18()).Clear()
             End If
             _logger.Info(Frmlogin.authorid & StringTable.DecodeStringAt43894Length208())
