@@ -329,9 +329,12 @@ Partial Public Class FrmValuationScreen
                     ElseIf CInt(newpagenumber) > 25 Then
                         CallByName(_lastClickedSender, CStr(StringTable.ReadTextAt18362Len10()), CallType.Set, CallByName(CallByName(_lastClickedSender, CStr(StringTable.ReadTextAt406Len10()), CallType.Get), CStr(StringTable.ReadTextAt18362Len10()), CallType.Get))
                         CallByName(_lastClickedSender, CStr(StringTable.ReadTextAt6082Len12()), CallType.Set, CallByName(CallByName(_lastClickedSender, CStr(StringTable.ReadTextAt406Len10()), CallType.Get), CStr(StringTable.ReadTextAt6082Len12()), CallType.Get) + 10)
-                        ' Pages after 25 shrink the mark panel by a third of the restored height,
-                        ' with no width condition.
-                        _markLayoutPanel.Height = (_markLayoutPanel.Height - (CallByName(_lastClickedSender, CStr(StringTable.ReadTextAt6082Len12()), CallType.Get) / 3))
+                        ' Pages after 25 shrink the mark panel by half of the restored height, as
+                        ' enlarging grew it, with no width condition.
+                        _markLayoutPanel.Height = (_markLayoutPanel.Height - (CallByName(_lastClickedSender, CStr(StringTable.ReadTextAt6082Len12()), CallType.Get) / 2))
+                        If strcourseid <> CStr(StringTable.ReadTextAt56372Len18()) Then
+                            _markLayoutPanel.Width = _markLayoutPanel.Width - Convert.ToInt16(CallByName(_lastClickedSender, CStr(StringTable.ReadTextAt18362Len10()), CallType.Get) / 2.75)
+                        End If
                     End If
                     ' Vertical scrolling stays off until the next enlarge or rotate turns it back
                     ' on.
