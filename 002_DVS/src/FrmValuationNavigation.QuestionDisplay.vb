@@ -172,9 +172,6 @@ Partial Public Class FrmValuationNavigation
             _adapter.SelectCommand = _command
             _command.Connection = _valuation.sqlcon
             ds = New DataSet
-            If ds.Tables.Contains(StringTable.ReadTextAt6000Len18()) Then
-                ds.Tables.Item(StringTable.ReadTextAt6000Len18()).Clear()
-            End If
             _logger.Info(Frmlogin.authorid & StringTable.DecodeStringAt43894Length208())
             _adapter.Fill(ds, StringTable.ReadTextAt6000Len18())
             _logger.Info(Frmlogin.authorid & StringTable.DecodeStringAt39726Length206())

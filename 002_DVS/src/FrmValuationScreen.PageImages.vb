@@ -580,9 +580,7 @@ Partial Public Class FrmValuationScreen
                     ' _annotationIndex is 0 or 1.
                     _fileTable.Rows.Add(drImageHardDT)
                     Dim sr As New SignatureMasking.clsStripBlocking()
-                    If _annotationIndex = 0 Then
-                        drImageHardDT(StringTable.ReadTextAt72380Len18()) = sr.ProcessByteArray(bm, _imagePath, backgroundcolor, rect)
-                    ElseIf _annotationIndex = 1 Then
+                    If _annotationIndex = 0 Or _annotationIndex = 1 Then
                         drImageHardDT(StringTable.ReadTextAt72380Len18()) = sr.ProcessByteArray(bm, _imagePath, backgroundcolor, rect)
                     End If
                     bm.Dispose()

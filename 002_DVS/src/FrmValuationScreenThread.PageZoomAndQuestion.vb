@@ -375,9 +375,6 @@ Partial Public Class FrmValuationScreenThread
             _dataAdapter.SelectCommand = _command
             _command.Connection = Database.sqlcon
             subQuestions = New DataSet
-            If subQuestions.Tables.Contains(CStr(StringTable.ReadTextAt6000Len18())) Then
-                subQuestions.Tables(CStr(StringTable.ReadTextAt6000Len18())).Clear()
-            End If
             _dataAdapter.Fill(subQuestions, CStr(StringTable.ReadTextAt6000Len18()))
             Database.CloseConnection()
             subQuestionPanel = New TableLayoutPanel
