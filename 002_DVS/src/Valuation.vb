@@ -336,7 +336,7 @@ Public Class Valuation
 
             For intDirIndex = 0 To intDirCount - 1
                 dir = New DirectoryInfo(strPaths(intDirIndex))
-                If (File.Exists(strpath)) Then
+                If (Directory.Exists(strPaths(intDirIndex))) Then
                     Directory.Delete(strPaths(intDirIndex), True)
                 End If
             Next
@@ -432,6 +432,7 @@ Public Class Valuation
 
     Public Function EduEncryption(ByVal strTxt As String) As String
         Try
+            strResult = Nothing
             Dim strTxt1 As String = ""
             Dim p1 As String = ""
             Dim p2 As String = ""
@@ -571,6 +572,7 @@ Public Class Valuation
     Public Function EduDecryption(ByVal strTxt1 As String) As String
 
         Try
+            strResult = Nothing
             Dim strTxt As String = ""
             Dim p1 As String = ""
             Dim p2 As String = ""

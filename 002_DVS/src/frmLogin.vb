@@ -124,6 +124,7 @@ Partial Public Class Frmlogin
             If IsOpenConnection() = False Then
                 MessageBox.Show("Please contact the administrator as user is not connected to DVS reader Server.", "DVS")
                 Me.Dispose()
+                Exit Sub
             End If
 
             Dim version As DataSet = objQuestionNumber.VerifyApplicationVersion()

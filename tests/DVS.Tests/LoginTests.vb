@@ -1,7 +1,7 @@
 '*****************************************************************************************************/
 'LoginTests.vb
 'The login screen as My.MyApplication starts it, its Login click without a database or web service,
-'the idle counter that the message filter resets and the login timer counts
+'the idle counter that the message filter resets and the login timer counts, and the cache cleanup
 '*****************************************************************************************************/
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -58,16 +58,28 @@ Public Class LoginTests
         Dim thrown As Exception = Nothing
         Dim shown = CloseEach(Sub() login.btnlogin.PerformClick(), thrown)
         If App.Resources.NetworkStatus.IsConnected() Then
-            'No reader database: the message, the form disposed, then the version check through the
-            'unreachable web service throws (in the program, to My.MyApplication's UnhandledException)
+            'No reader database: the message and the form disposed, and nothing runs after it
             Assert.Equal({"Please contact the administrator as user is not connected to DVS reader Server."}, shown)
             Assert.True(login.IsDisposed)
-            Assert.Contains("VerifyApplicationVersion", thrown.StackTrace)
+            Assert.Null(thrown)
         Else
             Assert.Equal({"Network connection is required at least for the first time while answer script is being allotted."}, shown)
             Assert.Null(thrown)
             login.Dispose()
         End If
+    End Sub
+
+    'The cache cleanup that login and logout run through Valuation.deletefiles
+    <Fact>
+    Public Sub Directorydeletion_DeletesEverySubfolderAndLeavesTheFiles()
+        Dim folder As String = NewFolder()
+        Directory.CreateDirectory(Path.Combine(folder, "AS1", "pages"))
+        Directory.CreateDirectory(Path.Combine(folder, "AS2"))
+        File.WriteAllText(Path.Combine(folder, "page1.jpg"), "x")
+        Call New DVS.Valuation().Directorydeletion(folder)
+        Assert.Empty(Directory.GetDirectories(folder))
+        Assert.True(File.Exists(Path.Combine(folder, "page1.jpg")))
+        Directory.Delete(folder, True)
     End Sub
 
     <Fact>

@@ -27,6 +27,12 @@ Public Class PasswordRulesTests
             Assert.Null(New DVS.Valuation().EduDecryption(password))
         Next
         Assert.Null(New DVS.Valuation().EduEncryption(Nothing))
+        'The same instance gives no result left from an earlier password
+        Dim reused As New DVS.Valuation()
+        Assert.Equal("dfceab", reused.EduEncryption("abcdef"))
+        Assert.Null(reused.EduEncryption("abcde"))
+        Assert.Equal("abcdef", reused.EduDecryption("dfceab"))
+        Assert.Null(reused.EduDecryption("abcdefghijklm"))
     End Sub
 
     <Fact>
