@@ -161,9 +161,8 @@ Partial Public Class FrmValuationNavigation
                         Total += CDbl(sourceRows(filterIndex).Item(1).ToString())
                     Next
                     For filterIndex As Integer = FilteredCount To sourceRows.Length - 1
-                        ' CInt rounds to even, so 7.5 becomes 8 and 6.5 becomes 6, while Total
-                        ' takes the full value through CDbl.
-                        PendingFilters.Add(CInt(sourceRows(filterIndex).Item(1)))
+                        ' CDbl keeps the fraction, as Total does, so 7.5 stays 7.5.
+                        PendingFilters.Add(CDbl(sourceRows(filterIndex).Item(1)))
                     Next
                 End If
                 If suffix = StringTable.ReadTextAt35566Len4() Then
@@ -171,7 +170,7 @@ Partial Public Class FrmValuationNavigation
                         Total += CDbl(sourceRows(filterIndex).Item(1).ToString())
                     Next
                     For filterIndex As Integer = GroupTwoCount To sourceRows.Length - 1
-                        PendingFilters.Add(CInt(sourceRows(filterIndex).Item(1)))
+                        PendingFilters.Add(CDbl(sourceRows(filterIndex).Item(1)))
                     Next
                 End If
                 If suffix = StringTable.ReadTextAt41194Len4() Then
@@ -179,7 +178,7 @@ Partial Public Class FrmValuationNavigation
                         Total += CDbl(sourceRows(filterIndex).Item(1).ToString())
                     Next
                     For filterIndex As Integer = GroupThreeCount To sourceRows.Length - 1
-                        PendingFilters.Add(CInt(sourceRows(filterIndex).Item(1)))
+                        PendingFilters.Add(CDbl(sourceRows(filterIndex).Item(1)))
                     Next
                 End If
                 If suffix = StringTable.ReadTextAt62142Len4() Then
@@ -187,7 +186,7 @@ Partial Public Class FrmValuationNavigation
                         Total += CDbl(sourceRows(filterIndex).Item(1).ToString())
                     Next
                     For filterIndex As Integer = GroupFourCount To sourceRows.Length - 1
-                        PendingFilters.Add(CInt(sourceRows(filterIndex).Item(1)))
+                        PendingFilters.Add(CDbl(sourceRows(filterIndex).Item(1)))
                     Next
                 End If
                 If suffix = StringTable.ReadTextAt2018Len4() Then
@@ -195,7 +194,7 @@ Partial Public Class FrmValuationNavigation
                         Total += CDbl(sourceRows(filterIndex).Item(1).ToString())
                     Next
                     For filterIndex As Integer = GroupFiveCount To sourceRows.Length - 1
-                        PendingFilters.Add(CInt(sourceRows(filterIndex).Item(1)))
+                        PendingFilters.Add(CDbl(sourceRows(filterIndex).Item(1)))
                     Next
                 End If
                 Dim resultRows As DataRow()

@@ -396,7 +396,7 @@ Partial Public Class FrmValuationNavigation
             'To close the db connection
             _valuation.CloseConnection()
             ds = New DataSet
-            If _dataSet.Tables.Contains(StringTable.ReadTextAt1492Len16()) Then
+            If ds.Tables.Contains(StringTable.ReadTextAt1492Len16()) Then
                 ds.Tables.Item(StringTable.ReadTextAt1492Len16()).Clear()
             End If
             'To fill the dataset
@@ -491,7 +491,7 @@ Partial Public Class FrmValuationNavigation
             _adapter.SelectCommand = _command
             _command.Connection = _valuation.sqlcon
             ds = New DataSet
-            If _dataSet.Tables.Contains(StringTable.ReadTextAt1492Len16()) Then
+            If ds.Tables.Contains(StringTable.ReadTextAt1492Len16()) Then
                 ds.Tables.Item(StringTable.ReadTextAt1492Len16()).Clear()
             End If
             _adapter.Fill(ds, StringTable.ReadTextAt1492Len16())

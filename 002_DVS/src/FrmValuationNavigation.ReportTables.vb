@@ -140,10 +140,9 @@ Partial Public Class FrmValuationNavigation
                 If prefixParts(0).Contains(StringTable.DecodeStringAt13724Length4()) = True Then
 
                 Else
-                    ' VB's And evaluates both sides, so prefixParts(1) is read even when the first test
-                    ' fails. A column 11 value with no "@" splits into a single element and throws
-                    ' IndexOutOfRangeException here.
-                    If prefixParts(0).Length > 4 And prefixParts(1).Length <= 4 Then
+                    ' AndAlso reads prefixParts(1) only when the first test passes, so a short
+                    ' column 11 value with no "@" is skipped here.
+                    If prefixParts(0).Length > 4 AndAlso prefixParts(1).Length <= 4 Then
                         Dim questionCount As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(3)
                         Dim attemptCount As Integer = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(4)
                         Dim templateSectionId As String = _dataSet.Tables(StringTable.ReadTextAt63392Len30()).Rows(AnswerCount)(1)
@@ -441,7 +440,7 @@ Partial Public Class FrmValuationNavigation
                         End If
 
                     End If
-                ElseIf prefixParts(0).Length > 4 And prefixParts(1).Length <= 4 Then
+                ElseIf prefixParts(0).Length > 4 AndAlso prefixParts(1).Length <= 4 Then
 
                     Dim choicePass As Integer
                     Dim choiceTotal As Double

@@ -382,7 +382,7 @@ Partial Public Class FrmValuationScreen
             _valuation2.CloseConnection()
 
             Dim dsQuestion As New DataSet
-            If _dataSet.Tables.Contains(StringTable.ReadTextAt1492Len16()) Then
+            If dsQuestion.Tables.Contains(StringTable.ReadTextAt1492Len16()) Then
                 dsQuestion.Tables(StringTable.ReadTextAt1492Len16()).Clear()
             End If
             _dataAdapter.Fill(dsQuestion, StringTable.ReadTextAt1492Len16())

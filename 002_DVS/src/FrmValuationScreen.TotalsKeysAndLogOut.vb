@@ -114,7 +114,7 @@ Partial Public Class FrmValuationScreen
                         Total += CDbl(answerRows(s)(1).ToString())
                     Next
                     For s As Integer = _categoryOneCount To answerRows.Length - 1
-                        _resultList.Add(CInt(answerRows(s)(1)))
+                        _resultList.Add(CDbl(answerRows(s)(1)))
                     Next
                 End If
                 If categorySuffix = CStr(StringTable.ReadTextAt35566Len4()) Then
@@ -122,7 +122,7 @@ Partial Public Class FrmValuationScreen
                         Total += CDbl(answerRows(s)(1).ToString())
                     Next
                     For s As Integer = _categoryTwoCount To answerRows.Length - 1
-                        _resultList.Add(CInt(answerRows(s)(1)))
+                        _resultList.Add(CDbl(answerRows(s)(1)))
                     Next
                 End If
                 If categorySuffix = CStr(StringTable.ReadTextAt41194Len4()) Then
@@ -130,7 +130,7 @@ Partial Public Class FrmValuationScreen
                         Total += CDbl(answerRows(s)(1).ToString())
                     Next
                     For s As Integer = _categoryThreeCount To answerRows.Length - 1
-                        _resultList.Add(CInt(answerRows(s)(1)))
+                        _resultList.Add(CDbl(answerRows(s)(1)))
                     Next
                 End If
                 If categorySuffix = CStr(StringTable.ReadTextAt62142Len4()) Then
@@ -138,7 +138,7 @@ Partial Public Class FrmValuationScreen
                         Total += CDbl(answerRows(s)(1).ToString())
                     Next
                     For s As Integer = _categoryFourCount To answerRows.Length - 1
-                        _resultList.Add(CInt(answerRows(s)(1)))
+                        _resultList.Add(CDbl(answerRows(s)(1)))
                     Next
                 End If
                 If categorySuffix = CStr(StringTable.ReadTextAt2018Len4()) Then
@@ -146,7 +146,7 @@ Partial Public Class FrmValuationScreen
                         Total += CDbl(answerRows(s)(1).ToString())
                     Next
                     For s As Integer = _categoryFiveCount To answerRows.Length - 1
-                        _resultList.Add(CInt(answerRows(s)(1)))
+                        _resultList.Add(CDbl(answerRows(s)(1)))
                     Next
                 End If
 

@@ -163,7 +163,7 @@ Partial Public Class FrmValuationScreenThread
 
             Dim dsQuesion As DataSet
             dsQuesion = New DataSet
-            If _dataSet.Tables.Contains(StringTable.ReadTextAt1492Len16()) = True Then
+            If dsQuesion.Tables.Contains(StringTable.ReadTextAt1492Len16()) = True Then
                 dsQuesion.Tables(StringTable.ReadTextAt1492Len16()).Clear()
             End If
             _dataAdapter.Fill(dsQuesion, StringTable.ReadTextAt1492Len16())
@@ -292,7 +292,7 @@ Partial Public Class FrmValuationScreenThread
             _command.Connection = Database.sqlcon
             Dim dsQuesion As DataSet
             dsQuesion = New DataSet
-            If _dataSet.Tables.Contains(StringTable.ReadTextAt1492Len16()) = True Then
+            If dsQuesion.Tables.Contains(StringTable.ReadTextAt1492Len16()) = True Then
                 dsQuesion.Tables(StringTable.ReadTextAt1492Len16()).Clear()
             End If
             ' The connection is still open here, and Fill leaves an already open connection open,

@@ -284,9 +284,8 @@ Partial Public Class FrmValuationScreenThread
                         Total = Total + ar(rowIndex)(1).ToString
                     Next
                     For rowIndex = CategoryOneCount To ar.Length - 1
-                        ' CInt rounds to the nearest whole number, so fractional amounts lose
-                        ' their fraction before ranking.
-                        _amounts.Add(CInt(ar(rowIndex)(1)))
+                        ' CDbl keeps each amount's fraction for the ranking.
+                        _amounts.Add(CDbl(ar(rowIndex)(1)))
                     Next
                 End If
 
@@ -295,7 +294,7 @@ Partial Public Class FrmValuationScreenThread
                         Total = Total + ar(rowIndex)(1).ToString
                     Next
                     For rowIndex = CategoryTwoCount To ar.Length - 1
-                        _amounts.Add(CInt(ar(rowIndex)(1)))
+                        _amounts.Add(CDbl(ar(rowIndex)(1)))
                     Next
                 End If
 
@@ -305,7 +304,7 @@ Partial Public Class FrmValuationScreenThread
                         Total = Total + ar(rowIndex)(1).ToString
                     Next
                     For rowIndex = CategoryThreeCount To ar.Length - 1
-                        _amounts.Add(CInt(ar(rowIndex)(1)))
+                        _amounts.Add(CDbl(ar(rowIndex)(1)))
                     Next
                 End If
                 If BankCodefirst = StringTable.ReadTextAt62142Len4() Then
@@ -314,7 +313,7 @@ Partial Public Class FrmValuationScreenThread
                         Total = Total + ar(rowIndex)(1).ToString
                     Next
                     For rowIndex = CategoryFourCount To ar.Length - 1
-                        _amounts.Add(CInt(ar(rowIndex)(1)))
+                        _amounts.Add(CDbl(ar(rowIndex)(1)))
                     Next
                 End If
                 If BankCodefirst = StringTable.ReadTextAt2018Len4() Then
@@ -322,7 +321,7 @@ Partial Public Class FrmValuationScreenThread
                         Total = Total + ar(rowIndex)(1).ToString
                     Next
                     For rowIndex = CategoryFiveCount To ar.Length - 1
-                        _amounts.Add(CInt(ar(rowIndex)(1)))
+                        _amounts.Add(CDbl(ar(rowIndex)(1)))
                     Next
                 End If
                 Dim drSrch1() As DataRow
