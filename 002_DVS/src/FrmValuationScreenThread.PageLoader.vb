@@ -303,8 +303,7 @@ Partial Public Class FrmValuationScreenThread
         ' runs.
         For i = 0 To PageCount - 1
             If ProgressBar1.Value >= 100 Then
-                ProgressBar1.Value = 0
-                ProgressBar1.Visible = False
+                Me.Invoke(New MethodInvoker(AddressOf ResetProgressBar))
             End If
             Try
                 Dim blnlistcontains As Boolean = False
@@ -508,6 +507,10 @@ Partial Public Class FrmValuationScreenThread
         SaveAnswerScriptDownload()
     End Sub
     Private Sub HideProgressBar()
+        ProgressBar1.Visible = False
+    End Sub
+    Private Sub ResetProgressBar()
+        ProgressBar1.Value = 0
         ProgressBar1.Visible = False
     End Sub
     Private Sub HideLoadingLabel()

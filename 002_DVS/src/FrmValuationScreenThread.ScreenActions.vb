@@ -111,11 +111,11 @@ Partial Public Class FrmValuationScreenThread
                     dtNumbers.Columns.Add(dc)
                     Dim pictureindex As Integer = 0
                     For Each pict As PictureBox In CType(owner, FrmValuationScreenThread)._pendingItems
-                        ' Find returns Nothing when no entry occurs in the name, and Nothing = ""
-                        ' is True in VB. Matching is by substring, so entry "1" also matches a
-                        ' name containing "10". If pagenumber is empty, numbers is {""}, every
-                        ' name contains "", and so every picture is added.
-                        If Array.Find(numbers, AddressOf pict.Name.Contains) = "" Then
+                        ' Find returns Nothing when no entry equals the name, and Nothing = ""
+                        ' is True in VB. Matching is exact, so entry "1" does not match the
+                        ' name "10". If pagenumber is empty, numbers is {""}, the found entry is
+                        ' "", and so every picture is added.
+                        If Array.Find(numbers, AddressOf pict.Name.Equals) = "" Then
 
                             Dim dr As DataRow = dtNumbers.NewRow()
                             dr(CStr(StringTable.ReadTextAt29056Len24())) = pict.Name
