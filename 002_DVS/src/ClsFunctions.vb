@@ -83,10 +83,11 @@ Public Class ClsFunctions
                 database.CloseConnection()
             Next
         Catch ex As Exception
-            ' The error is logged and not rethrown, so rows inserted before the failure stay and
-            ' the remaining rows are skipped.
+            ' The error is logged and rethrown, so the caller learns that the rows from the failed
+            ' one on were not inserted; the rows inserted before it stay.
             log.Error(Frmlogin.authorid + " " + "In ClsFunctions IndividualInsertion Method :" + ex.Message)
             database.CloseConnection()
+            Throw
 
 
         End Try

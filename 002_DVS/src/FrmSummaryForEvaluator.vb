@@ -61,10 +61,13 @@ Public Class FrmSummaryForEvaluator
                 ' tables.
                 SQLdatasets.Tables.Clear()
             End If
-            ' The two relations below need the tables "evaluator_marks_auditing_details" and
-            ' "marks_details" in the set after this fill, or they throw.
+            ' Fill names the second and third result sets "evaluator_marks_auditing1" and "2";
+            ' the two relations below need them as "evaluator_marks_auditing_details" and
+            ' "marks_details", or they throw.
             SqlDataAdapter.Fill(SQLdatasets, "evaluator_marks_auditing")
             If (SQLdatasets.Tables("evaluator_marks_auditing").Rows.Count <> 0) Then
+                SQLdatasets.Tables("evaluator_marks_auditing1").TableName = "evaluator_marks_auditing_details"
+                SQLdatasets.Tables("evaluator_marks_auditing2").TableName = "marks_details"
                 PBCtl.Visible = True
                 GVEvaluatedDetails.DataSource = SQLdatasets.Tables("evaluator_marks_auditing")
                 GVEvaluatedDetails.Visible = True

@@ -171,7 +171,7 @@ If ds.Tables(Str_tblnamePageCntPdf).Rows.Count > 0 Then
 
 
         Finally
-            If sqlconOpen.State = ConnectionState.Open Then
+            If objValuation.sqlcon.State = ConnectionState.Open Then
                 objValuation.CloseConnection()
             End If
         End Try
