@@ -67,6 +67,7 @@ Partial Public Class FrmValuationNavigation
                 End If
             End If
             PBDisplay.Controls.Clear()
+            ButtonLayout = New TableLayoutPanel
             ' The subtype codes come in pairs that share a builder. The flag must already be set
             ' at this point, because BuildFlaggedContent picks its procedure from strQflag.
             If strquestionsubtype = StringTable.ReadTextAt13946Len2() Or strquestionsubtype = StringTable.ReadTextAt0Len2() Then
@@ -191,6 +192,7 @@ Partial Public Class FrmValuationNavigation
                     ' BuildFlaggedContent reads it. After the loop it holds the last option's
                     ' flag.
                     strQflag = ds.Tables.Item(StringTable.ReadTextAt6000Len18()).Rows(ColumnSpan).ItemArray(3).ToString.Trim
+                    ButtonLayout = New TableLayoutPanel
                     If strQflag = StringTable.ReadTextAt13946Len2() Or strQflag = StringTable.ReadTextAt0Len2() Then
                         BuildFlaggedContent(ds.Tables.Item(StringTable.ReadTextAt6000Len18()).Rows(ColumnSpan).ItemArray(0).ToString.Trim, "", "")
                     ElseIf strQflag = StringTable.ReadTextAt1378Len2() Or strQflag = StringTable.ReadTextAt936Len2() Then
@@ -208,7 +210,7 @@ Partial Public Class FrmValuationNavigation
                     tblControlforoption.Width = Math.Max(tblControlforoption.Width, lbloption.Width + ButtonLayout.Width)
                     tblControlforoption.Controls.Add(lbloption, 0, ColumnSpan)
                     ' This is whatever the builder last assigned to ButtonLayout. If a builder
-                    ' found no row, that is the layout from an earlier call.
+                    ' found no row, that is the empty layout set above.
                     tblControlforoption.Controls.Add(ButtonLayout, 1, ColumnSpan)
                 Next ColumnSpan
             End If

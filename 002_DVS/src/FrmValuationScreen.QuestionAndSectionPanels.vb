@@ -156,7 +156,7 @@ Partial Public Class FrmValuationScreen
                 tlpMain.Controls.Add(rtbQuestion, 0, 0)
                 tlpMain.Controls.Add(pnlOptions, 0, 1)
                 ' Assigned only after the whole layout is built, so a failure part-way leaves the
-                ' previous panel in place.
+                ' empty panel that the caller set.
                 _gridLayoutPanel = tlpMain
             Else
                 Dim rtbQuestionText As New RichTextBox
@@ -437,7 +437,7 @@ Partial Public Class FrmValuationScreen
             tlpSection.Controls.Add(rtbSection, 0, 0)
             tlpSection.Controls.Add(pnlPairs, 0, 1)
             ' Assigned only after the whole layout is built, so a failure part-way leaves the
-            ' previous panel in place.
+            ' empty panel that the caller set.
             _gridLayoutPanel = tlpSection
         Catch ex As Exception
             _logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt78004Len44()) & ex.Message)

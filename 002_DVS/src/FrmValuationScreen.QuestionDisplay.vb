@@ -52,8 +52,10 @@ Partial Public Class FrmValuationScreen
                 End If
             End If
             ' The display is cleared before the new panel is built, so a failure after this point
-            ' leaves it empty or partly filled.
+            ' leaves it empty or partly filled. A builder that fails or finds nothing leaves the
+            ' empty panel set here, not the previous question's.
             PBDisplay.Controls.Clear()
+            _gridLayoutPanel = New TableLayoutPanel
 
             ' The branches test the strflag argument, while BuildQuestionPanel tests the strQflag
             ' field set just above.
@@ -196,6 +198,7 @@ Partial Public Class FrmValuationScreen
                     ' because BuildQuestionPanel picks its procedure from the field and not from a
                     ' parameter. After the loop the field holds the last row's flag.
                     strQflag = dsRemarks.Tables(StringTable.ReadTextAt6000Len18()).Rows(_rowIndex).ItemArray(3).ToString().Trim()
+                    _gridLayoutPanel = New TableLayoutPanel
                     If strQflag = StringTable.ReadTextAt13946Len2() Or strQflag = StringTable.ReadTextAt0Len2() Then
                         BuildQuestionPanel(dsRemarks.Tables(StringTable.ReadTextAt6000Len18()).Rows(_rowIndex).ItemArray(0).ToString().Trim(), "", "")
                     ElseIf strQflag = StringTable.ReadTextAt1378Len2() Or strQflag = StringTable.ReadTextAt936Len2() Then
@@ -257,7 +260,7 @@ Partial Public Class FrmValuationScreen
             ' When the file is missing, dsOfflineImg has no such table and this line throws, so
             ' the error is logged and no panel is built.
             If dsOfflineImg.Tables(StringTable.ReadTextAt12570Len38()).Rows.Count > 0 Then
-                ' An empty entity id builds nothing and leaves _gridLayoutPanel as it was.
+                ' An empty entity id builds nothing and leaves the empty panel that the caller set.
                 If strEntityID <> "" Then
                     Dim drImage As DataRow()
                     drImage = dsOfflineImg.Tables(StringTable.ReadTextAt12570Len38()).Select(StringTable.ReadTextAt45370Len24() & strQuestionID _

@@ -272,6 +272,7 @@ Partial Public Class FrmValuationScreenThread
             ' Each call replaces the panel shown before. A type that matches none of the codes
             ' leaves the display empty.
             PBDisplay.Controls.Clear()
+            ItemPanel = New TableLayoutPanel
             If questionType = CStr(StringTable.ReadTextAt13946Len2()) Or questionType = CStr(StringTable.ReadTextAt0Len2()) Then
                 If Not Frmlogin.isOffline Then
                     BuildQuestionPanel(questionId, detailValue, slotValue)
@@ -391,6 +392,7 @@ Partial Public Class FrmValuationScreenThread
                     ' the flag of the last row. Column 3 holds the flag and column 0 the
                     ' sub-question id.
                     strQflag = subQuestions.Tables(CStr(StringTable.ReadTextAt6000Len18())).Rows(CurrentRowIndex).ItemArray(3).ToString.Trim
+                    ItemPanel = New TableLayoutPanel
                     If strQflag = CStr(StringTable.ReadTextAt13946Len2()) Or strQflag = CStr(StringTable.ReadTextAt0Len2()) Then
                         BuildQuestionPanel(subQuestions.Tables(CStr(StringTable.ReadTextAt6000Len18())).Rows(CurrentRowIndex).ItemArray(0).ToString.Trim, "", "")
                     ElseIf strQflag = CStr(StringTable.ReadTextAt1378Len2()) Or strQflag = CStr(StringTable.ReadTextAt936Len2()) Then

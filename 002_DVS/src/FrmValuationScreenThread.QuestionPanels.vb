@@ -21,7 +21,8 @@ Partial Public Class FrmValuationScreenThread
             End If
 
             ' If the encrypted file is absent, dsImage has no such table, this lookup yields
-            ' Nothing and the exception is logged, so ItemPanel keeps its previous panel.
+            ' Nothing and the exception is logged, so ItemPanel keeps the empty panel that the
+            ' caller set.
             If dsImage.Tables(StringTable.ReadTextAt12570Len38()).Rows.Count > 0 Then
 
                 ' When streams is empty, no panel is built.

@@ -3,6 +3,7 @@
 'Marking a page on FrmValuationScreen as FrmValuation opens it: with the tick-or-cross tool chosen, a
 'left click stamps a tick and a right click a cross, drawn from the image files beside DVS.exe
 'Going to a typed page on FrmValuationNavigation: only a whole page number in range moves the page
+'Showing a question on FrmValuationScreen: one whose panel can't be built shows no earlier question
 '*****************************************************************************************************/
 <Collection("DVS forms")>
 Public Class MarkingScreenTests
@@ -65,6 +66,34 @@ Public Class MarkingScreenTests
                 Assert.Equal(If(typed = "3", 0, 1), shown.Count)
                 Assert.Equal(If(typed = "3", 2, 1), CInt(Member(screenType, screen, "QuestionSpacing")))
             Next
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Offline, with no question file beside DVS.exe, the question's panel can't be built; the display
+    ''' must not show the panel of the question shown before it.
+    ''' </summary>
+    <Fact>
+    Public Sub QuestionThatCannotBeBuilt_DoesNotShowThePreviousQuestion()
+        Dim wasOffline As Boolean = Frmlogin.isOffline
+        Dim screenType As Type = GetType(DVS.FrmValuationScreen)
+        Using screen As New DVS.FrmValuationScreen("AS1", "C1", "Physics", "", "KEY", 0)
+            Try
+                Frmlogin.isOffline = True
+                'The flag lookup selects by a hidden filter: here a column of that name, with no row
+                Dim flags As New DataTable(App.Resources.StringTable.ReadTextAt14154Len26())
+                flags.Columns.Add(App.Resources.StringTable.ReadTextAt24674Len12() & App.Resources.StringTable.ReadTextAt50910Len50() & "Q2" & App.Resources.StringTable.ReadTextAt45358Len36() & "E2" & App.Resources.StringTable.ReadTextAt784Len2(), GetType(Boolean))
+                CType(Member(screenType, screen, "_dataSet"), DataSet).Tables.Add(flags)
+                Dim previous As New TableLayoutPanel()
+                screen.PBDisplay.Controls.Add(previous)
+                SetMember(screenType, screen, "_gridLayoutPanel", previous)
+
+                screenType.GetMethod("LoadQuestionPanel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String), GetType(String), GetType(String), GetType(String), GetType(String)}, Nothing).Invoke(screen, {"Q2", "E2", App.Resources.StringTable.ReadTextAt13946Len2(), "", ""})
+
+                Assert.DoesNotContain(previous, screen.PBDisplay.Controls.Cast(Of Control)())
+            Finally
+                Frmlogin.isOffline = wasOffline
+            End Try
         End Using
     End Sub
 End Class
