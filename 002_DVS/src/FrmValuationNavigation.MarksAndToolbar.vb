@@ -667,11 +667,17 @@ Partial Public Class FrmValuationNavigation
         lblObtainedmark.Text = total.ToString()
         Dim markPath As String = AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt52556Len36() & Frmlogin.authorid & StringTable.ReadTextAt1512Len2() & strcourseid
         MarksTable.WriteXml(markPath & StringTable.ReadTextAt26684Len8())
+        ' The old encrypted file is removed first and written back if encryption fails.
+        Dim prevEncrypted As Byte() = Nothing
         If File.Exists(markPath & StringTable.ReadTextAt62092Len8()) Then
+            prevEncrypted = File.ReadAllBytes(markPath & StringTable.ReadTextAt62092Len8())
             File.Delete(markPath & StringTable.ReadTextAt62092Len8())
         End If
         Try
             CryptoHelp.EncryptFile(markPath & StringTable.ReadTextAt26684Len8(), markPath & StringTable.ReadTextAt62092Len8(), StringTable.ReadTextAt202Len6())
+        Catch
+            If prevEncrypted IsNot Nothing Then File.WriteAllBytes(markPath & StringTable.ReadTextAt62092Len8(), prevEncrypted)
+            Throw
         Finally
             File.Delete(markPath & StringTable.ReadTextAt26684Len8())
         End Try

@@ -135,10 +135,13 @@ Partial Public Class FrmValuationNavigation
                     Dim direname As String
                     direname = System.AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.ReadTextAt52556Len36()) & Frmlogin.authorid & CStr(StringTable.ReadTextAt1512Len2()) & strcourseid
                     MarksTable.WriteXml(direname & CStr(StringTable.ReadTextAt26684Len8()))
+                    Dim prevEncrypted As Byte() = Nothing
                     Try
-                        ' Any earlier encrypted file is removed first so the new one replaces it.
-                        ' A failed delete is ignored and encryption is still attempted.
+                        ' Any earlier encrypted file is removed first so the new one replaces it,
+                        ' and written back if encryption fails. A failed delete is ignored and
+                        ' encryption is still attempted.
                         If IO.File.Exists(direname & CStr(StringTable.ReadTextAt62092Len8())) Then
+                            prevEncrypted = IO.File.ReadAllBytes(direname & CStr(StringTable.ReadTextAt62092Len8()))
                             IO.File.Delete(direname & CStr(StringTable.ReadTextAt62092Len8()))
                         End If
                     Catch ex As Exception
@@ -150,6 +153,7 @@ Partial Public Class FrmValuationNavigation
                     Catch ex As Exception
                         _logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt27348Len98()) & ex.Message)
                         Try
+                            If prevEncrypted IsNot Nothing Then IO.File.WriteAllBytes(direname & CStr(StringTable.ReadTextAt62092Len8()), prevEncrypted)
                             IO.File.Delete(direname & CStr(StringTable.ReadTextAt26684Len8()))
                         Catch ex1 As Exception
                             ' This is logged only when both the encryption and the cleanup delete

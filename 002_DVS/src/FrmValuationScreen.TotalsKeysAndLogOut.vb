@@ -358,8 +358,11 @@ Partial Public Class FrmValuationScreen
 
                     Dim savefilepath As String = AppDomain.CurrentDomain.BaseDirectory & CStr(StringTable.ReadTextAt52556Len36()) & Frmlogin.authorid & CStr(StringTable.ReadTextAt1512Len2()) & strcourseid
                     AnswerTable.WriteXml(savefilepath & CStr(StringTable.ReadTextAt26684Len8()))
+                    ' The old encrypted file is removed first and written back if encryption fails.
+                    Dim prevEncrypted As Byte() = Nothing
                     Try
                         If IO.File.Exists(savefilepath & CStr(StringTable.ReadTextAt62092Len8())) Then
+                            prevEncrypted = IO.File.ReadAllBytes(savefilepath & CStr(StringTable.ReadTextAt62092Len8()))
                             IO.File.Delete(savefilepath & CStr(StringTable.ReadTextAt62092Len8()))
                         End If
 
@@ -373,6 +376,7 @@ Partial Public Class FrmValuationScreen
                     Catch ex1 As Exception
                         _logger.Error(Frmlogin.authorid & CStr(StringTable.ReadTextAt27348Len98()) & ex1.Message)
                         Try
+                            If prevEncrypted IsNot Nothing Then IO.File.WriteAllBytes(savefilepath & CStr(StringTable.ReadTextAt62092Len8()), prevEncrypted)
 
                             IO.File.Delete(savefilepath & CStr(StringTable.ReadTextAt26684Len8()))
                         Catch ex0 As Exception

@@ -432,11 +432,13 @@ Partial Public Class FrmValuationScreen
                 ' whole table.
                 Dim answerPath As String = AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt52556Len36() & Frmlogin.authorid & StringTable.ReadTextAt1512Len2() & CType(screen, FrmValuationScreen).strcourseid
                 CType(screen, FrmValuationScreen).AnswerTable.WriteXml(answerPath & StringTable.ReadTextAt26684Len8())
+                Dim prevEncrypted As Byte() = Nothing
                 Try
                     ' The previous encrypted file is removed before the new one is written. If
-                    ' EncryptFile then fails, no encrypted copy of this author's marks for the
-                    ' course remains, and the plain XML is deleted as well.
+                    ' EncryptFile then fails, the previous encrypted copy is written back, and the
+                    ' plain XML is deleted as well.
                     If File.Exists(answerPath & StringTable.ReadTextAt62092Len8()) Then
+                        prevEncrypted = File.ReadAllBytes(answerPath & StringTable.ReadTextAt62092Len8())
                         File.Delete(answerPath & StringTable.ReadTextAt62092Len8())
                     End If
                 Catch ex As Exception
@@ -450,6 +452,7 @@ Partial Public Class FrmValuationScreen
                 Catch ex As Exception
                     CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt68364Len42() & ex.Message)
                     Try
+                        If prevEncrypted IsNot Nothing Then File.WriteAllBytes(answerPath & StringTable.ReadTextAt62092Len8(), prevEncrypted)
                         File.Delete(answerPath & StringTable.ReadTextAt26684Len8())
                     Catch deleteEx As Exception
                         CType(screen, FrmValuationScreen)._logger.Error(Frmlogin.authorid & StringTable.ReadTextAt27348Len98() & ex.Message)

@@ -41,10 +41,12 @@ Partial Public Class FrmValuationScreenThread
                     p = AppDomain.CurrentDomain.BaseDirectory & StringTable.ReadTextAt52556Len36() & Frmlogin.authorid & StringTable.ReadTextAt1512Len2() & strcourseid
 
                     ImportedTable.WriteXml(p & StringTable.ReadTextAt26684Len8())
+                    Dim prevEncrypted As Byte() = Nothing
                     Try
                         ' The old encrypted file is removed first so that EncryptFile writes a
-                        ' fresh one in its place.
+                        ' fresh one in its place. It is written back if encryption fails.
                         If File.Exists(p & StringTable.ReadTextAt62092Len8()) Then
+                            prevEncrypted = File.ReadAllBytes(p & StringTable.ReadTextAt62092Len8())
                             File.Delete(p & StringTable.ReadTextAt62092Len8())
                         End If
                     Catch ex As Exception
@@ -54,12 +56,13 @@ Partial Public Class FrmValuationScreenThread
                     Try
                         ' The plain XML is deleted whether or not encryption succeeds, so no
                         ' unencrypted copy is left on disk. If encryption fails, the marks from
-                        ' this session are not kept.
+                        ' this session are not kept, and the previous encrypted file is restored.
                         EncDecFIles.CryptoHelp.EncryptFile(p & StringTable.ReadTextAt26684Len8(), p & StringTable.ReadTextAt62092Len8(), StringTable.ReadTextAt202Len6())
                         File.Delete(p & StringTable.ReadTextAt26684Len8())
                     Catch ex As Exception
                         _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt27348Len98() & ex.Message)
                         Try
+                            If prevEncrypted IsNot Nothing Then File.WriteAllBytes(p & StringTable.ReadTextAt62092Len8(), prevEncrypted)
                             File.Delete(p & StringTable.ReadTextAt26684Len8())
                         Catch ex1 As Exception
                             _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt27348Len98() & ex.Message)
