@@ -136,6 +136,7 @@ Partial Public Class Frmlogin
                         Application.Exit()
                     Catch ex As Exception
                     End Try
+                    Exit Sub
                 End If
             Else
                 MessageBox.Show("Connection to DVS Server Failed. Please contact your administrator.", "DVS")
@@ -143,6 +144,7 @@ Partial Public Class Frmlogin
                     Application.Exit()
                 Catch ex As Exception
                 End Try
+                Exit Sub
             End If
 
             'Login form start
@@ -303,6 +305,11 @@ Partial Public Class Frmlogin
     Dim objQuestionNumber As New QuestionNumber
     Dim clsValuation As New Valuation
     Private Function GetDVSUserCount(ByVal strEDU As Object) As Integer
+        ' Only the upload worker calls this, so it takes its own connection, command and adapter
+        ' rather than the ones the session timer uses on the UI thread.
+        Dim clsValuation As New Valuation
+        Dim sqlCmd As New SqlCommand()
+        Dim sqlDa As New SqlDataAdapter()
         clsValuation.OpenWriterConnection()
         sqlCmd.CommandTimeout = 300
         sqlCmd.Parameters.Clear()
@@ -317,6 +324,10 @@ Partial Public Class Frmlogin
     End Function
     Private Sub UploadRegisteredUsers()
         Dim fileEntries As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
+        ' This runs on the upload worker, so it takes its own connection and command, as
+        ' GetDVSUserCount does.
+        Dim clsValuation As New Valuation
+        Dim sqlCmd As New SqlCommand()
         Try
             fileEntries = My.Computer.FileSystem.GetFiles(AppDomain.CurrentDomain.BaseDirectory & "Registration/")
             Dim strFilename As String
