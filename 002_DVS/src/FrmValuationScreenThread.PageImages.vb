@@ -382,7 +382,7 @@ Partial Public Class FrmValuationScreenThread
         End Try
     End Sub
 
-    Protected Sub AddAnnotationRow(ByVal filename As String, ByVal bytGetValue As Byte)
+    Protected Sub AddAnnotationRow(ByVal filename As String, ByVal bytGetValue As Byte())
         Dim pageRow As DataRow
         pageRow = GraphDetailsTable.NewRow()
         pageRow("pageno") = filename

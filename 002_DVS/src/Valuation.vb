@@ -188,6 +188,10 @@ Public Class Valuation
     Public Function getQuestionid(ByVal strcourseid As String, ByVal strASID As String)
         Dim returnValue As String = Nothing
         Dim XMLPath As String
+        ' A course with no matching row gives empty parts, not the previous course's.
+        strLocation = Nothing
+        strLocationname = Nothing
+        strQuestionids = Nothing
         Try
             Dim quesidrow As DataRow() = Nothing
 
