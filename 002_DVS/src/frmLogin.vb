@@ -513,7 +513,7 @@ Partial Public Class Frmlogin
     Private Sub TEventTrack_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TEventTrack.Tick
         Dim objFrmUnlock As FrmUnlock
         Dim objFrmDVSParentPage As FrmDVSParentPage
-        If NetworkStatus.intEventcount = Valuation.intMarksUploadInterval Then bwUploadMarks.RunWorkerAsync()
+        If NetworkStatus.intEventcount = Valuation.intMarksUploadInterval And Not bwUploadMarks.IsBusy Then bwUploadMarks.RunWorkerAsync()
         NetworkStatus.intEventcount = NetworkStatus.intEventcount + 1
         If NetworkStatus.intEventcount = Valuation.intAutomaticLock And Not NetworkStatus.intEventcount = Valuation.intAutomaticLogout Then
             If Valuation.strEnableAutolock.ToUpper = "YES" Then

@@ -104,7 +104,11 @@ Public Class LoginTests
     Public Sub LoginTimerTick_CountsIdleTicks_AndStartsMarksUploadAtItsInterval()
         Dim login = New ProgramStart().LoginForm()
         Dim uploadStarted As New Threading.ManualResetEvent(False)
-        AddHandler login.bwUploadMarks.DoWork, Sub() uploadStarted.Set()
+        Dim uploadRelease As New Threading.ManualResetEvent(False)
+        AddHandler login.bwUploadMarks.DoWork, Sub()
+                                                   uploadStarted.Set()
+                                                   uploadRelease.WaitOne(5000)
+                                               End Sub
         DVS.Valuation.intMarksUploadInterval = 3
         DVS.Valuation.intAutomaticLock = 100
         DVS.Valuation.intAutomaticLogout = 200
@@ -115,6 +119,10 @@ Public Class LoginTests
         Tick(login.TEventTrack)
         Assert.Equal(4, App.Resources.NetworkStatus.intEventcount)
         Assert.True(uploadStarted.WaitOne(3000))
+        'Idle up to the interval again while that upload still runs: it is not started twice
+        App.Resources.NetworkStatus.intEventcount = 3
+        Tick(login.TEventTrack)
+        uploadRelease.Set()
         login.Dispose()
     End Sub
 
