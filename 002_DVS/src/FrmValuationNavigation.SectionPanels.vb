@@ -230,8 +230,8 @@ Partial Public Class FrmValuationNavigation
                 TableSectionList1.Controls.Add(note, 0, 0)
                 TableSectionList1.Controls.Add(panelList, 0, 1)
 
-                ' This is set only after the whole layout is built, so a failure part way is left
-                ' to the catch below.
+                ' This is set only after the whole layout is built, so a failure part way leaves
+                ' the empty panel that the caller set.
                 ButtonLayout = TableSectionList1
             Else
                 Dim note As New RichTextBox
@@ -405,10 +405,9 @@ Partial Public Class FrmValuationNavigation
 
         Catch ex As Exception
             ' Any failure ends here, including an empty result where Rows(0) is read. Only the
-            ' author id and the message are logged, and ButtonLayout is replaced by an empty
-            ' panel so the previous section's questions are not shown.
+            ' author id and the message are logged, and ButtonLayout keeps the empty panel that
+            ' the caller set, so the previous section's questions are not shown.
             _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt82924Len62() & ex.Message)
-            ButtonLayout = New TableLayoutPanel
         Finally
             ' This covers exceptions thrown between OpenConnection and CloseConnection above, so
             ' the shared connection is not left open.
@@ -629,7 +628,6 @@ Partial Public Class FrmValuationNavigation
 
         Catch ex As Exception
             _logger.Error(Frmlogin.authorid & StringTable.ReadTextAt78004Len44() & ex.Message)
-            ButtonLayout = New TableLayoutPanel
         Finally
             If _valuation.sqlcon.State = ConnectionState.Open Then
 
